@@ -1,0 +1,4 @@
+Partial Class frmGeneralInfo
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,677 @@
+Partial Public Class frmMainForm
+    Inherits System.Windows.Forms.Form
+
+#Region "Import XML/Convert XML Source"
+
+    Private Sub XMLtoExcel()
+        Dim rngFormat As Excel.Range
+        Dim WSheet, WSheetTotal As Object
+        Dim strTotCell(0) As Integer
+        Dim rsTemp As Data.OleDb.OleDbDataAdapter
+        Dim drDummy As Data.OleDb.OleDbDataAdapter
+        Dim fntStyle As Integer
+        Dim PProtectedFlag As Boolean
+        Dim dvFixed, dvFixedDistParent As Data.DataView
+        Dim dvVar, dvVarDistParent As Data.DataView
+        Dim fldData, fldSplitData As Object
+
+        Dim fldDuplicate As Data.DataView
+
+        Dim dvDummy As Data.DataView
+
+        Dim dvParent As Data.DataView
+        Dim rngHAlign As Excel.Range
+        Dim fn_ret As Boolean
+        Dim Path, FileName, Key, ErrString As String
+        Dim intResult As Integer
+        Dim b As Integer
+        Dim intVariableStartRow, intVariableEndRow As Integer
+        Dim intColumn As Integer
+        Dim strAmt As String
+        Dim lblCaption As String
+        Dim familiar_name As String
+        Dim localKey As String
+        Dim x, y, z As Integer
+        Dim var, strName, strParentName, strDummyElement As String
+        Dim dsDummy As Data.DataView
+        Dim blnDefault As Boolean
+        Dim lngTrn As Integer
+        Dim drREP As Data.OleDb.OleDbDataAdapter
+        Dim blnTrue As Boolean = False
+        Dim dvParentMapping As DataView
+        Dim dvEnum As DataView
+        Dim iLastRow As Integer
+        Dim slow As Integer
+        Dim strSlowString As String
+        Dim blnflag As Boolean
+        Dim strForeignName As String
+        Dim intActualCount As Integer
+        Dim strActualElementName As String
+        Dim hshSlowCount As New Hashtable
+        Dim tableslow, slowsystemchild, slowsystemforeignkey As String
+        Dim slowascendingCount As Integer
+        Dim blnIsDuplicate As Boolean
+        Dim TaxLiabitiesAmt As String
+        Dim TaxLiabilitiesId As String
+
+        Dim slowallowable As String
+        Dim tempnatureStr As String
+        Dim DefaultValue As String
+        Dim dvinside As DataView
+
+        ' StoreExcelProcess runs before Excel is created and GetExcelProcess after it, so the two
+        ' calls surround the new instance.
+        StoreExcelProcess()
+        objExcel = CreateObject("Excel.Application")
+        'Fetches name of the excel process and stores in variable.
+        GetExcelProcess()
+
+        Try
+            ' Opens without updating links and not read-only, so Save can write back to the file.
+            objWorkBook = objExcel.Workbooks.Open(strNewExcelPath, False, False)
+            rsTemp = New Data.OleDb.OleDbDataAdapter("Select * from eFilingMaster where Row <> 'Details'  order by OrderNo", conn)
+            rsTemp.Fill(dsDll, "eFTAFixed")
+            dvFixed = New DataView(dsDll.Tables("eFTAFixed"))
+            rsTemp.Dispose()
+
+            ' Parents are ordered by their last OrderNo, which sets the order in which sections
+            ' are filled.
+            rsTemp = New Data.OleDb.OleDbDataAdapter("Select  ParentName, Max(OrderNo)  from eFilingMaster where Row <> 'Details'  Group by ParentName  Order by Max(OrderNo)", conn)
+            rsTemp.Fill(dsDll, "eFTAFixedDistinctParent")
+            rsTemp.Dispose()
+
+            rsTemp = New Data.OleDb.OleDbDataAdapter("Select * from eFilingMaster where Row = 'Details' order by OrderNo", conn)
+            rsTemp.Fill(dsDll, "eFTAVariable")
+            dvVar = New DataView(dsDll.Tables("eFTAVariable"))
+            rsTemp.Dispose()
+
+            'Fetches Variable Parents into e-To-A
+            rsTemp = New Data.OleDb.OleDbDataAdapter("Select  ParentName, Max(OrderNo)  from eFilingMaster where Row = 'Details'  Group by ParentName  Order by Max(OrderNo)", conn)
+            rsTemp.Fill(dsDll, "eFTAVariableDistinctParent")
+            rsTemp.Dispose()
+
+            rsTemp = New Data.OleDb.OleDbDataAdapter("Select * from DuplicateElement", conn)
+            rsTemp.Fill(dsDll, "DuplicateElement")
+            rsTemp.Dispose()
+            fldDuplicate = New DataView(dsDll.Tables("DuplicateElement"))
+
+            rsTemp = New Data.OleDb.OleDbDataAdapter("Select * from ParentMapping", conn)
+            rsTemp.Fill(dsDll, "ParentMapping")
+            rsTemp.Dispose()
+            dvParentMapping = New DataView(dsDll.Tables("ParentMapping"))
+
+            rsTemp = New Data.OleDb.OleDbDataAdapter("Select * from Enum", conn)
+            rsTemp.Fill(dsDll, "Enum")
+            rsTemp.Dispose()
+            dvEnum = New DataView(dsDll.Tables("Enum"))
+
+            ProgressBar1.Visible = True
+            ProgressBar1.Maximum = dsDll.Tables("eFTAFixedDistinctParent").Rows.Count
+            ProgressBar1.Value = 0
+            lblStatusConvertFile.Visible = True
+            lblStatusConvertFile.Text = "Copying XML Data to Excel"
+            ' Lets the form redraw the progress bar and label before the long copy starts.
+            Application.DoEvents()
+            ' Constraint checks on the loaded XML data stay off for the rest of the run. Later
+            ' steps overwrite id columns with -1.
+            dsMain.EnforceConstraints = False
+
+
+            '' @ fixed table data copied
+            Dim fntArial As Integer
+            dvDummy = New Data.DataView
+
+            For i = 0 To dsDll.Tables("eFTAFixedDistinctParent").Rows.Count - 1
+
+                strParentName = dsDll.Tables("eFTAFixedDistinctParent").Rows(i).Item("ParentName").ToString
+
+                If Not dsMain.Tables.Contains(strParentName) Then
+                    fldDuplicate.RowFilter = "DummyElement like '%:" & strParentName & "'"
+                    If fldDuplicate.Count > 0 Then
+                        strParentName = fldDuplicate.Item(0).Item("ActualElement")
+                        ' Stored names carry a prefix up to the first colon, and only the part
+                        ' after it is used, so "a:Foo" gives "Foo". A name with no colon is kept
+                        ' whole, because InStr returns 0.
+                        strParentName = Mid(strParentName, InStr(strParentName, ":", CompareMethod.Text) + 1)
+                        fldDuplicate.RowFilter = ""
+                    Else
+                        fldDuplicate.RowFilter = ""
+                        ' Skipped parents do not advance the bar, so it can stop short of Maximum.
+                        Continue For
+                    End If
+                End If
+
+
+                ProgressBar1.Value = ProgressBar1.Value + 1
+                lblStatusConvertFile.Text = "Copying XML Data to Excel : " & strParentName
+                If dsMain.Tables.Contains(strParentName) Then
+
+                    If dsMain.Tables(strParentName).Rows.Count > 0 Then
+
+                        dvFixed.RowFilter = "ParentName = '" & dsDll.Tables("eFTAFixedDistinctParent").Rows(i).Item("ParentName").ToString & "' and Row <> 'Static'"
+                        For j = 0 To dvFixed.Count - 1
+                            ' Only one sheet is unprotected at any time. The previous sheet is
+                            ' protected again before the next one is opened, and blnTrue records
+                            ' that WSheet has already been set.
+                            If dvFixed.Item(j).Item("SheetName").ToString = "" Then Continue For
+                            If blnTrue Then
+                                If WSheet.Name.ToString <> dvFixed.Item(j).Item("SheetName").ToString Then
+                                    WSheet.Protect(strWSheetPwd)
+                                    WSheet = objWorkBook.Sheets(dvFixed.Item(j).Item("SheetName").ToString)
+                                    WSheet.Unprotect(strWSheetPwd)
+                                End If
+                            Else
+                                WSheet = objWorkBook.Sheets(dvFixed.Item(j).Item("SheetName").ToString)
+                                WSheet.Unprotect(strWSheetPwd)
+                                blnTrue = True
+                            End If
+                            WSheet.Activate()
+                            ' Only rows with real coordinates are written here. Row and Col must
+                            ' convert to Integer, otherwise the assignment throws.
+                            If UCase(dvFixed.Item(j).Item("Row").ToString) <> "DETAILS" And UCase(dvFixed.Item(j).Item("Row").ToString) <> "STATIC" And UCase(dvFixed.Item(j).Item("Row").ToString) <> "" And UCase(dvFixed.Item(j).Item("Col").ToString) <> "" Then
+                                y = dvFixed.Item(j).Item("Row").ToString
+                                z = dvFixed.Item(j).Item("Col").ToString
+                                rngFormat = WSheet.Cells(y, z)
+                                rngFormat.Activate()
+                                strName = dvFixed.Item(j).Item("ElementName").ToString
+                                If dsMain.Tables(strParentName).Columns.Contains(strName) = False Then
+                                    fldDuplicate.RowFilter = "DummyElement like '%:" & strName & "'"
+                                    If fldDuplicate.Count > 0 Then
+
+                                        strName = fldDuplicate.Item(0).Item("ActualElement")
+                                        strName = Mid(strName, InStr(strName, ":", CompareMethod.Text) + 1)
+                                        fldDuplicate.RowFilter = ""
+
+                                        If dvDummy.Table.Columns.Contains(strName) = False Then
+                                            Continue For
+                                        End If
+                                    Else
+                                        fldDuplicate.RowFilter = ""
+                                        Continue For
+                                    End If
+                                End If
+                                ' A new view for each element drops any filter left over from the
+                                ' previous element.
+                                dvDummy.Dispose()
+                                dvDummy = New DataView(dsMain.Tables(strParentName))
+
+                                If dvFixed.Item(j).Item("RepeatSequence").ToString = "" Then
+                                    x = 0
+                                Else
+                                    ' RepeatSequence is 1-based and x is a 0-based row index. When
+                                    ' a Static row exists for this sequence, the rows are narrowed
+                                    ' to those whose element equals its DefaultValue, and the
+                                    ' first match is used instead.
+                                    x = CInt(dvFixed.Item(j).Item("RepeatSequence").ToString) - 1
+                                    dvFixed.RowFilter = "ParentName = '" & dsDll.Tables("eFTAFixedDistinctParent").Rows(i).Item("ParentName").ToString & "' and RepeatSequence = " & x + 1 & " and Row = 'Static' and Col ='Static'"
+                                    If dvFixed.Count > 0 Then
+                                        DefaultValue = dvFixed.Item(0).Item("DefaultValue").ToString
+                                        TaxLiabitiesAmt = dvFixed.Item(0).Item("ElementName").ToString
+
+                                        dvDummy.RowFilter = TaxLiabitiesAmt & " ='" & DefaultValue & "'"
+                                        ' The Static lookup changed dvFixed's filter, so it is put
+                                        ' back here before dvFixed.Item(j) is read again. Without
+                                        ' this, j would point into a different set of rows.
+                                        dvFixed.RowFilter = "ParentName = '" & dsDll.Tables("eFTAFixedDistinctParent").Rows(i).Item("ParentName").ToString & "' and Row <> 'Static'"
+                                        x = 0
+                                    End If
+
+                                    ' Fewer records than the sequence asks for leaves the cell
+                                    ' untouched.
+                                    If dvDummy.Count <= x Then Continue For
+                                End If
+                                If strParentName <> dsDll.Tables("eFTAFixedDistinctParent").Rows(i).Item("ParentName").ToString Then
+                                    ' This only works when the mapping parent name is the actual
+                                    ' name followed by a number. That trailing number becomes the
+                                    ' row index: "Abc2" mapped to "Abc" gives x = 2, the third
+                                    ' row. A tail that is not a number makes CInt throw, and the
+                                    ' Catch block handles it.
+                                    x = CInt(Mid(dsDll.Tables("eFTAFixedDistinctParent").Rows(i).Item("ParentName").ToString, strParentName.Length + 1))
+                                    If dvDummy.Count <= x Then Continue For
+                                End If
+
+                                If dvFixed.Item(j).Item("SplitData").ToString = "" Then
+                                    rngFormat.Value = dvDummy.Item(x).Item(strName)
+                                Else
+                                    ' The stored value is shown as its ComboVal text. When no Enum
+                                    ' row matches, the cell keeps its template value.
+                                    dvEnum.RowFilter = "EnumId='" & dvFixed.Item(j).Item("Enum").ToString & "' and EnumVal ='" & dvDummy.Item(x).Item(strName) & "'"
+                                    If dvEnum.Count > 0 Then
+                                        rngFormat.Value = dvEnum.Item(0).Item("ComboVal").ToString
+                                    End If
+                                    dvEnum.RowFilter = ""
+                                End If
+                            End If
+                            dvFixed.RowFilter = "ParentName = '" & dsDll.Tables("eFTAFixedDistinctParent").Rows(i).Item("ParentName").ToString & "' and Row <> 'Static'"
+                        Next
+                    End If
+                End If
+            Next
+
+            ''''' Varaible table data copied
+            ProgressBar1.Maximum = dsDll.Tables("eFTAVariableDistinctParent").Rows.Count
+            ProgressBar1.Value = 0
+            lblStatusConvertFile.Visible = True
+            lblStatusConvertFile.Text = "Copying XML Data to Excel"
+            Application.DoEvents()
+
+            For i = 0 To dsDll.Tables("eFTAVariableDistinctParent").Rows.Count - 1
+
+                Dim blnVariable As Boolean = False
+                strParentName = dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString
+
+                If Not dsMain.Tables.Contains(strParentName) Then
+                    fldDuplicate.RowFilter = "DummyElement like '%:" & strParentName & "'"
+                    If fldDuplicate.Count > 0 Then
+                        strParentName = fldDuplicate.Item(0).Item("ActualElement")
+                        strParentName = Mid(strParentName, InStr(strParentName, ":", CompareMethod.Text) + 1)
+                        blnVariable = True
+                        fldDuplicate.RowFilter = ""
+                    Else
+                        fldDuplicate.RowFilter = ""
+                        ' On these forms the BusCode section is read from the Form3CDNatureOfBus
+                        ' table.
+                        If strParentName = "BusCode" And (strFormNo = "3CA-3CD" Or strFormNo = "3CB-3CD") Then
+                            strParentName = "Form3CDNatureOfBus"
+                        Else
+                            ' Parents with no table and no duplicate mapping are skipped without
+                            ' advancing the progress bar.
+                            GoTo LastVariableParent
+                        End If
+                    End If
+                Else
+                    ' A parent that appears as an actual element of a duplicate is a shared table.
+                    ' Its rows are filtered by id and marked as used afterwards.
+                    fldDuplicate.RowFilter = "ActualElement like '%:" & strParentName & "'"
+                    If fldDuplicate.Count > 0 Then
+                        blnVariable = True
+                    End If
+                    fldDuplicate.RowFilter = ""
+                End If
+
+                ProgressBar1.Value = ProgressBar1.Value + 1
+                lblStatusConvertFile.Text = "Copying XML Data to Excel : " & strParentName
+                strForeignName = ""
+
+                If dsMain.Tables.Contains(strParentName) Then
+
+                    If dsMain.Tables(strParentName).Rows.Count > 0 Then
+
+                        dvDummy.Dispose()
+                        dvDummy = New DataView(dsMain.Tables(strParentName))
+                        intActualCount = dvDummy.Count
+                        If blnVariable Then
+                            dvParentMapping.RowFilter = "ChildName = '" & dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString & "'"
+                            If dvParentMapping.Count > 0 Then
+                                strForeignName = dvParentMapping.Item(0).Item("ParentName").ToString
+
+
+                                fldDuplicate.RowFilter = "DummyElement like '%:" & dvParentMapping.Item(0).Item("ParentName").ToString & "'"
+                                If fldDuplicate.Count > 0 Then
+                                    ' The suffix is added before the prefix is cut, so "a:Foo"
+                                    ' becomes "Foo_Id".
+                                    strSlowString = fldDuplicate.Item(0).Item("ActualElement").ToString & "_Id"
+                                    strSlowString = Mid(strSlowString, InStr(strSlowString, ":", CompareMethod.Text) + 1)
+                                Else
+                                    strSlowString = ""
+                                End If
+                                fldDuplicate.RowFilter = ""
+                            Else
+                                strSlowString = ""
+                            End If
+                            dvParentMapping.RowFilter = ""
+                        Else
+                            strSlowString = ""
+                        End If
+
+                        If strSlowString <> "" Then
+                            If dsMain.Tables(strParentName).Columns.Contains(strSlowString) Then
+
+                                ' A negative id marks a row as already used (see the marking after
+                                ' the sequence loop), so this filter keeps only rows not yet
+                                ' written.
+                                dvDummy.RowFilter = strSlowString & " >=0"
+                                ' A child reuses the row count already recorded for its mapping
+                                ' parent. The distinct-parent query is grouped by ParentName, so
+                                ' Add never sees the same key twice.
+                                If hshSlowCount.ContainsKey(strForeignName) Then
+                                    intActualCount = hshSlowCount.Item(strForeignName)
+                                Else
+                                    intActualCount = dvDummy.Count
+                                End If
+                                hshSlowCount.Add(dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString, intActualCount)
+
+                            Else
+                                GoTo LastVariableParent
+                            End If
+                        End If
+
+                        dvVar.RowFilter = "ParentName = '" & dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString & "' and (IsRepeat ='' or IsRepeat is null) "
+                        dvVar.Sort = "RepeatSequence asc"
+
+                        ' Throws if the parent has no mapping rows without IsRepeat, because
+                        ' Item(-1) does not exist.
+                        iLastRow = dvVar.Item(dvVar.Count - 1).Item("RepeatSequence")
+                        slowascendingCount = CInt(dvVar.Item(0).Item("RepeatSequence").ToString) - 1
+
+                        dvParentMapping.RowFilter = "ChildName = '" & dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString & "'"
+
+
+                        If dvParentMapping.Count > 0 Then
+                            strForeignName = dvParentMapping.Item(0).Item("ParentName").ToString
+                            ' When no id column came from DuplicateElement, the parent name plus
+                            ' "_Id" is used.
+                            If (strSlowString = "") Then
+                                strSlowString = strForeignName & "_Id"
+                            End If
+                        Else
+                            strForeignName = ""
+                            strSlowString = ""
+                        End If
+
+
+                        ' The bound iLastRow - 1 is evaluated once when the loop starts, so
+                        ' reusing iLastRow as the row counter further down does not change how
+                        ' many sequences run. If RepeatSequence runs from 2 to 4, slow takes 1 to
+                        ' 3, and each pass matches RepeatSequence = slow + 1.
+                        For slow = slowascendingCount To iLastRow - 1
+
+                            dvVar.RowFilter = "ParentName = '" & dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString & "' and (IsRepeat ='' or IsRepeat is null)  and RepeatSequence = " & slow + 1
+
+
+                            If dvVar.Count = 0 Then
+                                GoTo LastRepeatSequence
+                            End If
+
+                            If strSlowString <> "" Then
+
+                                ' BusCode on the 3CA-3CD and 3CB-3CD forms, and UniqueId or
+                                ' UniqueId1 on 3CEB, keep their current filter at this step.
+                                If (dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString = "BusCode" And (strFormNo = "3CA-3CD" Or strFormNo = "3CB-3CD")) Then
+                                ElseIf (dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString = "UniqueId1" Or dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString = "UniqueId") And (strFormNo = "3CEB") Then
+
+                                ElseIf dvDummy.Table.Columns.Contains(strSlowString) = True Then
+                                    ' Child rows belong to this sequence when their parent id
+                                    ' equals the 0-based slow value.
+                                    dvDummy.RowFilter = strSlowString & " = " & slow
+                                Else
+                                    ' "1=2" matches no rows, so nothing is written for this
+                                    ' sequence.
+                                    dvDummy.RowFilter = "1=2"
+                                    intActualCount = dvDummy.Count
+                                    GoTo LastRepeatSequence
+                                End If
+
+
+                            End If
+
+
+                            ' Rows are narrowed to those whose Static element equals the mapped
+                            ' DefaultValue. The filter on dvVar is then restored to the full
+                            ' sequence.
+                            If dvVar.Item(0).Item("Field1").ToString = "EX1" Or strSlowString = "" Or (strFormNo = "3CEB" And dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString = "UniqueId") Or dvVar.Item(0).Item("Field3").ToString = "HasDefault" Then
+                                dvVar.RowFilter = "ParentName = '" & dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString & "' and (IsRepeat ='' or IsRepeat is null) and Col ='Static' and RepeatSequence = " & slow + 1
+                                If dvVar.Count > 0 Then
+                                    If dvDummy.Table.Columns.Contains(dvVar.Item(0).Item("ElementName").ToString) Then
+                                        dvDummy.RowFilter = dvVar.Item(0).Item("ElementName").ToString & " = '" & dvVar.Item(0).Item("DefaultValue").ToString & "'"
+                                    End If
+                                End If
+                                dvVar.RowFilter = "ParentName = '" & dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString & "' and (IsRepeat ='' or IsRepeat is null) " & " and RepeatSequence = " & slow + 1
+                            End If
+
+                            If strFormNo = "3CA-3CD" Or strFormNo = "3CB-3CD" Then
+                                If dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString = "Form3cdDebitPlTotAllw" Then
+                                    ' Sequence 0 takes rows with an Allowable value, and sequence
+                                    ' 1 takes the rest.
+                                    If slow = 0 Then
+                                        dvDummy.RowFilter = "Allowable <> '' or Allowable is not null"
+                                    Else
+                                        dvDummy.RowFilter = "Allowable = '' or Allowable is  null"
+                                    End If
+
+                                ElseIf dsMain.Tables("Form_Details").Rows(0).Item("AssessmentYear").ToString = "2013" And dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString = "Form3cdProfGainsTax" Then
+                                    If slow = 1 Then
+                                        dvDummy.RowFilter = "NameOfParty <> '' or NameOfParty is not null"
+                                    ElseIf slow = 0 Then
+                                        dvDummy.RowFilter = "NameOfParty = '' or NameOfParty is null"
+                                    End If
+
+                                    'For  a.y 2013-14 form 3cd changed as table have  added changes not implemented
+                                ElseIf dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString = "Form3cdTradeRawProdDet" Then
+                                    ' Reads the next variable parent in order (i + 1), so this
+                                    ' parent must never be the last one in
+                                    ' eFTAVariableDistinctParent. The second column of the
+                                    ' matching rows is joined with commas, for example ids 4 and 7
+                                    ' give "_Id In (4,7)". The values go in unquoted, so they must
+                                    ' be numeric.
+                                    dvinside = New DataView(dsMain.Tables(dsDll.Tables("eFTAVariableDistinctParent").Rows(i + 1).Item("ParentName")))
+                                    dvVar.RowFilter = "ParentName = '" & dsDll.Tables("eFTAVariableDistinctParent").Rows(i + 1).Item("ParentName").ToString & "' and (IsRepeat ='' or IsRepeat is null) and Col ='Static' and RepeatSequence = " & slow + 1
+                                    If dvVar.Count > 0 Then
+
+                                        dvinside.RowFilter = dvVar.Item(0).Item("ElementName").ToString & " = '" & dvVar.Item(0).Item("DefaultValue").ToString & "'"
+                                        If dvinside.Count > 0 Then
+                                            For b = 0 To dvinside.Count - 1
+                                                If b = 0 Then
+                                                    tempnatureStr = dvinside(b).Item(1)
+                                                Else
+                                                    tempnatureStr = tempnatureStr & "," & dvinside(b).Item(1)
+                                                End If
+
+                                            Next
+
+                                            dvDummy.RowFilter = dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString & "_Id In (" & tempnatureStr & ")"
+                                        Else
+                                            dvDummy.RowFilter = "1=2"
+                                            intActualCount = dvDummy.Count
+                                            GoTo LastRepeatSequence
+                                        End If
+                                    End If
+                                    dvinside.Dispose()
+                                    dvVar.RowFilter = "ParentName = '" & dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString & "' and (IsRepeat ='' or IsRepeat is null) " & " and RepeatSequence = " & slow + 1
+
+                                ElseIf dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString = "Additions" Or dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString = "Deductions" Then
+                                    ' Additions and Deductions write every row, with no filter.
+                                    dvDummy.RowFilter = ""
+                                ElseIf dvVar.Item(0).Item("Field3").ToString = "ReferPK" And strSlowString <> "" Then
+                                    If dvDummy.Table.Columns.Contains(strSlowString) Then
+                                        dvDummy.RowFilter = strSlowString & ">=0"
+                                    Else
+                                        dvDummy.RowFilter = "1=2"
+                                        intActualCount = dvDummy.Count
+                                        GoTo LastRepeatSequence
+                                    End If
+                                ElseIf dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString = "AddressDetails" Or dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString = "AddressDetails1" Then
+                                    Dim natureStr As String
+                                    ' Dropping the last three characters turns the id column name
+                                    ' into its table name, for example "Foo_Id" becomes "Foo".
+                                    ' This needs strSlowString to hold at least three characters.
+                                    dvVar.RowFilter = "ParentName = '" & Mid(strSlowString, 1, strSlowString.Length - 3) & "' and Col ='Static' and RepeatSequence =  " & slow + 1
+                                    dvinside = New DataView(dsMain.Tables(Mid(strSlowString, 1, strSlowString.Length - 3)))
+
+                                    If dvVar.Count > 0 Then
+
+                                        dvinside.RowFilter = dvVar.Item(0).Item("ElementName").ToString & " = '" & dvVar.Item(0).Item("DefaultValue").ToString & "'"
+                                        If dvinside.Count > 0 Then
+
+                                            For b = 0 To dvinside.Count - 1
+
+                                                If b = 0 Then
+                                                    natureStr = dvinside(b).Item(strSlowString)
+
+                                                Else
+
+                                                    natureStr = natureStr & "," & dvinside(b).Item(strSlowString)
+                                                End If
+
+
+                                            Next
+                                            dvDummy.RowFilter = strSlowString & " In (" & natureStr & ")"
+                                        Else
+                                            dvDummy.RowFilter = "1=2"
+                                            intActualCount = dvDummy.Count
+                                            GoTo LastRepeatSequence
+                                        End If
+
+
+                                    End If
+                                    dvinside.Dispose()
+                                    dvVar.RowFilter = "ParentName = '" & dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString & "' and (IsRepeat ='' or IsRepeat is null) " & " and RepeatSequence = " & slow + 1
+                                End If
+
+                            ElseIf strFormNo = "3CEB" And dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString = "Transactions" Then
+                                Dim dvuniqueid As DataView
+                                Dim natureStr As String
+                                dvuniqueid = New DataView(dsMain.Tables("UniqueId"))
+
+                                ' Only UniqueId rows mapped to the same sheet as this section are
+                                ' used. The third column of each matching row supplies the ids for
+                                ' the In list.
+                                dvVar.RowFilter = "ParentName = 'UniqueId' and  Col ='Static' and SheetName = '" & dvVar.Item(0).Item("SheetName").ToString & "'"
+
+
+                                If dvVar.Count > 0 Then
+                                    dvuniqueid.RowFilter = dvVar.Item(0).Item("ElementName").ToString & " = '" & dvVar.Item(0).Item("DefaultValue").ToString & "'"
+                                    If dvuniqueid.Count > 0 Then
+
+                                        For b = 0 To dvuniqueid.Count - 1
+
+                                            If b = 0 Then
+                                                natureStr = dvuniqueid(b).Item(2)
+
+                                            Else
+
+                                                natureStr = natureStr & "," & dvuniqueid(b).Item(2)
+                                            End If
+
+
+                                        Next
+                                        dvDummy.RowFilter = dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString & "_Id In (" & natureStr & ")"
+                                    Else
+                                        dvDummy.RowFilter = "1=2"
+                                        intActualCount = dvDummy.Count
+                                        GoTo LastRepeatSequence
+                                    End If
+
+
+                                End If
+                                dvuniqueid.Dispose()
+                                dvVar.RowFilter = "ParentName = '" & dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString & "' and (IsRepeat ='' or IsRepeat is null) " & " and RepeatSequence = " & slow + 1
+
+                            End If
+                            ' Counted again after all filters, because only these rows are
+                            ' written.
+                            intActualCount = dvDummy.Count
+                            ' Each repeat sequence starts at its own StartRow. The x-th matching
+                            ' record goes to StartRow + x, so StartRow 12 with three records fills
+                            ' rows 12, 13 and 14.
+                            lngTrn = CInt(dvVar.Item(0).Item("StartRow").ToString)
+                            iLastRow = -1
+                            For x = 0 To intActualCount - 1
+                                iLastRow = iLastRow + 1
+                                y = x
+                                For j = 0 To dvVar.Count - 1
+                                    If dvVar.Item(j).Item("SheetName").ToString = "" Then Continue For
+                                    If blnTrue Then
+                                        If WSheet.Name.ToString <> dvVar.Item(j).Item("SheetName").ToString Then
+                                            WSheet.Protect(strWSheetPwd)
+                                            WSheet = objWorkBook.Sheets(dvVar.Item(j).Item("SheetName").ToString)
+                                            WSheet.Unprotect(strWSheetPwd)
+                                        End If
+                                    Else
+                                        WSheet = objWorkBook.Sheets(dvVar.Item(j).Item("SheetName").ToString)
+                                        WSheet.Unprotect(strWSheetPwd)
+                                        blnTrue = True
+                                    End If
+                                    WSheet.Activate()
+                                    If UCase(dvVar.Item(j).Item("Row").ToString) = "DETAILS" And UCase(dvVar.Item(j).Item("Col").ToString) <> "" And UCase(dvVar.Item(j).Item("Col").ToString) <> "STATIC" Then
+                                        z = dvVar.Item(j).Item("Col").ToString
+                                        rngFormat = WSheet.Cells(iLastRow + lngTrn, z)
+                                        rngFormat.Activate()
+                                        If dsMain.Tables(strParentName).Columns.Contains(dvVar.Item(j).Item("ElementName").ToString) Then
+                                            If dvVar.Item(j).Item("SplitData").ToString = "" Then
+                                                rngFormat.Value = dvDummy.Item(y).Item(dvVar.Item(j).Item("ElementName").ToString)
+                                            Else
+                                                ' The stored value is translated through the Enum
+                                                ' table. When there is no match, the cell is left
+                                                ' unchanged.
+                                                dvEnum.RowFilter = "EnumId='" & dvVar.Item(j).Item("Enum").ToString & "' and EnumVal ='" & dvDummy.Item(y).Item(dvVar.Item(j).Item("ElementName").ToString) & "'"
+                                                If dvEnum.Count > 0 Then
+                                                    rngFormat.Value = dvEnum.Item(0).Item("ComboVal").ToString
+                                                End If
+                                                dvEnum.RowFilter = ""
+                                            End If
+                                        Else
+                                            ' For BusCode, the value sits in a column named after
+                                            ' the mapping's ParentName, not after its ElementName.
+                                            If dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString = "BusCode" And (strFormNo = "3CA-3CD" Or strFormNo = "3CB-3CD") Then
+                                                If dvDummy.Table.Columns.Contains(dvVar.Item(j).Item("ParentName").ToString) Then
+                                                    rngFormat.Value = dvDummy.Item(y).Item(dvVar.Item(j).Item("ParentName").ToString)
+                                                End If
+                                            ElseIf dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString = "SectionCode" And strFormNo = "3CEB" Then
+                                                If dvDummy.Table.Columns.Contains(dvVar.Item(j).Item("ParentName").ToString & "1") Then
+                                                    rngFormat.Value = dvDummy.Item(y).Item(dvVar.Item(j).Item("ParentName").ToString & "1")
+                                                End If
+                                            End If
+                                        End If
+                                    End If
+                                Next
+                            Next
+LastRepeatSequence:
+                        Next
+                        If blnVariable Then
+                            ' Used rows get -1 in the id column so that later ">=0" filters skip
+                            ' them. When the view's filter excludes -1, each assignment drops row
+                            ' 0 from the view, so the loop marks the first intActualCount rows one
+                            ' after another.
+                            For x = 0 To intActualCount - 1
+                                If dvDummy.Table.Columns.Contains(strSlowString) Then
+                                    dvDummy(0).Item(strSlowString) = -1
+                                End If
+                            Next
+                        End If
+                    End If
+                End If
+LastVariableParent:
+            Next
+
+            dvFixed.RowFilter = ""
+            dvFixed.RowFilter = "Row <> 'Static'"
+            ' Protects the last sheet that was written. This assumes at least one sheet was
+            ' opened, otherwise WSheet is Nothing. The first fixed cell is then activated so the
+            ' workbook is saved with that sheet and cell active.
+            WSheet.Protect(strWSheetPwd)
+            WSheet = objWorkBook.Sheets(dvFixed.Item(0).Item("SheetName").ToString)
+            WSheet.Activate()
+            rngFormat = WSheet.Cells(CInt(dvFixed.Item(0).Item("Row").ToString), CInt(dvFixed.Item(0).Item("Col").ToString))
+            rngFormat.Activate()
+
+            objWorkBook.Save()
+            'Kill the Excel process started for the conversion
+            KillProcess()
+
+            dvFixed.Dispose()
+            dvVar.Dispose()
+            fldDuplicate.Dispose()
+            dvDummy.Dispose()
+            dvParentMapping.Dispose()
+            dvSheetName.Dispose()
+            dsMain.Dispose()
+            dsDll.Dispose()
+            ProgressBar1.Visible = False
+            lblStatusConvertFile.Text = ""
+            lblStatusConvertFile.Visible = False
+        Catch ex As Exception
+            MessageBox.Show("XML To Excel :-" & ex.Message, strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            'Kill the Excel process started for the conversion
+            KillProcess()
+            dvSheetName.Dispose()
+            dsMain.Dispose()
+            dsDll.Dispose()
+            End
+        End Try
+    End Sub
+
+#End Region
+
+
+End Class
