@@ -390,4 +390,42 @@ Module CommonModule
         End Try
     End Sub
 
+    Public Function GetCharVerification(ByVal strData As String, ByVal blnIsNumeric As Boolean, ByVal strExtraChar As String, ByVal blnFloating As Boolean) As Boolean
+
+        Dim bln2BValidated As Boolean = True
+        Dim intChr As Integer
+        Dim blnDecimal As Boolean
+        blnDecimal = False
+
+        Dim intRow As Integer = 0
+        ' Letters by default, or digits only when blnIsNumeric. strExtraChar is added to whichever
+        ' set applies.
+        Dim strCharVerification As String = "ABCDEFGHIJKLMNOPQRSTUVWXYZabcdefghijklmnopqrstuvwxyz"
+        If blnIsNumeric = True Then
+            strCharVerification = "0123456789"
+        End If
+
+        strCharVerification = strCharVerification & strExtraChar
+        ''Check if each character is is present in the string passed. Take extra characters into consideration
+        For intRow = 1 To strData.Length
+            ' vbTextCompare makes the check case-insensitive. An empty strData returns True.
+            If (InStr(strCharVerification, Mid(strData, intRow, 1), vbTextCompare) <= 0) Then
+                Return False
+            End If
+            ' At most one "." is accepted, e.g. "12.5" passes and "1.2.3" fails. The dot must also
+            ' be in strExtraChar or it is rejected before this check.
+            If blnFloating = True Then
+                If Mid(strData, intRow, 1) = "." Then
+                    If blnDecimal = False Then
+                        blnDecimal = True
+                    Else
+                        Return False
+
+                    End If
+                End If
+            End If
+        Next
+        Return bln2BValidated
+    End Function
+
 End Module

@@ -114,6 +114,14 @@ Partial Public Class frmGeneralInfo
         If blnCalledFromITR Then btnAccept_Click(sender, e)
     End Sub
 
+    Private Sub btnAccept_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAccept.Click
+        ' Agreeing to the terms leaves the terms panels for the main screen.
+        pnlGeneInfo.Visible = False
+        pnlInstructions.Visible = False
+        btnAccept.Visible = False
+        pnlFirstScreen.Visible = True
+    End Sub
+
     Private Sub btnRegister_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRegister.Click
         If txtRegistrationKey.Text.Trim = "" Then
             System.Windows.Forms.MessageBox.Show("Customer Registration Key cannot be blank", strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -79,7 +79,7 @@ Partial Public Class frmGeneralInfo
     Friend WithEvents txtOlderExcelFile As System.Windows.Forms.TextBox
     Friend WithEvents Label34 As System.Windows.Forms.Label
     Friend WithEvents pnlTemplate As System.Windows.Forms.Panel
-    Friend WithEvents pbFNF As System.Windows.Forms.PictureBox
+    Friend WithEvents pbMISAZO As System.Windows.Forms.PictureBox
 
 #Region "Variable Defination"
 

@@ -212,6 +212,35 @@ Partial Public Class frmMainForm
 
     End Function
 
+    ''' <summary>
+    ''' Records one of the six sheet "18" rules that ExecuteFormula evaluates together. When the
+    ''' rule's scratch cell shows TRUE or -2146826273, sheet row intRowIndex + 2 is entered for the
+    ''' rule's column in dtTempView, the way the per-rule branch enters a failing row. The fourth
+    ''' rule (intCondition 1) also sets ValidationCondition4. The scratch cell is cleared.
+    ''' </summary>
+    Private Sub ValidationErrorList(ByVal wSheet As Object, ByVal intFormulaRow As Integer, ByVal intFormulaCol As Integer, ByVal intColumn As Integer, ByVal strErrorDesc As String, ByVal intRowIndex As Integer, ByVal intCondition As Integer)
+        Dim strResult As String = wSheet.Cells(intFormulaRow, intFormulaCol).Value.ToString
+        Dim strFilter As String = dtTempView.RowFilter
+        Dim strRow As String = CStr(intRowIndex + 2)
+
+        If UCase(strResult) = "TRUE" Or strResult = "-2146826273" Then
+            If intCondition = 1 Then ValidationCondition4 = True
+            dtTempView.RowFilter = "SheetName ='18' and Col = '" & intColumn & "'"
+            If dtTempView.Count > 0 Then
+                If Len(dtTempView.Item(0)("ErrRows") & "," & strRow) <= 255 Then
+                    If dtTempView.Item(0)("ErrDesc").ToString = "" Or InStr(dtTempView.Item(0)("ErrDesc").ToString, strErrorDesc, CompareMethod.Text) <= 0 Then
+                        dtTempView.Item(0)("ErrDesc") = strErrorDesc
+                        dtTempView.Item(0)("ErrRows") = strRow
+                    Else
+                        dtTempView.Item(0)("ErrRows") = dtTempView.Item(0)("ErrRows") & "," & strRow
+                    End If
+                End If
+            End If
+            dtTempView.RowFilter = strFilter
+        End If
+        wSheet.Cells(intFormulaRow, intFormulaCol).Formula = ""
+    End Sub
+
 #End Region
 
     ''' <summary>
