@@ -428,4 +428,39 @@ Module CommonModule
         Return bln2BValidated
     End Function
 
+    ''' <summary>
+    ''' Opens ReleaseNote.pdf from the program's folder, for the Release Notes links of frmWelcome and frmMainForm.
+    ''' </summary>
+    Public Sub ShowReleaseNote()
+        Try
+
+            If Not System.IO.File.Exists(Application.StartupPath & "\" & "ReleaseNote.pdf") Then
+
+                MessageBox.Show("Could not find Release Note.", strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
+
+                Exit Sub
+
+            End If
+
+            If DialogResult.Yes = MessageBox.Show("This Release Note requires Adobe Reader. Do you have the required application on your machine?", strMessageboxCaption, MessageBoxButtons.YesNo, MessageBoxIcon.Question) Then
+
+                Process.Start(Application.StartupPath & "\" & "ReleaseNote.pdf")
+
+            Else
+
+                If DialogResult.Yes = MessageBox.Show("Do you want to download Adobe Reader?", strMessageboxCaption, MessageBoxButtons.YesNo, MessageBoxIcon.Question) Then
+
+                    Process.Start("http://www.adobe.com")
+
+                End If
+
+            End If
+
+        Catch ex As Exception
+
+            MessageBox.Show(ex.Message, strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
+
+        End Try
+    End Sub
+
 End Module

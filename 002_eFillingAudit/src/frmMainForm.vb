@@ -173,4 +173,156 @@ Partial Public Class frmMainForm
     ''' explicit.
     ''' </summary>
     Private Sheet18Counter As Boolean = False
+#Region "Form, year and form choice"
+    Private Sub frmMainForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        Try
+            conneFTA = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & strAppPath & "\" & streFTADatabase)
+            dseFTA = New DataSet
+            Dim dbaCatalogue As New OleDbDataAdapter("SELECT DISTINCT Assyear from eFTA where Active =-1 order by Assyear", conneFTA)
+            dbaCatalogue.Fill(dseFTA, "Assyear")
+            dbaCatalogue = New OleDbDataAdapter("SELECT FormNo,MAX(SrNo) from eFTA where Active =-1 group by FormNo order by MAX(SrNo)", conneFTA)
+            dbaCatalogue.Fill(dseFTA, "FormNo")
+            For Each drYear As DataRow In dseFTA.Tables("Assyear").Rows
+                cmbAY.Items.Add(drYear("Assyear").ToString)
+                cmbAY2.Items.Add(drYear("Assyear").ToString)
+                cmbAY3.Items.Add(drYear("Assyear").ToString)
+            Next
+            For Each drForm As DataRow In dseFTA.Tables("FormNo").Rows
+                cmbFormNo2.Items.Add(drForm("FormNo").ToString)
+            Next
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+    Private Sub frmMainForm_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        ' frmWelcome stays loaded behind this form, hidden.
+        frmWelcome.Hide()
+    End Sub
+
+    Private Sub frmMainForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+
+        End
+
+    End Sub
+
+    Private Sub cmdExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExit.Click
+
+        Application.Exit()
+
+    End Sub
+
+    Private Sub cmdBack_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBack.Click
+        frmWelcome.Show()
+        Me.Hide()
+    End Sub
+
+    Private Sub cmbAY_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbAY.SelectionChangeCommitted
+        Dim dbrTemp As OleDbDataReader
+        Dim dbcCommand As New OleDbCommand("SELECT FormNo,MAX(SrNo) from eFTA where Active =-1 and Assyear = ? group by FormNo order by MAX(SrNo)", conneFTA)
+        dbcCommand.Parameters.AddWithValue("@Assyear", cmbAY.Text)
+        conneFTA.Open()
+        dbrTemp = dbcCommand.ExecuteReader()
+        cmbFormNo.Items.Clear()
+        While dbrTemp.Read()
+            cmbFormNo.Items.Add(dbrTemp.Item("FormNo").ToString())
+        End While
+        dbrTemp.Close()
+        conneFTA.Close()
+        dbcCommand.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' Makes strFNo the chosen form: its catalogue row sets the form's variables, and conn points
+    ''' at the rules database that the row names.
+    ''' </summary>
+    Private Sub ChooseForm(ByVal strFNo As String, ByVal strAY As String)
+        strFormNo = strFNo
+        SetVariables(strFNo, strAY)
+        conn = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & strAppPath & "\" & strDllName)
+    End Sub
+
+    Private Sub cmbFormNo_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbFormNo.SelectedIndexChanged
+        ChooseForm(cmbFormNo.Text, cmbAY.Text)
+        txtTemplatePath.Text = strTemplatePath
+        txtSamplePath.Text = strSamplePath
+    End Sub
+
+    Private Sub cmbFormNo2_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbFormNo2.SelectedIndexChanged
+        ChooseForm(cmbFormNo2.Text, cmbAY2.Text)
+    End Sub
+
+    Public Sub SetVariables(ByVal strFNo As String, ByVal strAY As String)
+        'This function sets the variables based on the form selected and the Assessment year chosen
+        'The information is taken from the eFTA table
+        Dim dReader As OleDbDataReader
+        Dim dCommand As New OleDbCommand("SELECT * from eFTA where Active =-1 and Assyear = ? and FormNo = ?", conneFTA)
+        ' OleDb binds ? parameters by position: Assyear before FormNo.
+        dCommand.Parameters.AddWithValue("@Assyear", If(strAY, ""))
+        dCommand.Parameters.AddWithValue("@FormNo", If(strFNo, ""))
+        conneFTA.Open()
+        dReader = dCommand.ExecuteReader
+        ' Without a matching row every value is blanked, so nothing of an earlier form is kept.
+        Dim blnFound As Boolean = dReader.Read()
+        Dim strField = Function(strName As String) If(blnFound, dReader(strName).ToString, "")
+        strDllName = strField("DllFile")
+        strSchemaName = strField("SchemaFile")
+        strTempFileName = If(blnFound, "MyTempeFilingAudit" & strField("Prefix") & ".xml", "")
+        strFileNamePrefix = strField("Prefix")
+        lblDescription.Text = strField("FormDescription")
+        grpDesc.Visible = blnFound
+        strTemplatePath = If(blnFound, strField("ExcelTemplatePath") & "\" & strField("ExcelTemplate"), "")
+        strSamplePath = If(blnFound, strField("ExcelSamplePath") & "\" & strField("ExcelSample"), "")
+        strNamespace = strField("NameSpace")
+        strNamespaceToBeReplace = strField("NamespaceTobeRepace")
+        strNamespaceToBeReplace1 = strField("NamespaceTobeRepace1")
+        strNamespaceToBeReplace2 = strField("NamespaceTobeRepace2")
+        strNamespaceReplace = strField("NamespaceRepaceWith")
+        strExcelCurrentVersion = strField("ExcelCurrentVersion")
+        strDatasetName = strField("DataSetName")
+        strDatasetPrefix = strField("DataSetPrefix")
+        dReader.Close()
+        conneFTA.Close()
+        dCommand.Dispose()
+    End Sub
+
+    ''' <summary>Opens the chosen form's template or sample in the program the system has for it.</summary>
+    Private Sub OpenFormFile(ByVal strPath As String)
+        If cmbFormNo.Text = "" Then
+            MessageBox.Show("Please select the Form No.", strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Information)
+        ElseIf File.Exists(strPath) Then
+            Process.Start(strPath)
+        Else
+            MessageBox.Show(strPath & " file is not found.", strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End If
+    End Sub
+
+    Private Sub btnOpenTemplate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOpenTemplate.Click
+        OpenFormFile(strTemplatePath)
+    End Sub
+
+    Private Sub btnOpenSample_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOpenSample.Click
+        OpenFormFile(strSamplePath)
+    End Sub
+
+    Private Sub TabControl2_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabControl2.SelectedIndexChanged
+        If TabControl2.SelectedTab Is TabPage2 Then
+            ReadLog()
+        ElseIf TabControl2.SelectedTab Is TabPage3 Then
+            If blnIsInternetConnected Then
+                wbSupports.Navigate("http://www.tellania.example/Downloads/ITR/eFTASample1617.html")
+            Else
+                wbSupports.Navigate(Application.StartupPath & "\eFTASample1617.html")
+            End If
+        End If
+    End Sub
+
+    Private Sub lblReleaseNotes_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblReleaseNotes.LinkClicked
+        ShowReleaseNote()
+    End Sub
+
+    Private Sub lblSupport_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblSupport.LinkClicked
+        frmSupport.Show()
+    End Sub
+#End Region
 End Class

@@ -256,35 +256,7 @@ Public Class frmWelcome
     End Sub
 
     Private Sub lblReleaseNotes_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblReleaseNotes.LinkClicked
-        Try
-
-            If Not System.IO.File.Exists(Application.StartupPath & "\" & "ReleaseNote.pdf") Then
-
-                MessageBox.Show("Could not find Release Note.", strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
-
-                Exit Sub
-
-            End If
-
-            If DialogResult.Yes = MessageBox.Show("This Release Note requires Adobe Reader. Do you have the required application on your machine?", strMessageboxCaption, MessageBoxButtons.YesNo, MessageBoxIcon.Question) Then
-
-                Process.Start(Application.StartupPath & "\" & "ReleaseNote.pdf")
-
-            Else
-
-                If DialogResult.Yes = MessageBox.Show("Do you want to download Adobe Reader?", strMessageboxCaption, MessageBoxButtons.YesNo, MessageBoxIcon.Question) Then
-
-                    Process.Start("http://www.adobe.com")
-
-                End If
-
-            End If
-
-        Catch ex As Exception
-
-            MessageBox.Show(ex.Message, strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
-
-        End Try
+        ShowReleaseNote()
     End Sub
 
 End Class
