@@ -1,22 +1,9 @@
-Imports System.IO
-Imports eFillingAudit
-
 ''' <summary>frmMainForm's start and the choice of year and form.</summary>
 Public Class MainFormTests
-    Implements IDisposable
-
-    Private ReadOnly frm As frmMainForm
+    Inherits MainFormSession
 
     Public Sub New()
-        Environment.CurrentDirectory = ProgramFolder
-        CommonModule.strAppPath = ProgramFolder
-        frm = New frmMainForm()
-        frm.Show()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        frm.Hide()
-        frm.Dispose()
+        MyBase.New(False)
     End Sub
 
     <Fact>

@@ -1,5 +1,3 @@
-Imports System.IO
-
 ''' <summary>
 ''' Starts one of the programs through Probe.exe (see Tests/Probe), which runs the program's own
 ''' start with the given arguments as its command line, and asks it about its open forms.

@@ -1,4 +1,3 @@
-Imports System.Reflection
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 
@@ -36,6 +35,7 @@ Friend Module Ui
                                  For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
                                      If frm.GetType().Name = "MessageBoxForm" AndAlso frm.Visible AndAlso frm.DialogResult = DialogResult.None Then
                                          texts.Add(CStr(frm.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm)))
+                                         Console.Error.WriteLine("MSGBOX: " & texts.Last())
                                          frm.DialogResult = If(queAnswers.Count > 0, queAnswers.Dequeue(), DialogResult.OK)
                                      End If
                                  Next

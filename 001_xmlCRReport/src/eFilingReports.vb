@@ -1,5 +1,3 @@
-Imports CrystalDecisions.CrystalReports.Engine
-
 ' The report layouts of each form. The renderer is a stand-in (stubs/CrystalDecisions), so each
 ' report only names its layout and keeps the data that efilling hands it.
 

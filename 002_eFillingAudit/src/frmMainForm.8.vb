@@ -16,8 +16,9 @@ Partial Public Class frmMainForm
         Dim intSheetStartInd As Integer = 0
         Try
             dtTempView.RowFilter = "SheetName <> '' and SheetName is not null and Row <> 'Static'"
-            ' The reset runs and saves only when ErrorSummary is the second sheet.
-            wsheet = objWorkBook.Sheets(2)
+            ' The reset runs and saves only when ErrorSummary is the first sheet, where
+            ' UpdateErrorSummary puts it.
+            wsheet = objWorkBook.Sheets(1)
             If wsheet.Name = "ErrorSummary" Then
                 ' Stops Excel from asking to confirm the delete. Alerts are turned back on right
                 ' after.

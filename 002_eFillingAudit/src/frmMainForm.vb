@@ -325,4 +325,119 @@ Partial Public Class frmMainForm
         frmSupport.Show()
     End Sub
 #End Region
+#Region "Create XML"
+    Private Sub btnBrowseExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowseExcel.Click
+        Try
+            Dim dlg As New OpenFileDialog()
+            ' Only .xls workbooks are offered.
+            dlg.Filter = "Excel File (*.xls)|*.xls"
+            If dlg.ShowDialog() = DialogResult.OK Then
+                txtExcelFilePath.Text = dlg.FileName
+                strExcelPath = Trim(txtExcelFilePath.Text)
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+    Private Sub btnCreateXML_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCreateXML.Click
+        If cmbAY.Text = "" Then
+            MessageBox.Show("Please select the Assessment Year.", strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Exit Sub
+        ElseIf cmbFormNo.Text = "" Then
+            MessageBox.Show("Please select the Form No.", strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Exit Sub
+        ElseIf txtExcelFilePath.Text = "" Or strExcelPath = "" Then
+            MessageBox.Show("Please select the Excel file.", strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Exit Sub
+        End If
+
+        Cursor = Cursors.WaitCursor
+        ' Reset empties the tables of an earlier run, so the rules and the workbook load anew.
+        dsDll.Reset()
+        dsDllCopy.Reset()
+        dsExcel.Reset()
+        dsMain.Reset()
+        If ValidateExcelTemplate() Then
+            ReadExcelData(strExcelPath, dsDll.Tables("Sheet Names"))
+            If validateExcelData() Then
+            ElseIf dsDll.Tables.Contains("eFilingMaster") Then
+                ' A workbook of another year has already been refused, and its rules reset.
+                UpdateErrorSummary()
+                MessageBox.Show("Errors were found in the Excel file. Each is marked in the file and listed on its ErrorSummary sheet; correct them and create the XML again.", strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End If
+        End If
+        Cursor = Cursors.Default
+    End Sub
+
+    ''' <summary>
+    ''' Loads the rules' sheet list into dsDll "Sheet Names" and dvSheetName, then checks that the
+    ''' workbook is of the current template version and has every sheet of the list.
+    ''' </summary>
+    Private Function ValidateExcelTemplate() As Boolean
+        Dim blnError As Boolean
+        Dim varobjSheetNameF As Object
+        Dim strCellValue As String = ""
+        Try
+            Dim da As New OleDbDataAdapter("Select * from [SheetNames]", conn)
+            da.Fill(dsDll, "Sheet Names")
+            da.Dispose()
+            dvSheetName = New DataView(dsDll.Tables("Sheet Names"))
+            lblStatus.Visible = True
+            lblStatus.Text = "Validating Excel Sheet"
+            ' StoreExcelProcess and GetExcelProcess bracket the creation of the Excel instance.
+            StoreExcelProcess()
+            objExcel = CreateObject("Excel.Application")
+            GetExcelProcess()
+            objWorkBook = objExcel.Workbooks.Open(strExcelPath, False, False)
+            If Not strExcelCurrentVersion = GetExcelVersion(objWorkBook) Then
+                MessageBox.Show("Selected Excel file is not of current version which is Version :" & strExcelCurrentVersion, strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                blnError = True
+            Else
+                For Each drSheet As DataRow In dsDll.Tables("Sheet Names").Rows
+                    If drSheet(0).ToString <> "" Then
+                        Try
+                            ' A missing sheet, or a probe cell that cannot be read, marks the
+                            ' workbook invalid; the probe is the last column's heading cell.
+                            varobjSheetNameF = objWorkBook.Worksheets(drSheet(0).ToString)
+                            If drSheet(3).ToString = "F" Then
+                                strCellValue = Chr(drSheet(2) + 64) & 1
+                            ElseIf drSheet(3).ToString = "V" Then
+                                strCellValue = Chr(drSheet(2) + 64) & CInt(drSheet(5)) - 1
+                            End If
+                            Dim strval As String = varobjSheetNameF.Range(strCellValue).value
+                        Catch ex As Exception
+                            blnError = True
+                        End Try
+                    End If
+                Next
+                If blnError Then
+                    MessageBox.Show("Please select Valid Excel File.", strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                End If
+            End If
+            KillProcess()
+            releaseObject(objWorkBook)
+            releaseObject(objExcel)
+            lblStatus.Text = ""
+            lblStatus.Visible = False
+            Return Not blnError
+        Catch ex As Exception
+            KillProcess()
+            releaseObject(objWorkBook)
+            releaseObject(objExcel)
+            MessageBox.Show("Validate Excel Sheet :-" & ex.Message, strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            lblStatus.Text = ""
+            lblStatus.Visible = False
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>The template version, from cell B2 of the Instructions sheet.</summary>
+    Private Function GetExcelVersion(ByVal objWorkbookObject As Object) As String
+        Dim objSheet As Object = objWorkbookObject.Sheets("Instructions")
+        Dim strVersion As String = CStr(objSheet.Cells(2, 2).Value)
+        releaseObject(objSheet)
+        Return strVersion
+    End Function
+#End Region
 End Class

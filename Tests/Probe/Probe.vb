@@ -1,6 +1,3 @@
-Imports System.Collections.Concurrent
-Imports System.Reflection
-
 ''' <summary>
 ''' Runs the entry point of the program named by PROBE_PROGRAM in this process, so that the program
 ''' sees this process's arguments as its own command line, and answers the test through standard

@@ -2,11 +2,6 @@
 ' CreateObject("Excel.Application") finds Application by its ProgId. Workbooks are real .xls
 ' files, read and written through NPOI; only the members that the programs call are here, with
 ' Excel's behaviour: each Open reads the file anew and what is not saved is lost.
-Imports System.Runtime.InteropServices
-Imports System.Text.RegularExpressions
-Imports NPOI.HSSF.UserModel
-Imports NPOI.SS.UserModel
-Imports NPOI.SS.Util
 
 Namespace Microsoft.Office.Interop.Excel
 
@@ -178,7 +173,7 @@ Namespace Microsoft.Office.Interop.Excel
         Public Sub Unprotect(Optional ByVal Password As Object = Nothing)
             Dim hssf As HSSFSheet = CType(Sheet, HSSFSheet)
             If hssf.Protect AndAlso hssf.Password <> 0 AndAlso
-               hssf.Password <> CShort(NPOI.POIFS.Crypt.CryptoFunctions.CreateXorVerifier1(If(CStr(Password), ""))) Then
+               (hssf.Password And &HFFFF) <> (NPOI.POIFS.Crypt.CryptoFunctions.CreateXorVerifier1(If(CStr(Password), "")) And &HFFFF) Then
                 Throw New COMException("The password you supplied is not correct.", -2146827284)
             End If
             Sheet.ProtectSheet(Nothing)
@@ -440,8 +435,13 @@ Namespace Microsoft.Office.Interop.Excel
             End Set
         End Property
 
+        ''' <summary>Merges the range; merged areas that it overlaps become part of it, as in Excel.</summary>
         Public Sub Merge(Optional ByVal Across As Object = Nothing)
-            objSheet.Sheet.AddMergedRegion(New CellRangeAddress(intRow1 - 1, intRow2 - 1, intCol1 - 1, intCol2 - 1))
+            Dim area As New CellRangeAddress(intRow1 - 1, intRow2 - 1, intCol1 - 1, intCol2 - 1)
+            For r As Integer = objSheet.Sheet.NumMergedRegions - 1 To 0 Step -1
+                If objSheet.Sheet.GetMergedRegion(r).Intersects(area) Then objSheet.Sheet.RemoveMergedRegion(r)
+            Next
+            objSheet.Sheet.AddMergedRegion(area)
         End Sub
 
         Public Sub Activate()

@@ -3,17 +3,13 @@
 ' that the programs call are here. A Jet database file is an SQLite file, opened through
 ' Mono.Data.Sqlite (the password in the string is ignored); a connection whose Extended
 ' Properties name "Excel 8.0" reads the sheets of a saved .xls workbook through NPOI.
-Imports System.Data.Common
-Imports System.Text.RegularExpressions
-Imports Mono.Data.Sqlite
-Imports NPOI.SS.UserModel
 
 Namespace Global.System.Data.OleDb
 
     Public Class OleDbConnection
         Implements IDisposable
 
-        Private objSqlite As SqliteConnection
+        Private objSqlite As Mono.Data.Sqlite.SqliteConnection
 
         Public Sub New()
         End Sub
@@ -27,7 +23,7 @@ Namespace Global.System.Data.OleDb
         ''' <summary>The file named by Data Source, with "\" turned into "/".</summary>
         Public ReadOnly Property DataSource As String
             Get
-                Dim m As Match = Regex.Match(ConnectionString, "data\s+source\s*=\s*'?([^;']*)'?", RegexOptions.IgnoreCase)
+                Dim m As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(ConnectionString, "data\s+source\s*=\s*'?([^;']*)'?", Text.RegularExpressions.RegexOptions.IgnoreCase)
                 Return m.Groups(1).Value.Trim().Replace("\", "/")
             End Get
         End Property
@@ -44,10 +40,10 @@ Namespace Global.System.Data.OleDb
             End Get
         End Property
 
-        Friend ReadOnly Property Sqlite As SqliteConnection
+        Friend ReadOnly Property Sqlite As Mono.Data.Sqlite.SqliteConnection
             Get
                 If objSqlite Is Nothing Then
-                    objSqlite = New SqliteConnection("Data Source=" & DataSource & ";FailIfMissing=True")
+                    objSqlite = New Mono.Data.Sqlite.SqliteConnection("Data Source=" & DataSource & ";FailIfMissing=True")
                 End If
                 Return objSqlite
             End Get
@@ -117,19 +113,19 @@ Namespace Global.System.Data.OleDb
         Public ReadOnly Property Parameters As New OleDbParameterCollection
 
         ''' <summary>The SQLite command; ? parameters bind by position, as OleDb's do.</summary>
-        Friend Function ToSqlite() As SqliteCommand
-            Dim cmd As New SqliteCommand(CommandText, Connection.Sqlite)
+        Friend Function ToSqlite() As Mono.Data.Sqlite.SqliteCommand
+            Dim cmd As New Mono.Data.Sqlite.SqliteCommand(CommandText, Connection.Sqlite)
             For Each p As OleDbParameter In Parameters
-                cmd.Parameters.Add(New SqliteParameter With {.Value = If(p.Value, DBNull.Value)})
+                cmd.Parameters.Add(New Mono.Data.Sqlite.SqliteParameter With {.Value = If(p.Value, DBNull.Value)})
             Next
             Return cmd
         End Function
 
-        Private Function Run(Of T)(ByVal work As Func(Of SqliteCommand, T)) As T
+        Private Function Run(Of T)(ByVal work As Func(Of Mono.Data.Sqlite.SqliteCommand, T)) As T
             If Connection Is Nothing OrElse Connection.State <> ConnectionState.Open Then
                 Throw New InvalidOperationException("ExecuteNonQuery requires an open and available Connection.")
             End If
-            Using cmd As SqliteCommand = ToSqlite()
+            Using cmd As Mono.Data.Sqlite.SqliteCommand = ToSqlite()
                 Return work(cmd)
             End Using
         End Function
@@ -145,7 +141,7 @@ Namespace Global.System.Data.OleDb
         Public Function ExecuteReader() As OleDbDataReader
             Return Run(Function(cmd)
                            Dim dt As New DataTable
-                           Using r As SqliteDataReader = cmd.ExecuteReader()
+                           Using r As Mono.Data.Sqlite.SqliteDataReader = cmd.ExecuteReader()
                                dt.Load(r)
                            End Using
                            Return New OleDbDataReader(dt)
@@ -210,8 +206,8 @@ Namespace Global.System.Data.OleDb
             If cmdSelect.Connection.IsExcel Then
                 Return FillFromSheet(dataSet, srcTable)
             End If
-            Using cmd As SqliteCommand = cmdSelect.ToSqlite()
-                Using adp As New SqliteDataAdapter(cmd)
+            Using cmd As Mono.Data.Sqlite.SqliteCommand = cmdSelect.ToSqlite()
+                Using adp As New Mono.Data.Sqlite.SqliteDataAdapter(cmd)
                     Return adp.Fill(dataSet, srcTable)
                 End Using
             End Using
@@ -222,14 +218,14 @@ Namespace Global.System.Data.OleDb
         ''' blank), rows from sheet row 2 to the last used one, every value as text (IMEX=1).
         ''' </summary>
         Private Function FillFromSheet(ByVal dataSet As DataSet, ByVal srcTable As String) As Integer
-            Dim m As Match = Regex.Match(cmdSelect.CommandText, "\[(.+?)\$(?:A1:([A-Z]+))?\]", RegexOptions.IgnoreCase)
+            Dim m As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(cmdSelect.CommandText, "\[(.+?)\$(?:A1:([A-Z]+))?\]", Text.RegularExpressions.RegexOptions.IgnoreCase)
             Dim intMaxCols As Integer = Integer.MaxValue
             If m.Groups(2).Success Then intMaxCols = NPOI.SS.Util.CellReference.ConvertColStringToIndex(m.Groups(2).Value) + 1
-            Dim wb As IWorkbook
+            Dim wb As NPOI.SS.UserModel.IWorkbook
             Using fs As New IO.FileStream(cmdSelect.Connection.DataSource, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
-                wb = WorkbookFactory.Create(fs)
+                wb = NPOI.SS.UserModel.WorkbookFactory.Create(fs)
             End Using
-            Dim sheet As ISheet = wb.GetSheet(m.Groups(1).Value)
+            Dim sheet As NPOI.SS.UserModel.ISheet = wb.GetSheet(m.Groups(1).Value)
             If sheet Is Nothing Then
                 Throw New OleDbException("The Microsoft Jet database engine could not find the object '" & m.Groups(1).Value & "$'.")
             End If
@@ -240,7 +236,7 @@ Namespace Global.System.Data.OleDb
             intCols = Math.Min(intCols, intMaxCols)
             Dim dt As DataTable = If(dataSet.Tables.Contains(srcTable), dataSet.Tables(srcTable), dataSet.Tables.Add(srcTable))
             Dim names As New List(Of String)
-            Dim header As IRow = sheet.GetRow(0)
+            Dim header As NPOI.SS.UserModel.IRow = sheet.GetRow(0)
             For c As Integer = 0 To intCols - 1
                 Dim strName As String = If(header Is Nothing, "", CellText(header.GetCell(c)))
                 If strName = "" OrElse names.Contains(strName) Then strName = "F" & (c + 1)
@@ -249,7 +245,7 @@ Namespace Global.System.Data.OleDb
             Next
             Dim intAdded As Integer = 0
             For r As Integer = 1 To sheet.LastRowNum
-                Dim row As IRow = sheet.GetRow(r)
+                Dim row As NPOI.SS.UserModel.IRow = sheet.GetRow(r)
                 Dim dr As DataRow = dt.NewRow()
                 For c As Integer = 0 To intCols - 1
                     Dim strValue As String = If(row Is Nothing, "", CellText(row.GetCell(c)))
@@ -261,16 +257,16 @@ Namespace Global.System.Data.OleDb
             Return intAdded
         End Function
 
-        Private Shared Function CellText(ByVal cell As ICell) As String
+        Private Shared Function CellText(ByVal cell As NPOI.SS.UserModel.ICell) As String
             If cell Is Nothing Then Return ""
-            Dim type As CellType = If(cell.CellType = CellType.Formula, cell.CachedFormulaResultType, cell.CellType)
+            Dim type As NPOI.SS.UserModel.CellType = If(cell.CellType = NPOI.SS.UserModel.CellType.Formula, cell.CachedFormulaResultType, cell.CellType)
             Select Case type
-                Case CellType.Numeric
-                    If DateUtil.IsCellDateFormatted(cell) Then Return cell.DateCellValue.ToString("d")
+                Case NPOI.SS.UserModel.CellType.Numeric
+                    If NPOI.SS.UserModel.DateUtil.IsCellDateFormatted(cell) Then Return cell.DateCellValue.Value.ToString("d")
                     Return cell.NumericCellValue.ToString(Globalization.CultureInfo.CurrentCulture)
-                Case CellType.String
+                Case NPOI.SS.UserModel.CellType.String
                     Return cell.StringCellValue
-                Case CellType.Boolean
+                Case NPOI.SS.UserModel.CellType.Boolean
                     Return If(cell.BooleanCellValue, "TRUE", "FALSE")
                 Case Else
                     Return ""

@@ -1,0 +1,108 @@
+''' <summary>Create XML on frmMainForm: the validation of a filled 29B workbook.</summary>
+Public Class CreateXmlTests
+    Inherits MainFormSession
+
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
+    <Fact>
+    Public Sub TheSampleValidatesClean()
+        Dim strPath As String = CopyOfSample()
+
+        Dim texts As List(Of String) = CreateXml(strPath)
+
+        Assert.DoesNotContain(texts, Function(t) t.Contains("Errors were found"))
+        Assert.Null(ErrorSummary(Open(strPath)))
+    End Sub
+
+    <Theory>
+    <InlineData("PartA!B2", "AB12", "PartA!B2", "valid PAN")>
+    <InlineData("PartA!B5", "Foreign", "PartA!B7", "country of residence")>
+    <InlineData("PartA!B9", 1000.0, "PartA!B9", "18.5 %")>
+    Public Sub AFixedCellThatFailsIsMarkedWithItsError(ByVal strCell As String, ByVal value As Object, ByVal strMarked As String, ByVal strError As String)
+        Dim strPath As String = CopyOfSample(strCell, value)
+
+        Dim texts As List(Of String) = CreateXml(strPath)
+
+        Assert.Contains(texts, Function(t) t.StartsWith("Errors were found"))
+        Dim wb = Open(strPath)
+        Assert.Contains(strError, CommentAt(wb, strMarked))
+        Assert.Equal("1", ErrorSummary(wb)("PartA"))
+    End Sub
+
+    <Fact>
+    Public Sub ABadDetailRowIsDescribedBesideIt()
+        Dim strPath As String = CopyOfSample("BookProfit!C6", "many", "BookProfit!B7", "Other")
+
+        CreateXml(strPath)
+
+        Dim wb = Open(strPath)
+        Assert.StartsWith("Column No. 3 : ", TextAt(wb, "BookProfit!D6"))
+        Assert.StartsWith("Column No. 2 : ", TextAt(wb, "BookProfit!D7"))
+        Assert.Equal("", TextAt(wb, "BookProfit!D5"))
+        Assert.Equal("2", ErrorSummary(wb)("BookProfit"))
+    End Sub
+
+    <Fact>
+    Public Sub AWorkbookOfAnotherYearIsRefused()
+        Dim strPath As String = CopyOfSample("PartA!B4", "2015-16")
+
+        Dim texts As List(Of String) = CreateXml(strPath)
+
+        Assert.Equal({"Selected Excel File is not of Assessment Year i.e. 2016-17. Please Select valid excel file or Select Assessment year as 2015-16."}, texts)
+        Assert.Null(ErrorSummary(Open(strPath)))
+    End Sub
+
+    <Fact>
+    Public Sub CreateXmlWithNoFileChosenIsRefused()
+        Assert.Equal({"Please select the Excel file."}, CreateXml(""))
+    End Sub
+End Class
+
+''' <summary>The six EvaluateFormula rules of a sheet "18", which ExecuteFormula runs as one set.</summary>
+Public Class Sheet18Tests
+    Inherits MainFormSession
+
+    Private ReadOnly rules As New RulesChange(
+        "INSERT INTO SheetNames VALUES ('18', NULL, 6, 'V', 1, 5, 6, NULL)",
+        "INSERT INTO eFilingMaster (SrNo, OrderNo, ParentName, ElementName, SheetName, Row, Col, StartRow, Validation, Mandatory, RepeatSequence) VALUES " &
+        "(21, 21, 'Sheet18', 'C1', '18', 'Details', '1', 5, 'String', 'False', 1), (22, 22, 'Sheet18', 'C2', '18', 'Details', '2', 5, 'String', 'False', 1), " &
+        "(23, 23, 'Sheet18', 'C3', '18', 'Details', '3', 5, 'String', 'False', 1), (24, 24, 'Sheet18', 'C4', '18', 'Details', '4', 5, 'String', 'False', 1), " &
+        "(25, 25, 'Sheet18', 'C5', '18', 'Details', '5', 5, 'String', 'False', 1), (26, 26, 'Sheet18', 'C6', '18', 'Details', '6', 5, 'String', 'False', 1)",
+        "INSERT INTO EvaluateFormula VALUES " &
+        "(2, '18', '''18''!A@Row=""""', '@Row', 5, '1', 'TRUE', 'Column 1 is empty.', '18'), (3, '18', '''18''!B@Row=""""', '@Row', 5, '2', 'TRUE', 'Column 2 is empty.', '18'), " &
+        "(4, '18', '''18''!C@Row=""""', '@Row', 5, '3', 'TRUE', 'Column 3 is empty.', '18'), (5, '18', '''18''!D@Row=""""', '@Row', 5, '4', 'TRUE', 'Column 4 is empty.', '18'), " &
+        "(6, '18', '''18''!E@Row=""""', '@Row', 5, '5', 'TRUE', 'Column 5 is empty.', '18'), (7, '18', '''18''!F@Row=""""', '@Row', 5, '6', 'TRUE', 'Column 6 is empty.', '18')")
+
+    Public Sub New()
+        MyBase.New(True)
+    End Sub
+
+    Public Overrides Sub Dispose()
+        MyBase.Dispose()
+        rules.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ARowWithAnEmptyColumnFailsTheRuleOfThatColumn()
+        Dim strPath As String = CopyOfSample()
+        Change(strPath, Sub(wb)
+                            Dim sheet = wb.CreateSheet("18")
+                            sheet.CreateRow(0).CreateCell(0).SetCellValue("Sheet 18")
+                            For r As Integer = 4 To 5
+                                Dim row = sheet.CreateRow(r)
+                                For c As Integer = 0 To 5
+                                    If Not (r = 4 And c = 1) Then row.CreateCell(c).SetCellValue("v" & c)
+                                Next
+                            Next
+                        End Sub)
+
+        CreateXml(strPath)
+
+        Dim wbResult = Open(strPath)
+        Assert.Equal("Column No. 2 : Column 2 is empty.", TextAt(wbResult, "18!G5"))
+        Assert.Equal("", TextAt(wbResult, "18!G6"))
+        Assert.Equal("1", ErrorSummary(wbResult)("18"))
+    End Sub
+End Class
