@@ -4,7 +4,7 @@ Public MustInherit Class MainFormSession
 
     Protected ReadOnly frm As frmMainForm
 
-    ''' <param name="blnChoose29B">Chooses 2016-17 and form 29B, as a user does first.</param>
+    ''' <param name="blnChoose29B">Chooses 2016-17 and form 29B and enters the city, as a user does first.</param>
     Protected Sub New(ByVal blnChoose29B As Boolean)
         Environment.CurrentDirectory = ProgramFolder
         CommonModule.strAppPath = ProgramFolder
@@ -13,6 +13,7 @@ Public MustInherit Class MainFormSession
         If blnChoose29B Then
             Choose(frm.cmbAY, "2016-17")
             Choose(frm.cmbFormNo, "29B")
+            frm.txtCity.Text = "Pune"
         End If
     End Sub
 
@@ -21,10 +22,11 @@ Public MustInherit Class MainFormSession
         frm.Dispose()
     End Sub
 
-    ''' <summary>Browse's choice of the workbook, then Create XML; the texts of the message boxes.</summary>
+    ''' <summary>Browse's choice of the workbook, then Create XML; the texts of the message boxes.
+    ''' A question is answered No.</summary>
     Protected Function CreateXml(ByVal strPath As String) As List(Of String)
         frm.txtExcelFilePath.Text = strPath
         CommonModule.strExcelPath = strPath
-        Return Answering(Sub() Click(frm.btnCreateXML))
+        Return Answering(Sub() Click(frm.btnCreateXML), DialogResult.No)
     End Function
 End Class

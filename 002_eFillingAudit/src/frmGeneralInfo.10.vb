@@ -118,8 +118,9 @@ Partial Public Class frmGeneralInfo
         blnValidateXML = False
         Dim objXMLTextRead As New Xml.XmlTextReader(strXMLFileName)
         Dim rdValidateStream As New Xml.XmlValidatingReader(objXMLTextRead)
-        ' With no resolver, external references in the document are not fetched.
-        rdValidateStream.XmlResolver = Nothing
+        ' With no resolver on the document's reader, external references in the document are not
+        ' fetched. On Mono a validating reader without a resolver drops its schemas as well.
+        objXMLTextRead.XmlResolver = Nothing
         rdValidateStream.ValidationType = Xml.ValidationType.Schema
         Dim xsCollection As New Xml.Schema.XmlSchemaCollection
 

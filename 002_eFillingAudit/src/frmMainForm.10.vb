@@ -97,8 +97,9 @@ Partial Public Class frmMainForm
         myStrm = New XmlTextReader(strXMLFileName)
         myValidator = New XmlValidatingReader(myStrm)
         myValidator.ValidationType = ValidationType.Schema
-        ' With no resolver, external references in the input are not fetched.
-        myValidator.XmlResolver = Nothing
+        ' With no resolver on the input's reader, external references in the input are not
+        ' fetched. On Mono a validating reader without a resolver drops its schemas as well.
+        myStrm.XmlResolver = Nothing
 
         Dim mySchema As New XmlSchemaCollection
         mySchema.Add("", strAppPath & "\" & strSchemaName)

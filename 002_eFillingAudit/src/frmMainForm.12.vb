@@ -426,6 +426,8 @@ SkipAllSchedules:
         rdFile.Close()
 
         File.Delete(strAppPath & "\" & strTempFileName)
+        ' CopyDataToDatatable leaves Maximum at the parent count, which may be below 25.
+        ProgressBar1.Maximum = constIntFormulaCol
         ProgressBar1.Value = 25
         lblStatus.Text = "Generating Final XML"
         ' This lets the status label repaint before the long ordering pass.

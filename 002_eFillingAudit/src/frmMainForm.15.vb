@@ -303,7 +303,7 @@ line:
             Dim SValues As StreamReader
             Dim newstring As String
             ' Detaches the old data before the table is rebuilt.
-            dgSummary.DataSource = ""
+            dgSummary.DataSource = Nothing
             Dim dtSummary As New DataTable
             Dim dcSummary1 As DataColumn
             dcSummary1 = New DataColumn()

@@ -361,6 +361,19 @@ Partial Public Class frmMainForm
         If ValidateExcelTemplate() Then
             ReadExcelData(strExcelPath, dsDll.Tables("Sheet Names"))
             If validateExcelData() Then
+                ' The form's schema gives dsMain its tables, before any row is copied in.
+                dsMain.ReadXmlSchema(strAppPath & "\" & strSchemaName)
+                CopyDataToDatatable()
+                GenerateFinalXML()
+                ValidateXML(strFilePath & "\" & strFileName)
+                GenerateLog(Now & "," & strPAN & "," & strCompName & "," & cmbAY.Text & "," & strFormNo)
+                MessageBox.Show("XML file created: " & strFilePath & "\" & strFileName, strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                dsDll.Reset()
+                dsDllCopy.Reset()
+                dsExcel.Reset()
+                dsMain.Reset()
+                lblStatus.Visible = False
+                ProgressBar1.Visible = False
             ElseIf dsDll.Tables.Contains("eFilingMaster") Then
                 ' A workbook of another year has already been refused, and its rules reset.
                 UpdateErrorSummary()

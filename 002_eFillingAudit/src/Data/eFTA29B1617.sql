@@ -20,8 +20,8 @@ INSERT INTO eFilingMaster (SrNo, OrderNo, ParentName, ElementName, SheetName, Ro
     (9, 9, 'BookProfitItem', 'Particulars', 'BookProfit', 'Details', '1', 5, 'String', 'True', NULL, '100', 'NAME', NULL, NULL, 1, '24'),
     (10, 10, 'BookProfitItem', 'Nature', 'BookProfit', 'Details', '2', 5, 'String', 'True', NULL, NULL, NULL, 'NATURE', NULL, 1, '24'),
     (11, 11, 'BookProfitItem', 'Amount', 'BookProfit', 'Details', '3', 5, 'Decimal', 'True', NULL, '15,2', NULL, NULL, NULL, 1, '24'),
-    (12, 12, 'CreationInfo', 'XMLCreationDate', 'PartA', 'Static', 'Static', NULL, 'Date', 'True', NULL, NULL, NULL, NULL, NULL, NULL, NULL),
-    (13, 13, 'CreationInfo', 'IntermediaryCity', 'PartA', 'Static', 'Static', NULL, 'String', 'False', NULL, '75', NULL, NULL, NULL, NULL, NULL);
+    (12, 12, 'Verification', 'IntermediaryCity', 'PartA', 'Static', 'Static', NULL, 'String', 'True', NULL, '75', NULL, NULL, NULL, NULL, NULL),
+    (13, 13, 'Verification', 'XMLCreationDate', 'PartA', 'Static', 'Static', NULL, 'Date', 'True', NULL, NULL, NULL, NULL, NULL, NULL, NULL);
 
 -- The workbook's data sheets: 'F' holds single cells, 'V' repeating detail rows.
 CREATE TABLE SheetNames (SheetName TEXT, Rows TEXT, Columns INTEGER, FixedVariable TEXT, StartCol INTEGER, StartRow INTEGER, LastColumn INTEGER, LastRow INTEGER);
@@ -54,11 +54,22 @@ CREATE TABLE EvaluateFormula (SrNo INTEGER, SheetName TEXT, ValidationFormula TE
 INSERT INTO EvaluateFormula VALUES
     (1, 'PartA', 'ROUND(PartA!B8*18.5/100,0)<>ROUND(PartA!B9,0)', '9', NULL, '2', 'TRUE', 'Tax payable must be 18.5 % of the book profit.', 'PartA');
 
+-- How the XML that the DataSet writes becomes the filed XML.
 CREATE TABLE ParentMapping (ChildName TEXT, ParentName TEXT);
+INSERT INTO ParentMapping VALUES ('BookProfitItem', 'BookProfit');
+-- No prefix: the schema has no target namespace.
 CREATE TABLE TableNameSpace (ElementName TEXT, NameSpacePrefix TEXT);
+INSERT INTO TableNameSpace VALUES ('All', NULL);
 CREATE TABLE Schedules (SrNo INTEGER, ScheduleFinal TEXT);
+INSERT INTO Schedules VALUES (1, 'CompanyDetails'), (2, 'BookProfit'), (3, 'Verification');
 CREATE TABLE XMLOrdering (SrNo INTEGER, InsertBefore TEXT, ElementStart TEXT, ElementEnd TEXT);
+-- The DataSet writes TaxPayable before the items; it belongs after the last of them.
 CREATE TABLE XMLOrdering1 (SrNo INTEGER, ScheduleId TEXT, SeachInTo TEXT, ShiftElement TEXT, ShiftAfter TEXT, MultipleRow TEXT, Repeat BIT);
+INSERT INTO XMLOrdering1 VALUES (1, '2', '<BookProfit>', '<TaxPayable>', '</BookProfitItem>', 'N', 1);
 CREATE TABLE DuplicateElement (SrNo INTEGER, DummyElement TEXT, ActualElement TEXT);
+INSERT INTO DuplicateElement VALUES (1, 'IntermediaryCity', 'Place'), (2, 'XMLCreationDate', 'Date');
 CREATE TABLE NillableElements1 (SrNo INTEGER, LookUpafter TEXT, InsertAfter TEXT, FindElement TEXT, InsertElement TEXT);
+-- A domestic company has no country of residence, but the element must be there, as nil.
 CREATE TABLE NillableElements2 (SrNo INTEGER, LookUpafter TEXT, InsertAfter TEXT, FindElement TEXT, InsertElement TEXT);
+INSERT INTO NillableElements2 VALUES (1, '<CompanyDetails>', '<DateOfIncorporation>', '<CountryOfResidence>',
+    '      <CountryOfResidence xsi:nil="true" xmlns:xsi="http://www.w3.org/2001/XMLSchema-instance" />');
