@@ -25,6 +25,7 @@ Public MustInherit Class MainFormSession
     ''' <summary>Browse's choice of the workbook, then Create XML; the texts of the message boxes.
     ''' A question is answered No.</summary>
     Protected Function CreateXml(ByVal strPath As String) As List(Of String)
+        frm.TabControl2.SelectedTab = frm.TabPage5
         frm.txtExcelFilePath.Text = strPath
         CommonModule.strExcelPath = strPath
         Return Answering(Sub() Click(frm.btnCreateXML), DialogResult.No)

@@ -392,9 +392,7 @@ Partial Public Class frmMainForm
         Dim varobjSheetNameF As Object
         Dim strCellValue As String = ""
         Try
-            Dim da As New OleDbDataAdapter("Select * from [SheetNames]", conn)
-            da.Fill(dsDll, "Sheet Names")
-            da.Dispose()
+            LoadRules("Sheet Names", "Select * from [SheetNames]")
             dvSheetName = New DataView(dsDll.Tables("Sheet Names"))
             lblStatus.Visible = True
             lblStatus.Text = "Validating Excel Sheet"
@@ -452,5 +450,87 @@ Partial Public Class frmMainForm
         releaseObject(objSheet)
         Return strVersion
     End Function
+#End Region
+#Region "XML to Excel and Excel to Excel"
+    ''' <summary>Fills dsDll's table strTable from the rules database.</summary>
+    Private Sub LoadRules(ByVal strTable As String, ByVal strSql As String)
+        Dim da As New OleDbDataAdapter(strSql, conn)
+        da.Fill(dsDll, strTable)
+        da.Dispose()
+    End Sub
+
+    Private Sub btnBrowseXML_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowseXML.Click
+        Dim dlg As New OpenFileDialog()
+        dlg.Filter = "XML Files (*.xml)|*.xml"
+        If dlg.ShowDialog() = DialogResult.OK Then
+            txtXMLFilePath.Text = dlg.FileName
+            strXMLPath = Trim(txtXMLFilePath.Text)
+        End If
+    End Sub
+
+    Private Sub btnCreateExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCreateExcel.Click
+        If cmbAY.Text = "" Or cmbFormNo.Text = "" Then
+            MessageBox.Show("Please select the Assessment Year and the Form No. on the Create XML tab.", strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Exit Sub
+        ElseIf txtXMLFilePath.Text = "" Or strXMLPath = "" Then
+            MessageBox.Show("Please select the XML file.", strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Exit Sub
+        End If
+
+        Cursor = Cursors.WaitCursor
+        ChooseForm(cmbFormNo.Text, cmbAY.Text)
+        ' The new workbook is the form's template, saved beside the XML under its name.
+        strNewExcelPath = Path.ChangeExtension(strXMLPath, ".xls")
+        File.Copy(strTemplatePath, strNewExcelPath, True)
+        dsDll.Reset()
+        dsMain.Reset()
+        dsMain.ReadXmlSchema(strAppPath & "\" & strSchemaName)
+        ' The filed names of the verification elements are not the DataSet's, so their columns
+        ' stay empty; constraints stay off, as XMLtoExcel keeps them.
+        dsMain.EnforceConstraints = False
+        dsMain.ReadXml(strXMLPath)
+        LoadRules("Sheet Names", "Select * from [SheetNames]")
+        dvSheetName = New DataView(dsDll.Tables("Sheet Names"))
+        XMLtoExcel()
+        dsDll.Reset()
+        dsMain.Reset()
+        Cursor = Cursors.Default
+        MessageBox.Show("Excel file created: " & strNewExcelPath, strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Information)
+    End Sub
+
+    Private Sub cmdBrowseOldExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBrowseOldExcel.Click
+        Dim dlg As New OpenFileDialog()
+        dlg.Filter = "Excel File (*.xls)|*.xls"
+        If dlg.ShowDialog() = DialogResult.OK Then
+            txtOlderExcelFile.Text = dlg.FileName
+            strOlderExcelPath = Trim(txtOlderExcelFile.Text)
+        End If
+    End Sub
+
+    Private Sub cmdGetNewExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdGetNewExcel.Click
+        If cmbAY2.Text = "" Or cmbFormNo2.Text = "" Then
+            MessageBox.Show("Please select the Assessment Year and the Form No.", strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Exit Sub
+        ElseIf txtOlderExcelFile.Text = "" Or strOlderExcelPath = "" Then
+            MessageBox.Show("Please select the older Excel file.", strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Exit Sub
+        End If
+
+        Cursor = Cursors.WaitCursor
+        ChooseForm(cmbFormNo2.Text, cmbAY2.Text)
+        ' The new workbook is the form's template, saved beside the older one.
+        strNewExcelPath = Path.Combine(Path.GetDirectoryName(strOlderExcelPath), Path.GetFileNameWithoutExtension(strOlderExcelPath) & "_" & cmbAY2.Text & ".xls")
+        File.Copy(strTemplatePath, strNewExcelPath, True)
+        dsDll.Reset()
+        dsExcel.Reset()
+        LoadRules("Sheet Names", "Select * from [SheetNames]")
+        LoadRules("OldSheetName", "Select * from OldSheetName")
+        LoadRules("ExcelVersion", "Select * from ExcelVersion")
+        ExcelToExcel()
+        dsDll.Reset()
+        dsExcel.Reset()
+        Cursor = Cursors.Default
+        MessageBox.Show("Excel file created: " & strNewExcelPath, strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Information)
+    End Sub
 #End Region
 End Class

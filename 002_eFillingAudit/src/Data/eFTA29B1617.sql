@@ -73,3 +73,18 @@ CREATE TABLE NillableElements1 (SrNo INTEGER, LookUpafter TEXT, InsertAfter TEXT
 CREATE TABLE NillableElements2 (SrNo INTEGER, LookUpafter TEXT, InsertAfter TEXT, FindElement TEXT, InsertElement TEXT);
 INSERT INTO NillableElements2 VALUES (1, '<CompanyDetails>', '<DateOfIncorporation>', '<CountryOfResidence>',
     '      <CountryOfResidence xsi:nil="true" xmlns:xsi="http://www.w3.org/2001/XMLSchema-instance" />');
+
+-- Excel to Excel: the sheets of the 2015-16 workbook, and where each of its values goes in this
+-- year's template (the cell of the eFilingMaster row of that ParentName and ElementName).
+CREATE TABLE OldSheetName (SheetName TEXT);
+INSERT INTO OldSheetName VALUES ('Form29B'), ('BookProfitItems');
+CREATE TABLE ExcelVersion (SheetName TEXT, ParentName TEXT, ElementName TEXT, RepeatSequence INTEGER, Row TEXT, Col TEXT, StartRow INTEGER, LastColumn INTEGER, LastRow INTEGER);
+INSERT INTO ExcelVersion VALUES
+    ('Form29B', 'CompanyDetails', 'PAN', NULL, '3', '2', NULL, NULL, NULL),
+    ('Form29B', 'CompanyDetails', 'CompanyName', NULL, '4', '2', NULL, NULL, NULL),
+    ('Form29B', 'CompanyDetails', 'CompanyStatus', NULL, '5', '2', NULL, NULL, NULL),
+    ('Form29B', 'CompanyDetails', 'DateOfIncorporation', NULL, '6', '2', NULL, NULL, NULL),
+    ('Form29B', 'CompanyDetails', 'CountryOfResidence', NULL, '7', '2', NULL, NULL, NULL),
+    ('BookProfitItems', 'BookProfitItem', 'Particulars', 1, 'Details', '1', 6, 3, NULL),
+    ('BookProfitItems', 'BookProfitItem', 'Nature', 1, 'Details', '2', 6, 3, NULL),
+    ('BookProfitItems', 'BookProfitItem', 'Amount', 1, 'Details', '3', 6, 3, NULL);
