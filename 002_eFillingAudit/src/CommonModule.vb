@@ -463,4 +463,16 @@ Module CommonModule
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Starts the print tool beside the program, telling it whether this copy is licensed; in the
+    ''' demo version it refuses to print.
+    ''' </summary>
+    Public Sub StartPrintTool()
+        If IO.File.Exists(strAppPath & "\xmlCRReport.exe") Then
+            System.Diagnostics.Process.Start(strAppPath & "\xmlCRReport.exe", CStr(Not blnDemoVersion))
+        Else
+            System.Windows.Forms.MessageBox.Show("Unable to find Printing utility.", strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End If
+    End Sub
+
 End Module

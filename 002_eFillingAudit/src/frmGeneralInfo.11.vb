@@ -442,11 +442,7 @@ Partial Public Class frmGeneralInfo
 
     Private Sub btnPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrint.Click
         btnPrint.Enabled = False
-        If IO.File.Exists(strAppPath & "\xmlCRReport.exe") Then
-            System.Diagnostics.Process.Start(strAppPath & "\xmlCRReport.exe", CStr(Not blnDemoVersion))
-        Else
-            System.Windows.Forms.MessageBox.Show("Unable to find Printing utility.", strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
-        End If
+        StartPrintTool()
         btnPrint.Enabled = True
     End Sub
 

@@ -326,18 +326,19 @@ Partial Public Class frmMainForm
     End Sub
 #End Region
 #Region "Create XML"
+    ''' <summary>Lets the user pick a file: it is shown in txtPath and kept in strPath; Cancel keeps both.</summary>
+    Private Sub BrowseFile(ByVal strFilter As String, ByVal txtPath As TextBox, ByRef strPath As String)
+        Dim dlg As New OpenFileDialog()
+        dlg.Filter = strFilter
+        If dlg.ShowDialog() = DialogResult.OK Then
+            txtPath.Text = dlg.FileName
+            strPath = Trim(txtPath.Text)
+        End If
+    End Sub
+
     Private Sub btnBrowseExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowseExcel.Click
-        Try
-            Dim dlg As New OpenFileDialog()
-            ' Only .xls workbooks are offered.
-            dlg.Filter = "Excel File (*.xls)|*.xls"
-            If dlg.ShowDialog() = DialogResult.OK Then
-                txtExcelFilePath.Text = dlg.FileName
-                strExcelPath = Trim(txtExcelFilePath.Text)
-            End If
-        Catch ex As Exception
-            MessageBox.Show(ex.Message, strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
-        End Try
+        ' Only .xls workbooks are offered.
+        BrowseFile("Excel File (*.xls)|*.xls", txtExcelFilePath, strExcelPath)
     End Sub
 
     Private Sub btnCreateXML_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCreateXML.Click
@@ -460,12 +461,7 @@ Partial Public Class frmMainForm
     End Sub
 
     Private Sub btnBrowseXML_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowseXML.Click
-        Dim dlg As New OpenFileDialog()
-        dlg.Filter = "XML Files (*.xml)|*.xml"
-        If dlg.ShowDialog() = DialogResult.OK Then
-            txtXMLFilePath.Text = dlg.FileName
-            strXMLPath = Trim(txtXMLFilePath.Text)
-        End If
+        BrowseFile("XML Files (*.xml)|*.xml", txtXMLFilePath, strXMLPath)
     End Sub
 
     Private Sub btnCreateExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCreateExcel.Click
@@ -499,12 +495,7 @@ Partial Public Class frmMainForm
     End Sub
 
     Private Sub cmdBrowseOldExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBrowseOldExcel.Click
-        Dim dlg As New OpenFileDialog()
-        dlg.Filter = "Excel File (*.xls)|*.xls"
-        If dlg.ShowDialog() = DialogResult.OK Then
-            txtOlderExcelFile.Text = dlg.FileName
-            strOlderExcelPath = Trim(txtOlderExcelFile.Text)
-        End If
+        BrowseFile("Excel File (*.xls)|*.xls", txtOlderExcelFile, strOlderExcelPath)
     End Sub
 
     Private Sub cmdGetNewExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdGetNewExcel.Click
@@ -531,6 +522,25 @@ Partial Public Class frmMainForm
         dsExcel.Reset()
         Cursor = Cursors.Default
         MessageBox.Show("Excel file created: " & strNewExcelPath, strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Information)
+    End Sub
+#End Region
+#Region "Print"
+    Private Sub btnPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrint.Click
+        btnPrint.Enabled = False
+        StartPrintTool()
+        btnPrint.Enabled = True
+    End Sub
+
+    Private Sub btnBrowsePrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowsePrint.Click
+        BrowseFile("XML Files (*.xml)|*.xml", txtPrintPath, strPrintPath)
+    End Sub
+
+    Private Sub cmdSamplePDf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSamplePDf.Click
+        If File.Exists(txtSamplePDF.Text) Then
+            Process.Start(txtSamplePDF.Text)
+        Else
+            MessageBox.Show("Could not find the sample PDF.", strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Information)
+        End If
     End Sub
 #End Region
 End Class
