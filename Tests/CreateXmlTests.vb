@@ -45,6 +45,20 @@ Public Class CreateXmlTests
     End Sub
 
     <Fact>
+    Public Sub ACorrectedWorkbookHasItsErrorMarksRemoved()
+        Dim strPath As String = CopyOfSample("PartA!B2", "AB12")
+        CreateXml(strPath)
+        Change(strPath, Sub(wb) CellAt(wb, "PartA!B2").SetCellValue("AABCS1234K"))
+
+        Assert.DoesNotContain(CreateXml(strPath), Function(t) t.StartsWith("Errors were found"))
+
+        Dim wbResult = Open(strPath)
+        Assert.Null(ErrorSummary(wbResult))
+        Assert.Equal("", CommentAt(wbResult, "PartA!B2"))
+        Assert.Equal(24 + 7, CInt(CellAt(wbResult, "PartA!B2").CellStyle.FillForegroundColor))
+    End Sub
+
+    <Fact>
     Public Sub AWorkbookOfAnotherYearIsRefused()
         Dim strPath As String = CopyOfSample("PartA!B4", "2015-16")
 

@@ -118,10 +118,11 @@ Partial Public Class frmGeneralInfo
         blnValidateXML = False
         Dim objXMLTextRead As New Xml.XmlTextReader(strXMLFileName)
         Dim rdValidateStream As New Xml.XmlValidatingReader(objXMLTextRead)
-        ' With no resolver on the document's reader, external references in the document are not
-        ' fetched. On Mono a validating reader without a resolver drops its schemas as well.
-        objXMLTextRead.XmlResolver = Nothing
         rdValidateStream.ValidationType = Xml.ValidationType.Schema
+        ' With no resolver on the document's reader, external references in the document are not
+        ' fetched. On Mono a validating reader without a resolver drops its schemas as well, so
+        ' the reader's is cleared once validation is set up.
+        objXMLTextRead.XmlResolver = Nothing
         Dim xsCollection As New Xml.Schema.XmlSchemaCollection
 
         ' The schema is registered with an empty target namespace.

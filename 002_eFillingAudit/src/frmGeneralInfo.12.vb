@@ -435,6 +435,8 @@ EndLoop:
         objWriterFinal.Close()
         objReaderFinal.Close()
         File.Delete(strAppPath & "\" & strTempFileName)
+        ' CopyDataToDatatable leaves Maximum at the parent count, which may be below 25.
+        ProgressBar1.Maximum = constIntFormulaCol
         ProgressBar1.Value = 25
 
         Dim objReadSch As StreamReader
@@ -474,6 +476,9 @@ EndLoop:
             File.Copy(strFilePath & "\TempXMLForUniqueId.xml", strFilePath & "\" & strFileName, True)
             File.Delete(strFilePath & "\TempXMLForUniqueId.xml")
         End If
+        ' The DataSet's names of duplicated elements become their filed names, as on frmMainForm.
+        File.Copy(strFilePath & "\" & strFileName, strFilePath & "\TempXMLDuplicate.xml", True)
+        ReplaceDuplicateElements(strFilePath & "\TempXMLDuplicate.xml", strFilePath & "\" & strFileName, "DuplicateElement")
     End Sub
 #End Region
 

@@ -228,6 +228,11 @@ Partial Public Class frmGeneralInfo
             ' The first pass runs before the year check, which reads strFinYear. The second pass
             ' at the flag set to True runs only once the year matches.
             blnDataError = SetAndValidateData(False)
+            ' A 7-character value shaped like "YYYY-YY" is cut to its first four characters, as
+            ' on frmMainForm.
+            If strFinYear.Length = 7 Then
+                strFinYear = Mid(strFinYear, 1, 4)
+            End If
             ' The year check is skipped when strFinYear is empty after the first pass. Only the
             ' first four characters of the selected year are compared, so "2023-24" is compared as
             ' "2023".

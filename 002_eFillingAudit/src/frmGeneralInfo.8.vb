@@ -13,9 +13,9 @@ Partial Public Class frmGeneralInfo
 
         Try
             dtTempView.RowFilter = "SheetName <> '' and SheetName is not null and Row <> 'Static'"
-            ' The reset runs only when the second sheet is ErrorSummary. Otherwise nothing is
-            ' cleared and the workbook is not saved.
-            objWorksheet = CType(objWorkBook.Sheets(2), Excel.Worksheet)
+            ' The reset runs only when the first sheet, where UpdateErrorSummary puts it, is
+            ' ErrorSummary. Otherwise nothing is cleared and the workbook is not saved.
+            objWorksheet = CType(objWorkBook.Sheets(1), Excel.Worksheet)
             If objWorksheet.Name = "ErrorSummary" Then
                 ' Turning alerts off stops Excel from asking for confirmation before it deletes
                 ' the sheet.

@@ -179,4 +179,78 @@ Partial Public Class frmGeneralInfo
     Dim strExcelSample3CA As String
 #End Region
 
+#Region "Year and form choice, Create XML"
+    Private Sub frmGeneralInfo_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        conneFTA = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & strAppPath & "\" & streFTADatabase)
+        dseFTA = New DataSet
+        Dim dbaYears As New OleDbDataAdapter("SELECT DISTINCT Assyear from eFTA where Active =-1 order by Assyear", conneFTA)
+        dbaYears.Fill(dseFTA, "Assyear")
+        For Each drYear As DataRow In dseFTA.Tables("Assyear").Rows
+            cmbAY.Items.Add(drYear("Assyear").ToString)
+        Next
+    End Sub
+
+    Private Sub cmbFormNo_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbFormNo.SelectedIndexChanged
+        strFormNo = cmbFormNo.Text
+        SetVariables(cmbFormNo.Text, cmbAY.Text)
+        conn = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & strAppPath & "\" & strDllName)
+    End Sub
+
+    ''' <summary>Shows the group of the chosen action: Create XML or Convert XML.</summary>
+    Private Sub optCreateXML_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles optCreateXML.CheckedChanged, optConvertXML.CheckedChanged
+        grpCreateXML.Enabled = optCreateXML.Checked
+        grpCreateXML.Visible = optCreateXML.Checked
+        grpCreateExcel.Enabled = optConvertXML.Checked
+        grpCreateExcel.Visible = optConvertXML.Checked
+    End Sub
+
+    Private Sub btnBrowseExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowseExcel.Click
+        Dim dlg As New OpenFileDialog()
+        dlg.Filter = "Excel File (*.xls)|*.xls"
+        If dlg.ShowDialog() = DialogResult.OK Then
+            txtExcelFilePath.Text = dlg.FileName
+            strExcelPath = Trim(txtExcelFilePath.Text)
+        End If
+    End Sub
+
+    Private Sub btnCreateXML_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCreateXML.Click
+        If cmbAY.Text = "" Or cmbFormNo.Text = "" Then
+            MessageBox.Show("Please select the Assessment Year and the Form No.", strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Exit Sub
+        ElseIf txtExcelFilePath.Text = "" Or strExcelPath = "" Then
+            MessageBox.Show("Please select the Excel file.", strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Exit Sub
+        End If
+
+        Cursor = Cursors.WaitCursor
+        ' Reset empties the tables of an earlier run, so the rules and the workbook load anew.
+        dsDll.Reset()
+        dsDllCopy.Reset()
+        dsExcel.Reset()
+        dsMain.Reset()
+        If ValidateExcelTemplate() Then
+            ReadExcelData(strExcelPath, dsDll.Tables("Sheet Names"))
+            If validateExcelData() Then
+                ' The form's schema gives dsMain its tables, as on frmMainForm.
+                dsMain.ReadXmlSchema(strAppPath & "\" & strSchemaName)
+                CopyDataToDatatable()
+                GenerateFinalXML()
+                ValidateXML(strFilePath & "\" & strFileName)
+                GenerateLog(Now & "," & strPAN & "," & strCompName & "," & cmbAY.Text & "," & strFormNo)
+                MessageBox.Show("XML file created: " & strFilePath & "\" & strFileName, strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                dsDll.Reset()
+                dsDllCopy.Reset()
+                dsExcel.Reset()
+                dsMain.Reset()
+                lblStatus.Visible = False
+                ProgressBar1.Visible = False
+            ElseIf dsDll.Tables.Contains("eFilingMaster") Then
+                ' A workbook of another year has already been refused, and its rules reset.
+                UpdateErrorSummary()
+                MessageBox.Show("Errors were found in the Excel file. Each is marked in the file and listed on its ErrorSummary sheet; correct them and create the XML again.", strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End If
+        End If
+        Cursor = Cursors.Default
+    End Sub
+#End Region
 End Class

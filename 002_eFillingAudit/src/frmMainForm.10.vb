@@ -98,7 +98,8 @@ Partial Public Class frmMainForm
         myValidator = New XmlValidatingReader(myStrm)
         myValidator.ValidationType = ValidationType.Schema
         ' With no resolver on the input's reader, external references in the input are not
-        ' fetched. On Mono a validating reader without a resolver drops its schemas as well.
+        ' fetched. On Mono a validating reader without a resolver drops its schemas as well, so
+        ' the reader's is cleared once validation is set up.
         myStrm.XmlResolver = Nothing
 
         Dim mySchema As New XmlSchemaCollection
