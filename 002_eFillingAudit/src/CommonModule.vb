@@ -475,4 +475,15 @@ Module CommonModule
         End If
     End Sub
 
+    ''' <summary>
+    ''' Empties the datasets of a Create XML run. Dispose alone leaves the tables filled; Reset
+    ''' empties them so the next run loads from scratch.
+    ''' </summary>
+    Public Sub ResetDataSets()
+        dsDll.Reset()
+        dsDllCopy.Reset()
+        dsExcel.Reset()
+        dsMain.Reset()
+    End Sub
+
 End Module

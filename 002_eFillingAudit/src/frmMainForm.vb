@@ -355,10 +355,7 @@ Partial Public Class frmMainForm
 
         Cursor = Cursors.WaitCursor
         ' Reset empties the tables of an earlier run, so the rules and the workbook load anew.
-        dsDll.Reset()
-        dsDllCopy.Reset()
-        dsExcel.Reset()
-        dsMain.Reset()
+        ResetDataSets()
         If ValidateExcelTemplate() Then
             ReadExcelData(strExcelPath, dsDll.Tables("Sheet Names"))
             If validateExcelData() Then
@@ -369,10 +366,7 @@ Partial Public Class frmMainForm
                 ValidateXML(strFilePath & "\" & strFileName)
                 GenerateLog(Now & "," & strPAN & "," & strCompName & "," & cmbAY.Text & "," & strFormNo)
                 MessageBox.Show("XML file created: " & strFilePath & "\" & strFileName, strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Information)
-                dsDll.Reset()
-                dsDllCopy.Reset()
-                dsExcel.Reset()
-                dsMain.Reset()
+                ResetDataSets()
                 lblStatus.Visible = False
                 ProgressBar1.Visible = False
             ElseIf dsDll.Tables.Contains("eFilingMaster") Then

@@ -283,9 +283,8 @@ Namespace Microsoft.Office.Interop.Excel
                 Return Convert.ToString(Value)
             End Get
             Set(ByVal value As Object)
-                For Each c As ICell In EachCell(True)
-                    SetCellValue(c, value)
-                Next
+                ' Written as if typed, the same as Value: "=" starts a formula, "" empties the cell.
+                Me.Value = value
             End Set
         End Property
 
