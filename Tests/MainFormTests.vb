@@ -27,9 +27,23 @@ Public Class MainFormTests
 
         Assert.Equal("29B", CommonModule.strFormNo)
         Assert.StartsWith("Form 29B", frm.lblDescription.Text)
-        Assert.Equal("Templates\Form29B_1617.xls", frm.txtTemplatePath.Text)
-        Assert.Equal("Samples\Form29B_1617_Sample.xls", frm.txtSamplePath.Text)
+        Assert.Equal(ProgramFolder & "\Templates\Form29B_1617.xls", frm.txtTemplatePath.Text)
+        Assert.Equal(ProgramFolder & "\Samples\Form29B_1617_Sample.xls", frm.txtSamplePath.Text)
+        Assert.True(File.Exists(Path.Combine(ProgramFolder, "Templates", "Form29B_1617.xls")))
+        Assert.True(File.Exists(Path.Combine(ProgramFolder, "Samples", "Form29B_1617_Sample.xls")))
         Assert.Equal(ProgramFolder & "/eFTA29B1617.dll", CommonModule.conn.DataSource)
+    End Sub
+
+    <Fact>
+    Public Sub OpenTemplateFindsTheTemplateFromAnotherFolderAndTheProgramStaysUp()
+        Choose(frm.cmbAY, "2016-17")
+        Choose(frm.cmbFormNo, "29B")
+        Environment.CurrentDirectory = Path.GetTempPath()
+
+        ' Where no program can open the workbook, the reason is shown instead.
+        Dim texts As List(Of String) = Answering(Sub() Click(frm.btnOpenTemplate))
+
+        Assert.DoesNotContain(texts, Function(strText) strText.EndsWith("file is not found."))
     End Sub
 
     <Fact>

@@ -8,17 +8,21 @@ Public Class PrintTests
         MyBase.New(True)
     End Sub
 
-    ''' <summary>Browse's choice of the XML, then Print; the probe's answer to the click.</summary>
-    Private Function Print(ByVal strXml As String) As String
+    ''' <summary>Browse's choice of each XML in turn, then Print, in one run of the tool; the
+    ''' probe's answers to the clicks, one line each.</summary>
+    Private Function Print(ByVal ParamArray arrXml() As String) As String
         Using app As New ProgramProbe("xmlCRReport.exe", "True")
             app.WaitFor("efilling", "txtBrowseXML")
-            If strXml <> "" Then
-                app.Ask("set efilling strfileName " & strXml)
-                app.Ask("set efilling txtBrowseXML " & strXml)
-            End If
-            Dim strAnswer As String = app.Ask("click efilling btnPrint")
+            Dim lstAnswers As New List(Of String)
+            For Each strXml As String In arrXml
+                If strXml <> "" Then
+                    app.Ask("set efilling strfileName " & strXml)
+                    app.Ask("set efilling txtBrowseXML " & strXml)
+                End If
+                lstAnswers.Add(app.Ask("click efilling btnPrint"))
+            Next
             strReport = app.Ask("show frmReport frmReport")
-            Return strAnswer
+            Return String.Join(vbLf, lstAnswers)
         End Using
     End Function
 
@@ -83,9 +87,13 @@ Public Class PrintTests
     End Sub
 
     <Fact>
-    Public Sub AFileOfAnotherFormIsInvalid()
-        Assert.Equal("clicked|Invalid file", Print(TestFile("<ITR><F16><Form_Details><PAN>X</PAN></Form_Details></F16></ITR>")))
-        Assert.Equal("none", strReport)
+    Public Sub AFileOfAnotherFormIsInvalidAndA29BXmlPrintsAfterIt()
+        CreateXml(CopyOfSample())
+
+        Assert.Equal("clicked|Invalid file" & vbLf & "clicked", Print(TestFile("<ITR><F16><Form_Details><PAN>X</PAN></Form_Details></F16></ITR>"),
+                                                                  Path.Combine(ProgramFolder, "Sample Industries Limited", "AABCS1234K_29B_1617.xml")))
+
+        Assert.Equal("AABCS1234K", ReportData().Tables("CompanyDetails").Rows(0)("PAN"))
     End Sub
 
     <Fact>

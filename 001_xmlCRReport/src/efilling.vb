@@ -109,6 +109,8 @@ Public Class efilling
                         bln3CEB = True
                     Else
                         MessageBox.Show("Invalid file", "eFiling", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        lblWait.Visible = False
+                        btnPrint.Visible = True
                         Exit Sub
                     End If
 
@@ -199,6 +201,8 @@ Public Class efilling
 
                 Catch ex As Exception
                     MessageBox.Show(ex.Message, "eFiling", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    lblWait.Visible = False
+                    btnPrint.Visible = True
                     Exit Sub
 
                 End Try

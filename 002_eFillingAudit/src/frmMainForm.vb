@@ -271,8 +271,9 @@ Partial Public Class frmMainForm
         strFileNamePrefix = strField("Prefix")
         lblDescription.Text = strField("FormDescription")
         grpDesc.Visible = blnFound
-        strTemplatePath = If(blnFound, strField("ExcelTemplatePath") & "\" & strField("ExcelTemplate"), "")
-        strSamplePath = If(blnFound, strField("ExcelSamplePath") & "\" & strField("ExcelSample"), "")
+        ' The catalogue's folders are relative to the program's folder.
+        strTemplatePath = If(blnFound, strAppPath & "\" & strField("ExcelTemplatePath") & "\" & strField("ExcelTemplate"), "")
+        strSamplePath = If(blnFound, strAppPath & "\" & strField("ExcelSamplePath") & "\" & strField("ExcelSample"), "")
         strNamespace = strField("NameSpace")
         strNamespaceToBeReplace = strField("NamespaceTobeRepace")
         strNamespaceToBeReplace1 = strField("NamespaceTobeRepace1")
@@ -291,7 +292,11 @@ Partial Public Class frmMainForm
         If cmbFormNo.Text = "" Then
             MessageBox.Show("Please select the Form No.", strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Information)
         ElseIf File.Exists(strPath) Then
-            Process.Start(strPath)
+            Try
+                Process.Start(strPath)
+            Catch ex As Exception
+                MessageBox.Show(ex.Message, strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End Try
         Else
             MessageBox.Show(strPath & " file is not found.", strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If

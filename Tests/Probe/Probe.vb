@@ -5,7 +5,8 @@
 '''   show FORM CONTROL        prints "Text|Visible|ReadOnly" of an open form's control
 '''   set FORM NAME VALUE      sets the Text of the form's control NAME, or else its field NAME
 '''   click FORM CONTROL       clicks it; prints "clicked", then "|" and the text of each message
-'''                            box shown meanwhile, which is answered OK
+'''                            box shown meanwhile, which is answered OK; a hidden control,
+'''                            which a user cannot click, prints "hidden"
 ''' A form that is not open prints "none".
 ''' </summary>
 Module Probe
@@ -64,6 +65,8 @@ Module Probe
                 Console.WriteLine("set")
             ElseIf ctl Is Nothing Then
                 Console.WriteLine("none")
+            ElseIf arrWords(0) = "click" AndAlso Not ctl.Visible Then
+                Console.WriteLine("hidden")
             ElseIf arrWords(0) = "click" Then
                 lstBoxes.Clear()
                 blnBusy = True
