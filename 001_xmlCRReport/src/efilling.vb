@@ -134,7 +134,7 @@ Public Class efilling
                     ' Each input table is matched by name to a template table. When no name
                     ' matches, the check below skips that table and its data is dropped.
                     For intDs As Integer = 0 To dsFinalxml.Tables.Count - 1
-                        Dim dr1 As DataRow = ds.Tables(intDs).NewRow()
+                        Dim dr1 As DataRow = Nothing
                         dt = dsFinalxml.Tables(intDs)
                         Dim i As Integer
                         For i = 0 To ds.Tables.Count - 1
@@ -200,6 +200,7 @@ Public Class efilling
                     cmd.Dispose()
 
                 Catch ex As Exception
+                    If fs IsNot Nothing Then fs.Close()
                     MessageBox.Show(ex.Message, "eFiling", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     lblWait.Visible = False
                     btnPrint.Visible = True
@@ -291,7 +292,7 @@ Public Class efilling
 
     ''' <summary>
     ''' This works line by line. The Annexure and ListAssociatedEnterprises tags must each sit alone
-    ''' on a line. The renamed tags must match the column names in XmlData3CEB.sys, because only
+    ''' on a line; a closing tag that does not leaves the renaming on to the end of the file. The renamed tags must match the column names in XmlData3CEB.sys, because only
     ''' matching columns are copied.
     ''' </summary>
     Private Sub ManupulateXMlForSectionCode(ByVal strInputFile As String, ByVal strOutputFile As String)
@@ -301,7 +302,7 @@ Public Class efilling
         strRecord = sr.ReadLine
         While sr.EndOfStream = False
             If UCase(Trim(strRecord)) = UCase("<ns2:Annexure>") Then
-                Do While UCase(Trim(strRecord)) <> UCase("</ns2:Annexure>")
+                Do While UCase(Trim(strRecord)) <> UCase("</ns2:Annexure>") And strRecord IsNot Nothing
                     ' SectionCode is renamed only when its opening and closing tags are on the
                     ' same line. UniqueId is renamed when either tag appears on the line.
                     If InStr(Trim(strRecord), "<ns2:SectionCode>") > 0 And InStr(Trim(strRecord), "</ns2:SectionCode>") > 0 Then
@@ -312,7 +313,7 @@ Public Class efilling
                 Loop
             End If
             If UCase(Trim(strRecord)) = UCase("<ns2:ListAssociatedEnterprises>") Then
-                Do While UCase(Trim(strRecord)) <> UCase("</ns2:ListAssociatedEnterprises>")
+                Do While UCase(Trim(strRecord)) <> UCase("</ns2:ListAssociatedEnterprises>") And strRecord IsNot Nothing
                     If InStr(Trim(strRecord), "<ns2:UniqueId>") > 0 Or InStr(Trim(strRecord), "</ns2:UniqueId>") > 0 Then
                         strRecord = Replace(strRecord, "UniqueId", "UniqueId1", 1, -1, CompareMethod.Text)
                     End If

@@ -183,7 +183,7 @@ Partial Public Class frmGeneralInfo
         While Not SRRead.EndOfStream
             For i = 0 To dsDll.Tables(strTableName).Rows.Count - 1
                 If InStr(Trim(strLine), dsDll.Tables(strTableName).Rows(i)("LookUpafter").ToString, CompareMethod.Binary) > 0 Then
-                    While Not Mid(Trim(strLine), 1, Trim(dsDll.Tables(strTableName).Rows(i)("InsertAfter").ToString).Length) = Trim(dsDll.Tables(strTableName).Rows(i)("InsertAfter").ToString)
+                    While Not Mid(Trim(strLine), 1, Trim(dsDll.Tables(strTableName).Rows(i)("InsertAfter").ToString).Length) = Trim(dsDll.Tables(strTableName).Rows(i)("InsertAfter").ToString) And strLine IsNot Nothing
                         SWWrite.WriteLine(strLine)
                         strLine = SRRead.ReadLine
                     End While
@@ -323,10 +323,14 @@ Partial Public Class frmGeneralInfo
         While Not SRRead.EndOfStream
             For i = 0 To dsDll.Tables(strTableName).Rows.Count - 1
                 If InStr(Trim(strLine), dsDll.Tables(strTableName).Rows(i)("InsertBefore").ToString, CompareMethod.Binary) > 0 Then
-                    While Not Trim(strLine) = dsDll.Tables(strTableName).Rows(i)("ElementStart").ToString
+                    While Not Trim(strLine) = dsDll.Tables(strTableName).Rows(i)("ElementStart").ToString And strLine IsNot Nothing
                         strData = strData & vbCrLf & strLine
                         strLine = SRRead.ReadLine
                     End While
+                    If strLine Is Nothing Then
+                        SWWrite.WriteLine(strData)
+                        Exit For
+                    End If
                     Do
                         While Not Trim(strLine) = dsDll.Tables(strTableName).Rows(i)("ElementEnd").ToString
                             SWWrite.WriteLine(strLine)
@@ -418,6 +422,8 @@ Partial Public Class frmGeneralInfo
                                 strData = strData & vbCrLf & strLine
                                 XMLOrderingExtra(strData.Split(vbCrLf), strWriter, i + 1, strTableName)
                                 blnExit = True
+                            Else
+                                strWriter.WriteLine(strData)
                             End If
                             Exit For
 

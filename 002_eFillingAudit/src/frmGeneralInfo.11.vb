@@ -70,10 +70,12 @@ Partial Public Class frmGeneralInfo
             btnDownload.Enabled = False
             Me.ProgressBar1.Visible = True
             ProgressBar1.Visible = True
-            GetFile("http://www.vendor-cs.example/downloads/eFilingAuditUpgrade1617.exe", "000000", "1617", "C:\eFilingTaxAudit1617\Upgrade\eFilingAuditUpgrade1617.exe")
+            GetFile("https://www.vendor-cs.example/downloads/eFilingAuditUpgrade1617.exe", "000000", "1617", "C:\eFilingTaxAudit1617\Upgrade\eFilingAuditUpgrade1617.exe")
             btnDownload.Enabled = True
             btnUpgrade.Enabled = True
         Catch ex As Exception
+            btnDownload.Enabled = True
+            ProgressBar1.Visible = False
             Windows.Forms.MessageBox.Show(ex.Message, strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -309,7 +311,7 @@ Partial Public Class frmGeneralInfo
                 dvwDed = New DataView(dsMain.Tables("Deductions"))
 
                 For indx = 0 To dsMain.Tables("Form3cdDeprAllw").Rows.Count - 1
-                    dvwTemp.RowFilter = "DescBlockAssets = '" & dsMain.Tables("Form3cdDeprAllw").Rows(indx).Item("DescBlockAssets").ToString() & "'"
+                    dvwTemp.RowFilter = "DescBlockAssets = '" & dsMain.Tables("Form3cdDeprAllw").Rows(indx).Item("DescBlockAssets").ToString().Replace("'", "''") & "'"
 
                     For clmIndx = 0 To dsMain.Tables("Form3cdDeprAllw").Columns.Count - 1
                         If dvwTemp.Count > 0 Then
@@ -317,15 +319,15 @@ Partial Public Class frmGeneralInfo
                                 'Skip
                             ElseIf dsMain.Tables("Form3cdDeprAllw").Columns(clmIndx).ColumnName = "Form3cdDeprAllw_Id" Then
                                 dvwAdd.RowFilter = "Form3cdDeprAllw_Id = " & dsMain.Tables("Form3cdDeprAllw").Rows(indx).Item("Form3cdDeprAllw_Id")
-                                If dvwAdd.Count > 0 Then
-                                    dvwAdd.Item(0).Item("Form3cdDeprAllw_Id") = dvwTemp.Item(0).Item("Form3cdDeprAllw_Id")
-                                End If
+                                For intLinked As Integer = dvwAdd.Count - 1 To 0 Step -1
+                                    dvwAdd.Item(intLinked).Item("Form3cdDeprAllw_Id") = dvwTemp.Item(0).Item("Form3cdDeprAllw_Id")
+                                Next
                                 dvwAdd.RowFilter = ""
 
                                 dvwDed.RowFilter = "Form3cdDeprAllw_Id = " & dsMain.Tables("Form3cdDeprAllw").Rows(indx).Item("Form3cdDeprAllw_Id")
-                                If dvwDed.Count > 0 Then
-                                    dvwDed.Item(0).Item("Form3cdDeprAllw_Id") = dvwTemp.Item(0).Item("Form3cdDeprAllw_Id")
-                                End If
+                                For intLinked As Integer = dvwDed.Count - 1 To 0 Step -1
+                                    dvwDed.Item(intLinked).Item("Form3cdDeprAllw_Id") = dvwTemp.Item(0).Item("Form3cdDeprAllw_Id")
+                                Next
                                 dvwDed.RowFilter = ""
                             ElseIf dsMain.Tables("Form3cdDeprAllw").Columns(clmIndx).DataType.FullName = "System.Int64" Then
                                 If Not IsDBNull(dsMain.Tables("Form3cdDeprAllw").Rows(indx).Item(clmIndx)) Then

@@ -129,8 +129,8 @@ Partial Public Class frmGeneralInfo
             i = 0
             ' Tags are compared after Trim, so each schedule tag must sit alone on its line with
             ' no attributes. The indented XmlTextWriter output in GenerateFinalXML gives this
-            ' layout. The first schedule tag must be present.
-            Do Until Trim(InputFileHashTable(i)) = "<" & dsDll.Tables("Schedules").Rows(0).Item(strScheduleColumn).ToString & ">"
+            ' layout. The header ends at the first schedule tag that the file holds, or at its end.
+            Do Until Trim(InputFileHashTable(i)) = "<" & dsDll.Tables("Schedules").Rows(0).Item(strScheduleColumn).ToString & ">" Or dsDll.Tables("Schedules").Select(strScheduleColumn & " = '" & Trim(InputFileHashTable(i)).Trim("<"c, ">"c).Replace("'", "''") & "'").Length > 0 Or i = InputFileHashTable.Count
                 objWriter.WriteLine(InputFileHashTable(i))
                 i = i + 1
             Loop
@@ -153,6 +153,7 @@ Partial Public Class frmGeneralInfo
                         i = intOutput + 1
                     Else
                         ProgressBar1.Value = ProgressBar1.Value + 1
+                        If j = dsDll.Tables("Schedules").Rows.Count Then Exit For
                     End If
 
                 End If
@@ -343,6 +344,10 @@ EndOfSchedule:
                         objWriter.WriteLine(tableHashTable(intSrc))
                     Next
                     tableHashTable.Clear()
+                    If intOutput <> InputFileHashTable.Count - 3 And j = dsDll.Tables("Schedules").Rows.Count - 1 Then
+                        j = j - 1
+                        blnContOutside = True
+                    End If
                 End If
 EndLoop:
             Next

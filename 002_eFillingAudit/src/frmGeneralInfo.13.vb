@@ -167,7 +167,7 @@ Partial Public Class frmGeneralInfo
             MessageBox.Show("Evaluate Special Validation :-" & intI & ex.Message, strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
             ' On any error the sheet is re-protected and the Excel objects are released. Returning
             ' True makes the caller treat the check as failed.
-            objForm.Protect(strWSheetPwd)
+            If objForm IsNot Nothing Then objForm.Protect(strWSheetPwd)
             releaseObject(objForm)
             releaseObject(objWorkBook)
             releaseObject(objExcel)

@@ -187,11 +187,11 @@ FillFixedCell:
                                 strParentId = dvFixed(0)!DefaultValue.ToString
                                 strDummSheet = dvFixed(0)!ElementName.ToString
                                 dvUnique.RowFilter = strDummSheet & " ='" & strParentId & "'"
-                                ' j indexes the cell filter, so the Static lookup filter must be
-                                ' replaced by it before dvFixed(j) is read again.
-                                dvFixed.RowFilter = "ParentName = '" & dsDll.Tables("eFTAFixedDistinctParent").Rows(i)!ParentName.ToString & "' and Row <> 'Static'"
                                 objVariable = 0
                             End If
+                            ' j indexes the cell filter, so the Static lookup filter must be
+                            ' replaced by it, found or not, before dvFixed(j) is read again.
+                            dvFixed.RowFilter = "ParentName = '" & dsDll.Tables("eFTAFixedDistinctParent").Rows(i)!ParentName.ToString & "' and Row <> 'Static'"
                             If dvUnique.Count <= objVariable Then
                                 ' Leaves the cell loop, so the remaining cells of this parent are
                                 ' skipped when the table has no row at that index.
@@ -375,13 +375,13 @@ FixedCellDone:
                             If k = 0 Then
                                 ' The first sequence takes rows with Allowable and every later
                                 ' sequence takes rows without it.
-                                dvUnique.RowFilter = "Allowable <> '' or Allowable is not null"
+                                dvUnique.RowFilter = "Allowable <> '' and Allowable is not null"
                             Else
                                 dvUnique.RowFilter = "Allowable = '' or Allowable is  null"
                             End If
                         ElseIf dsDll.Tables("eFTAVariableDistinctParent").Rows(i)!ParentName.ToString() = "Form3cdProfGainsTax" Then
                             If k = 1 Then
-                                dvUnique.RowFilter = "NameOfParty <> '' or NameOfParty is not null"
+                                dvUnique.RowFilter = "NameOfParty <> '' and NameOfParty is not null"
                             End If
                         ElseIf dsDll.Tables("eFTAVariableDistinctParent").Rows(i)!ParentName.ToString() = "Form3cdTradeRawProdDet" Then
                             'Sandwich table: payer is parent table, other table is child table

@@ -80,10 +80,10 @@ Partial Public Class frmGeneralInfo
                     LastColumnOut = Val(dsDll.Tables(strTableName).Rows(i)("LastColumn").ToString)
                     If Not dsDll.Tables(strTableName).Rows(i)("LastRow").ToString = "" Then
                         ' LastRow counts rows from StartRow, so LastRow 20 with StartRow 10 gives
-                        ' a last sheet row of 29. When LastRow is blank, every row of the source
-                        ' table is allowed.
-                        LastRowOut = CInt(Val(dsDll.Tables(strTableName).Rows(i)("LastRow").ToString) + Val(StartRowInput) - 1)
-                    Else
+                        ' a last sheet row of 29, table row 27, and the limit 28 one past it. When
+                        ' LastRow is blank, every row of the source table is allowed.
+                        LastRowOut = CInt(Val(dsDll.Tables(strTableName).Rows(i)("LastRow").ToString) + Val(StartRowInput) - 2)
+                    ElseIf dsExcel.Tables.Contains(strValue) Then
                         LastRowOut = dsExcel.Tables(strValue).Rows.Count
                     End If
 
@@ -97,8 +97,8 @@ Partial Public Class frmGeneralInfo
                     If dvSheetNames.Count > 0 Then
                         LastColumn = Val(dvSheetNames(0)("LastColumn").ToString)
                         If Not dvSheetNames(0)("LastRow").ToString = "" Then
-                            LastRow = CInt(Val(dvSheetNames(0)("LastRow").ToString) + Val(StartRowOutput) - 1)
-                        Else
+                            LastRow = CInt(Val(dvSheetNames(0)("LastRow").ToString) + Val(StartRowOutput) - 2)
+                        ElseIf dsExcel.Tables.Contains(strValue) Then
                             LastRow = dsExcel.Tables(strValue).Rows.Count
                         End If
 
@@ -229,6 +229,7 @@ Partial Public Class frmGeneralInfo
                 Next
             Next
 
+            If Sheetcreated Then objWorksheet.Protect(strWSheetPwd)
             objWorkBook.Save()
             ProgressBar1.Visible = False
             lblStatus.Text = ""

@@ -54,14 +54,13 @@ Partial Public Class frmGeneralInfo
                         End Try
                         If blnIsSheetName Then
                             If strFixedVar = "F" Then
-                                ' Converts the column number to its letter by offset from "A", so
-                                ' 1 gives "A" and 3 gives "C1" here; this only covers columns 1 to
-                                ' 26.
-                                strCellValue = Chr(strColumns + 64) & 1
+                                ' Converts the column number to its letters, so 3 gives "C1" here
+                                ' and 27 gives "AA1".
+                                strCellValue = getColumnName(strColumns) & 1
                             ElseIf strFixedVar = "V" Then
                                 ' Variable sheets are checked one row above their data start row,
                                 ' so column 4 with start row 10 gives "D9".
-                                strCellValue = Chr(strColumns + 64) & CInt(strstartRow) - 1
+                                strCellValue = getColumnName(strColumns) & CInt(strstartRow) - 1
                             End If
                             Dim strval As String
                             Try

@@ -38,6 +38,7 @@ Partial Public Class frmGeneralInfo
                     ' consecutive rules on one sheet reuse the same COM object.
                     If blnIsSheetAssigned Then
                         If objSheet.Name.ToString <> strSheetname Then
+                            releaseObject(objSheet)
                             objSheet = CType(objWorkBook.Sheets(strSheetname), Excel.Worksheet)
                         End If
                     Else
@@ -49,7 +50,7 @@ Partial Public Class frmGeneralInfo
                         strExlValue = IIf(IsDBNull(objRange.Offset(0, 0).Value), "", objRange.Offset(0, 0).Value)
                         '====================================In case of Combo Value[]===================================
                         If strSplitData.Length = 2 Then
-                            If strExlValue <> "" Then
+                            If InStr(strExlValue, strSplitData(0)) > 0 Then
                                 strExlValue = strExlValue.Split(strSplitData(0))(Val(strSplitData(1)))
                             End If
                         End If
@@ -121,11 +122,12 @@ Partial Public Class frmGeneralInfo
                 intDefvalue = CInt(dvSheetName(i).Item("StartRow"))
                 count = CInt(dvSheetName(i).Item("Columns"))
                 intLastCol = CInt(dvSheetName(i).Item("LastColumn"))
-                ' With LastRow set, the last data row is LastRow + StartRow - 1. For example,
-                ' StartRow 5 and LastRow 100 give 104. Otherwise every row loaded into dsExcel is
-                ' scanned.
+                ' intSetData is one past the last dsExcel row scanned. With LastRow set, the last
+                ' data row is LastRow + StartRow - 1, at k = LastRow + StartRow - 3. For example,
+                ' StartRow 5 and LastRow 100 end at sheet row 104. Otherwise every row loaded into
+                ' dsExcel is scanned.
                 If Not IsDBNull(dvSheetName(i).Item("LastRow")) Then
-                    intSetData = Val(dvSheetName(i).Item("LastRow")) + intDefvalue - 1
+                    intSetData = Val(dvSheetName(i).Item("LastRow")) + intDefvalue - 2
                 Else
                     intSetData = dsExcel.Tables(dvSheetName(i).Item("SheetName").ToString).Rows.Count
 
@@ -196,7 +198,9 @@ Partial Public Class frmGeneralInfo
                             strExlValue = dsExcel.Tables(dvSheetName(i).Item("SheetName").ToString).Rows(k).Item(CInt(mColNo)).ToString
                             '====================================In case of Combo Value[]===================================
                             If strSplitData.Length = 2 Then
-                                strExlValue = strExlValue.Split(strSplitData(0))(Val(strSplitData(1)))
+                                If InStr(strExlValue, strSplitData(0)) > 0 Then
+                                    strExlValue = strExlValue.Split(strSplitData(0))(Val(strSplitData(1)))
+                                End If
                             End If
                             If UCase(strMandatory) = "TRUE" Or (UCase(strMandatory) <> "TRUE" And strExlValue <> "") Then
                                 Validation(CInt(dvVariableSheet(j).Item("SrNo").ToString), k + 2)

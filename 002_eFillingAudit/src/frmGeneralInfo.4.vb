@@ -23,6 +23,8 @@ Partial Public Class frmGeneralInfo
             If strErrMessage = "" Then
                 If UCase(strMandatory) = "TRUE" Then
                     strError = "Mandatory : Yes.  "
+                Else
+                    strError = ""
                 End If
 
                 If strWrongPattern <> "" Then

@@ -56,6 +56,7 @@ Partial Public Class frmGeneralInfo
                 End If
                 ' The length check runs before the range check. A value that is too long is
                 ' rejected before it is converted.
+                If (MinVal <> "" Or MaxVal <> "") And Not IsNumeric(StrbaseVal) Then Return False
                 If MinVal <> "" Then
                     If CDbl(StrbaseVal) < Val(MinVal) Then Return False
                 End If

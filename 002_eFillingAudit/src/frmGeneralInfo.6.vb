@@ -220,12 +220,13 @@ Partial Public Class frmGeneralInfo
                                 Else
                                     If Not UCase(dv(rCount)("Col").ToString) = "STATIC" Then
                                         ' SplitData has the form "separator~index". With "/~0" and
-                                        ' cell "12/AB", the element receives "12".
+                                        ' cell "12/AB", the element receives "12". If the cell lacks
+                                        ' the separator, the element is left unset.
                                         If InStr(dv(rCount)("SplitData").ToString, "~", CompareMethod.Text) > 0 Then
                                             strSplitData = dv(rCount)("SplitData").ToString.Split("~"c)
                                             ' Col is 1-based, hence the minus one.
                                             StrColName = dsExcel.Tables(dv(rCount)("SheetName").ToString).Rows(CInt(dv(rCount)("StartRow")) - 2 + l)(CInt(dv(rCount)("Col")) - 1).Split(strSplitData(0))
-                                            drGenrated.Item(dv(rCount)("ElementName")) = StrColName(Val(strSplitData(1)))
+                                            If StrColName.Length > 1 Then drGenrated.Item(dv(rCount)("ElementName")) = StrColName(Val(strSplitData(1)))
                                         Else
                                             If UCase(dv(rCount)("Validation").ToString) = "DATE" Then
                                                 If IsDate(dsExcel.Tables(dv(rCount)("SheetName").ToString).Rows(CInt(dv(rCount)("StartRow")) - 2 + l)(CInt(dv(rCount)("Col")) - 1)) Then
@@ -282,7 +283,7 @@ Partial Public Class frmGeneralInfo
                                     aryCopy = New DataView(dsDllCopy.Tables("ParentMapping"))
                                     aryCopy.RowFilter = "ChildName = '" & dsDll.Tables("eFilingMasterDistinctParent").Rows(i)("ParentName").ToString & "'"
                                     If aryCopy.Count > 0 Then
-                                        If UCase(dv(k)("Field1").ToString) = "EX" Or UCase(dv(k)("Field1").ToString) = "EX1" Then
+                                        If UCase(dv(StartLoop + k)("Field1").ToString) = "EX" Or UCase(dv(StartLoop + k)("Field1").ToString) = "EX1" Then
                                             ' The row count is taken before Rows.Add, so it equals
                                             ' the zero-based position of the new row.
                                             drGenrated(drGenrated.Table.Columns.Count - 1) = dsMain.Tables(dsDll.Tables("eFilingMasterDistinctParent").Rows(i)("ParentName").ToString).Rows.Count

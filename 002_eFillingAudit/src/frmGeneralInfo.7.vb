@@ -68,9 +68,9 @@ Partial Public Class frmGeneralInfo
                         Dim strArrErrRows() As String = dtTempView(i).Item("ErrRows").ToString.Split(","c)
                         dvSheetName.RowFilter = "Sheetname= '" & dtTempView(i).Item("SheetName").ToString.Replace("'", "''") & "'"
 
-                        ' Column letter is the one after the sheet's last data column, built from
-                        ' its character code: Columns = 3 gives 3 + 1 + 64 = 68, which is "D".
-                        colint = Convert.ToChar(CInt(dvSheetName(0).Item("Columns").ToString) + 1 + 64)
+                        ' Column letters of the one after the sheet's last data column: Columns = 3
+                        ' gives "D", and Columns = 26 gives "AA".
+                        colint = getColumnName(CInt(dvSheetName(0).Item("Columns").ToString) + 1)
                         colArinteger = CInt(dvSheetName(0).Item("Columns").ToString) + 1
                         HideUnhideColumn(xlsCel, xlsWSheet, _
                             colint & "1:" & colint & "65536", False)

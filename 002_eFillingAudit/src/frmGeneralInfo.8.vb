@@ -8,7 +8,7 @@ Partial Public Class frmGeneralInfo
 
         Dim blnNewTab As Boolean = False
         Dim blnStatic As Boolean = False
-        Dim intSkipRecordID As Integer = 0
+        Dim intSkipRecordID As Integer = -1
         Dim strSkipSheetName As String
 
         Try
@@ -66,27 +66,26 @@ Partial Public Class frmGeneralInfo
                                 ' The first ResetExcelSkip details record is skipped here. When
                                 ' the last record is reached, the loop rewinds and replays from it
                                 ' to the end.
-                                If dtTempView.Item(i).Item("Field1").ToString() = "ResetExcelSkip" And intSkipRecordID = 0 Then
+                                If dtTempView.Item(i).Item("Field1").ToString() = "ResetExcelSkip" And intSkipRecordID = -1 Then
                                     blnStatic = True
                                     intSkipRecordID = i
                                     GoTo NextRecord
                                 End If
                             End If
                             dvSheetName.RowFilter = "Sheetname= '" + dtTempView.Item(i).Item("SheetName").ToString & "'"
-                            ' Gives the letter of the column after the last data column. For
-                            ' example, Columns = 5 gives 5+1+64 = 70, which is "F". This holds
-                            ' only while Columns is at most 25.
-                            strSkipSheetName = Convert.ToChar(CInt(dvSheetName(0).Item("Columns").ToString) + 1 + 64)
+                            ' Gives the letters of the column after the last data column. For
+                            ' example, Columns = 5 gives "F", and Columns = 26 gives "AA".
+                            strSkipSheetName = getColumnName(CInt(dvSheetName(0).Item("Columns").ToString) + 1)
                             Call HideUnhideColumn(objRange, objWorksheet, strSkipSheetName + ":" + strSkipSheetName, True)
                             dvSheetName.RowFilter = ""
                         End If
                     End If
+NextRecord:
                     If i = dtTempView.Count - 1 And blnStatic = True Then
                         blnStatic = False
                         ' Next adds one, so processing resumes exactly at the skipped record.
                         i = intSkipRecordID - 1
                     End If
-NextRecord:
                 Next
                 objWorkBook.Save()
             End If

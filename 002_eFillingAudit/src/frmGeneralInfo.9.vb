@@ -150,7 +150,7 @@ Partial Public Class frmGeneralInfo
                                             Exit For
                                         End If
                                         If dtView(ruleIdx)("ConditionValue").ToString = "=""""" Then
-                                            If objoneCell.value.ToString = Nothing And dsExcel.Tables(dtView(ruleIdx)("LookupSheet").ToString).Rows(k).Item(CInt(dtView(ruleIdx)("LookupColumn").ToString) - 1).ToString = "" Then
+                                            If CStr(objoneCell.value) = Nothing And dsExcel.Tables(dtView(ruleIdx)("LookupSheet").ToString).Rows(k).Item(CInt(dtView(ruleIdx)("LookupColumn").ToString) - 1).ToString = "" Then
                                                 found = True
                                                 result = True
                                                 strError = dtView(ruleIdx)("Message").ToString
@@ -252,6 +252,10 @@ Partial Public Class frmGeneralInfo
                                             ' not evaluated.
                                             Exit For
                                         End If
+                                        strError = ""
+                                        strRowNo = ""
+                                        found = False
+                                        result = False
                                         Errorfound = False
                                         ' Every value in the anchor column, from Row down to the
                                         ' first blank, must appear in the lookup column. Each
@@ -360,7 +364,7 @@ Partial Public Class frmGeneralInfo
                                             strError = dtView(ruleIdx)("Message").ToString
                                             found = True
                                             result = True
-                                            strRowNo = CInt(dtView(ruleIdx)("Row").ToString) - 2
+                                            strRowNo = CInt(dtView(ruleIdx)("Row").ToString)
 
                                         End If
                                     End If

@@ -163,9 +163,9 @@ Partial Public Class frmMainForm
             For i = 0 To dsDll.Tables(strTableName).Rows.Count - 1
                 'if Element available in Line then perform loop and write element which need to add
                 If InStr(Trim(strInputLine), dsDll.Tables(strTableName).Rows(i).Item("LookUpafter").ToString, CompareMethod.Binary) > 0 Then
-                    ' Lines are copied through until one starts with InsertAfter, so every parent
-                    ' matched by LookUpafter must contain such a line.
-                    While Mid(Trim(strInputLine), 1, Trim(dsDll.Tables(strTableName).Rows(i).Item("InsertAfter").ToString).Length) <> Trim(dsDll.Tables(strTableName).Rows(i).Item("InsertAfter").ToString)
+                    ' Lines are copied through until one starts with InsertAfter, or to the end of
+                    ' the file when the parent has no such line.
+                    While Mid(Trim(strInputLine), 1, Trim(dsDll.Tables(strTableName).Rows(i).Item("InsertAfter").ToString).Length) <> Trim(dsDll.Tables(strTableName).Rows(i).Item("InsertAfter").ToString) And strInputLine IsNot Nothing
                         FileOut.WriteLine(strInputLine)
                         strInputLine = FileIn.ReadLine()
                     End While
@@ -330,10 +330,14 @@ Partial Public Class frmMainForm
             For i = 0 To dsDll.Tables(strTableName).Rows.Count - 1
                 'if Element available in Line then perform loop and write element which need to insert before
                 If InStr(Trim(strInputLine), dsDll.Tables(strTableName).Rows(i).Item("InsertBefore").ToString, CompareMethod.Binary) > 0 Then
-                    While Trim(strInputLine) <> dsDll.Tables(strTableName).Rows(i).Item("ElementStart").ToString
+                    While Trim(strInputLine) <> dsDll.Tables(strTableName).Rows(i).Item("ElementStart").ToString And strInputLine IsNot Nothing
                         strData = strData & vbCrLf & strInputLine
                         strInputLine = FileIn.ReadLine()
                     End While
+                    If strInputLine Is Nothing Then
+                        FileOut.WriteLine(strData)
+                        Exit For
+                    End If
                     While True 'repeat for multiple Element
                         While Trim(strInputLine) <> dsDll.Tables(strTableName).Rows(i).Item("ElementEnd").ToString
                             FileOut.WriteLine(strInputLine)
@@ -427,6 +431,8 @@ Partial Public Class frmMainForm
                                 strData = strData & vbCrLf & strInputLine
                                 XMLOrderingExtra(strData.Split(ControlChars.Cr), strWriter, i + 1, strTableName)
                                 blnretflag = True
+                            Else
+                                strWriter.WriteLine(strData)
                             End If
                             Exit For
                         End If

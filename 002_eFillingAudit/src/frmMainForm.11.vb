@@ -107,19 +107,18 @@ Partial Public Class frmMainForm
 
                             ElseIf dsMain.Tables("Form3cdDeprAllw").Columns(j).ColumnName = "Form3cdDeprAllw_Id" Then
                                 dvAdditions.RowFilter = "Form3cdDeprAllw_Id = " & dsMain.Tables("Form3cdDeprAllw").Rows(i)("Form3cdDeprAllw_Id")
-                                If dvAdditions.Count > 0 Then
-                                    ' Only the first addition row carrying the old id is moved
-                                    ' onto the merged row's id.
-                                    dvAdditions(0)("Form3cdDeprAllw_Id") = dvNewDepreciation(0)("Form3cdDeprAllw_Id")
-
-                                End If
+                                ' Every addition row carrying the old id is moved onto the merged
+                                ' row's id; each moved row leaves the view, so it is walked from
+                                ' the end.
+                                For intLinked As Integer = dvAdditions.Count - 1 To 0 Step -1
+                                    dvAdditions(intLinked)("Form3cdDeprAllw_Id") = dvNewDepreciation(0)("Form3cdDeprAllw_Id")
+                                Next
                                 dvAdditions.RowFilter = ""
 
                                 dvDeductions.RowFilter = "Form3cdDeprAllw_Id = " & dsMain.Tables("Form3cdDeprAllw").Rows(i)("Form3cdDeprAllw_Id")
-                                If dvDeductions.Count > 0 Then
-                                    dvDeductions(0)("Form3cdDeprAllw_Id") = dvNewDepreciation(0)("Form3cdDeprAllw_Id")
-
-                                End If
+                                For intLinked As Integer = dvDeductions.Count - 1 To 0 Step -1
+                                    dvDeductions(intLinked)("Form3cdDeprAllw_Id") = dvNewDepreciation(0)("Form3cdDeprAllw_Id")
+                                Next
                                 dvDeductions.RowFilter = ""
                             ElseIf dsMain.Tables("Form3cdDeprAllw").Columns(j).DataType.FullName = "System.Int64" Then
                                 If Not IsDBNull(dsMain.Tables("Form3cdDeprAllw").Rows(i)(j)) Then

@@ -39,7 +39,8 @@ Partial Public Class frmMainForm
             End While
             rdFinalFile.Close()
             inti = 0
-            Do Until Trim(hsLines(inti)) = "<" & dsDll.Tables("Schedules").Rows(0).Item(strScheduleColumn).ToString & ">"
+            ' The header ends at the first schedule that the file holds, or at its end.
+            Do Until Trim(hsLines(inti)) = "<" & dsDll.Tables("Schedules").Rows(0).Item(strScheduleColumn).ToString & ">" Or dsDll.Tables("Schedules").Select(strScheduleColumn & " = '" & Trim(hsLines(inti)).Trim("<"c, ">"c).Replace("'", "''") & "'").Length > 0 Or inti = hsLines.Count
 
                 ' For these forms and years, the header copy stops right after the root form
                 ' element's opening line, even if the first schedule tag has not been reached.
@@ -72,6 +73,8 @@ Partial Public Class frmMainForm
                         k = intRowTemp + 1
                     Else
                         ProgressBar1.Value = ProgressBar1.Value + 1
+                        ' Past the last schedule, with no repeat of it next, nothing is left.
+                        If j = dsDll.Tables("Schedules").Rows.Count Then Exit For
                     End If
 
                 End If
@@ -300,6 +303,10 @@ SkipSchedule:
                         wrtNewFile.WriteLine(hsSchedulesPart(inti))
                     Next
                     hsSchedulesPart.Clear()
+                    If intRowTemp <> hsLines.Count - 3 And j = dsDll.Tables("Schedules").Rows.Count - 1 Then
+                        j = j - 1
+                        blTempRepeat = True
+                    End If
                 End If
 
 

@@ -60,10 +60,10 @@ Partial Public Class frmMainForm
 
             For intCount = 0 To dvValidationFormula.Count - 1 Step 1
 
-                ' The first sheet "18" rule runs all six of them together. The next sheet "18" row
-                ' leaves the whole loop, so no rule after it in the view is evaluated.
+                ' The first sheet "18" rule runs all six of them together, so the later sheet "18"
+                ' rows are passed over and the rules after them still run.
                 If (dvValidationFormula(intCount)("SheetName").ToString = "18") And Sheet18Counter = True Then
-                    Exit For
+                    Continue For
                 ElseIf InStr(dvValidationFormula(intCount)("ValidationFormula").ToString, "@Row", CompareMethod.Text) > 0 Then
 
                     dtTempView.RowFilter = "SheetName ='" & dvValidationFormula(intCount)("ErrorSheetName").ToString & "' and Col = '" & dvValidationFormula(intCount)("Column").ToString & "'"
@@ -120,6 +120,11 @@ Partial Public Class frmMainForm
                                         ValidationErrorList(wSheet, constIntFormulaRow4, constIntFormulaCol4, arrColumn(4), arrError(4), Index2, 0)
                                         ValidationErrorList(wSheet, constIntFormulaRow5, constIntFormulaCol5, arrColumn(5), arrError(5), Index2, 0)
                                     End If
+                                    wSheet.Cells(constIntFormulaRow1, constIntFormulaCol1).Formula = ""
+                                    wSheet.Cells(constIntFormulaRow2, constIntFormulaCol2).Formula = ""
+                                    wSheet.Cells(constIntFormulaRow3, constIntFormulaCol3).Formula = ""
+                                    wSheet.Cells(constIntFormulaRow4, constIntFormulaCol4).Formula = ""
+                                    wSheet.Cells(constIntFormulaRow5, constIntFormulaCol5).Formula = ""
                                 End If
                             Else
                                 wSheet.Cells(constIntFormulaRow, constIntFormulaCol).Formula = "=" & Replace(dvValidationFormula(intCount)("ValidationFormula").ToString, "@Row", Index2 + 2, 1, -1, CompareMethod.Text)
@@ -201,9 +206,10 @@ Partial Public Class frmMainForm
 
             Next
             wSheet.Protect(strWSheetPwd)
+            releaseObject(wSheet)
         Catch ex As Exception
             MessageBox.Show("Evaluate Special Validation :-" & intCount & ex.Message, strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            wSheet.Protect(strWSheetPwd)
+            If wSheet IsNot Nothing Then wSheet.Protect(strWSheetPwd)
             releaseObject(wSheet)
             releaseObject(objWorkBook)
             releaseObject(objExcel)

@@ -182,7 +182,7 @@ Partial Public Class frmMainForm
                                         strName = Mid(strName, InStr(strName, ":", CompareMethod.Text) + 1)
                                         fldDuplicate.RowFilter = ""
 
-                                        If dvDummy.Table.Columns.Contains(strName) = False Then
+                                        If dsMain.Tables(strParentName).Columns.Contains(strName) = False Then
                                             Continue For
                                         End If
                                     Else
@@ -209,12 +209,12 @@ Partial Public Class frmMainForm
                                         TaxLiabitiesAmt = dvFixed.Item(0).Item("ElementName").ToString
 
                                         dvDummy.RowFilter = TaxLiabitiesAmt & " ='" & DefaultValue & "'"
-                                        ' The Static lookup changed dvFixed's filter, so it is put
-                                        ' back here before dvFixed.Item(j) is read again. Without
-                                        ' this, j would point into a different set of rows.
-                                        dvFixed.RowFilter = "ParentName = '" & dsDll.Tables("eFTAFixedDistinctParent").Rows(i).Item("ParentName").ToString & "' and Row <> 'Static'"
                                         x = 0
                                     End If
+                                    ' The Static lookup changed dvFixed's filter, so it is put
+                                    ' back here, found or not, before dvFixed.Item(j) is read
+                                    ' again. Without this, j would point into a different set of rows.
+                                    dvFixed.RowFilter = "ParentName = '" & dsDll.Tables("eFTAFixedDistinctParent").Rows(i).Item("ParentName").ToString & "' and Row <> 'Static'"
 
                                     ' Fewer records than the sequence asks for leaves the cell
                                     ' untouched.
@@ -424,14 +424,14 @@ Partial Public Class frmMainForm
                                     ' Sequence 0 takes rows with an Allowable value, and sequence
                                     ' 1 takes the rest.
                                     If slow = 0 Then
-                                        dvDummy.RowFilter = "Allowable <> '' or Allowable is not null"
+                                        dvDummy.RowFilter = "Allowable <> '' and Allowable is not null"
                                     Else
                                         dvDummy.RowFilter = "Allowable = '' or Allowable is  null"
                                     End If
 
                                 ElseIf dsMain.Tables("Form_Details").Rows(0).Item("AssessmentYear").ToString = "2013" And dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString = "Form3cdProfGainsTax" Then
                                     If slow = 1 Then
-                                        dvDummy.RowFilter = "NameOfParty <> '' or NameOfParty is not null"
+                                        dvDummy.RowFilter = "NameOfParty <> '' and NameOfParty is not null"
                                     ElseIf slow = 0 Then
                                         dvDummy.RowFilter = "NameOfParty = '' or NameOfParty is null"
                                     End If
@@ -620,9 +620,10 @@ LastRepeatSequence:
                         Next
                         If blnVariable Then
                             ' Used rows get -1 in the id column so that later ">=0" filters skip
-                            ' them. When the view's filter excludes -1, each assignment drops row
-                            ' 0 from the view, so the loop marks the first intActualCount rows one
+                            ' them. The view's filter excludes -1, so each assignment drops row 0
+                            ' from the view, and the loop marks the first intActualCount rows one
                             ' after another.
+                            If dvDummy.Table.Columns.Contains(strSlowString) Then dvDummy.RowFilter = strSlowString & " >=0"
                             For x = 0 To intActualCount - 1
                                 If dvDummy.Table.Columns.Contains(strSlowString) Then
                                     dvDummy(0).Item(strSlowString) = -1

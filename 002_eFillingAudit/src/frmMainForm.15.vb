@@ -127,10 +127,11 @@ Partial Public Class frmMainForm
                         StartRowSel = dsDll.Tables(strTable).Rows(i).Item("StartRow").ToString
                         HAvalue = Val(dsDll.Tables(strTable).Rows(i).Item("LastColumn").ToString)
                         If dsDll.Tables(strTable).Rows(i).Item("LastRow").ToString <> "" Then
-                            ' LastRow counts rows from StartRow. LastRow 20 with StartRow 6 gives
-                            ' 25. A blank LastRow means every row of the old sheet's table.
-                            elementCount = Val(dsDll.Tables(strTable).Rows(i).Item("LastRow").ToString) + Val(StartRowSel) - 1
-                        Else
+                            ' LastRow counts rows from StartRow. LastRow 20 with StartRow 6 ends at
+                            ' sheet row 25, table row 23, so the limit is 24, one past it. A blank
+                            ' LastRow means every row of the old sheet's table.
+                            elementCount = Val(dsDll.Tables(strTable).Rows(i).Item("LastRow").ToString) + Val(StartRowSel) - 2
+                        ElseIf dsExcel.Tables.Contains(strNewSheetName) Then
                             elementCount = dsExcel.Tables(strNewSheetName).Rows.Count
                         End If
 
@@ -145,8 +146,8 @@ Partial Public Class frmMainForm
                         If dgvSheetNames.Count > 0 Then
                             intCellCount = Val(dgvSheetNames(0).Item("LastColumn").ToString)
                             If dgvSheetNames(0).Item("LastRow").ToString <> "" Then
-                                intEndRow = Val(dgvSheetNames(0).Item("LastRow").ToString) + Val(sRowFilter) - 1
-                            Else
+                                intEndRow = Val(dgvSheetNames(0).Item("LastRow").ToString) + Val(sRowFilter) - 2
+                            ElseIf dsExcel.Tables.Contains(strNewSheetName) Then
                                 intEndRow = dsExcel.Tables(strNewSheetName).Rows.Count
                             End If
                         End If
@@ -261,9 +262,9 @@ line:
                     Next
                 End If
             Next
-            ' Protects the sheet still unprotected from the last write, then saves to the path it
-            ' was opened from.
-            objAuditWorkSheet.Protect(strWSheetPwd)
+            ' Protects the sheet still unprotected from the last write, if any, then saves to the
+            ' path it was opened from.
+            If objAuditWorkSheet IsNot Nothing Then objAuditWorkSheet.Protect(strWSheetPwd)
             objWorkBook.Save()
 
             ProgressBar1.Visible = False

@@ -62,7 +62,7 @@ Partial Public Class frmMainForm
                         ' SplitData "sep~n" keeps piece n of the value split on sep, e.g. "/~1"
                         ' turns "2012/13" into "13".
                         If strSplitData.Length = 2 Then
-                            If strExlValue <> "" Then
+                            If InStr(strExlValue, strSplitData(0)) > 0 Then
                                 strExlValue = strExlValue.Split(strSplitData(0))(Val(strSplitData(1)))
                             End If
                         End If
@@ -143,9 +143,9 @@ Partial Public Class frmMainForm
                 intToCol = dvSheetName.Item(i)("Columns")
                 intColumnIndex = dvSheetName.Item(i)("LastColumn")
                 If Not IsDBNull(dvSheetName.Item(i)("LastRow")) Then
-                    ' LastRow is a row count from StartRow, e.g. StartRow 5 and LastRow 10 give
-                    ' 14.
-                    lngToRowIndex = Val(dvSheetName.Item(i)("LastRow")) + lngFromRowIndex - 1
+                    ' LastRow is a row count from StartRow, e.g. StartRow 5 and LastRow 10 end at
+                    ' sheet row 14, index 12, so the scan stops before 13.
+                    lngToRowIndex = Val(dvSheetName.Item(i)("LastRow")) + lngFromRowIndex - 2
                 Else
                     ' Without LastRow, every row loaded for the sheet is scanned.
                     lngToRowIndex = dsExcel.Tables(dvSheetName.Item(i)("SheetName").ToString).Rows.Count
@@ -209,7 +209,7 @@ Partial Public Class frmMainForm
                             mColNo = mColNo - 1
                             strExlValue = dsExcel.Tables(dvSheetName.Item(i)("SheetName").ToString).Rows(lngRowIndex)(CInt(mColNo)).ToString
                             If strSplitData.Length = 2 Then
-                                If strExlValue <> "" Then
+                                If InStr(strExlValue, strSplitData(0)) > 0 Then
                                     strExlValue = strExlValue.Split(strSplitData(0))(Val(strSplitData(1)))
                                 End If
                             End If

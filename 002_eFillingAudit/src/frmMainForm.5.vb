@@ -86,6 +86,10 @@ Partial Public Class frmMainForm
                 End If
 
 
+                If (MinVal <> "" Or MaxVal <> "") And IsNumeric(StrbaseVal) = False Then
+                    Return False
+                End If
+
                 If MinVal <> "" Then
                     If CDbl(StrbaseVal) < Val(MinVal) Then
                         Return False

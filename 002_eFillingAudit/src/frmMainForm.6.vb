@@ -290,7 +290,7 @@ Partial Public Class frmMainForm
                                     Dim dvParentMapping As New DataView(dsDllCopy.Tables("ParentMapping"))
                                     dvParentMapping.RowFilter = "ChildName = '" & dsDll.Tables("eFilingMasterDistinctParent").Rows(i)("ParentName").ToString & "'"
                                     If dvParentMapping.Count > 0 Then
-                                        If UCase(x(k)("Field1").ToString) = "EX" Or UCase(x(k)("Field1").ToString) = "EX1" Then
+                                        If UCase(x(counter + k)("Field1").ToString) = "EX" Or UCase(x(counter + k)("Field1").ToString) = "EX1" Then
                                             ' Rows.Count is read before the Add below, so it
                                             ' equals the new row's zero-based index. With two rows
                                             ' present, the link gets 2.

@@ -65,8 +65,8 @@ Partial Public Class frmMainForm
                         Dim strRows() As String = dtTempView(i)("ErrRows").ToString.Split(",")
                         dvSheetName.RowFilter = "Sheetname= '" & dtTempView(i)("SheetName").ToString & "'"
                         ' The error column sits one to the right of the data, e.g. Columns = 5
-                        ' gives Chr(70) = "F". Columns must be 25 or less to give one letter.
-                        Dim strCols As String = Convert.ToChar(CInt(dvSheetName(0)("Columns").ToString) + 1 + 64)
+                        ' gives "F", and Columns = 26 gives "AA".
+                        Dim strCols As String = getColumnName(CInt(dvSheetName(0)("Columns").ToString) + 1)
                         Dim strNCols As String = CInt(dvSheetName(0)("Columns").ToString) + 1
                         HideUnhideColumn(objRange, objWSheet, strCols & "1:" & strCols & "65536", False)
                         ' The heading merges the four rows above StartRow, e.g. StartRow 10 gives

@@ -13,7 +13,7 @@ Partial Public Class frmMainForm
         Dim SheetWithComments As Boolean
         Dim blnSheetFlag As Boolean = False
         Dim ExlRange As Object
-        Dim intSheetStartInd As Integer = 0
+        Dim intSheetStartInd As Integer = -1
         Try
             dtTempView.RowFilter = "SheetName <> '' and SheetName is not null and Row <> 'Static'"
             ' The reset runs and saves only when ErrorSummary is the first sheet, where
@@ -74,7 +74,7 @@ Partial Public Class frmMainForm
                                 ' The first ResetExcelSkip details row is put off until every
                                 ' other row has been handled. Its index is kept so the loop can
                                 ' come back to it.
-                                If dtTempView.Item(i)("Field1").ToString = "ResetExcelSkip" And intSheetStartInd = 0 Then
+                                If dtTempView.Item(i)("Field1").ToString = "ResetExcelSkip" And intSheetStartInd = -1 Then
                                     SheetWithComments = True
                                     intSheetStartInd = i
                                     GoTo NextRow
@@ -85,10 +85,9 @@ Partial Public Class frmMainForm
                             ' literal.
                             dvSheetName.RowFilter = "Sheetname= '" & dtTempView.Item(i)("SheetName").ToString.Replace("'", "''") & "'"
                             Dim Col1 As String
-                            ' Turns the sheet's column count into the letter of the next column.
-                            ' For example, 5 + 1 + 64 = 70 gives "F". A single letter only reaches
-                            ' "Z", so this works for counts up to 25.
-                            Col1 = Convert.ToChar(CInt(dvSheetName.Item(0)("Columns").ToString) + 1 + 64)
+                            ' Turns the sheet's column count into the letters of the next column.
+                            ' For example, 5 gives "F", and 26 gives "AA".
+                            Col1 = getColumnName(CInt(dvSheetName.Item(0)("Columns").ToString) + 1)
                             HideUnhideColumn(ExlRange, wsheet, Col1 & ":" & Col1, True)
                             ' The filter is cleared so later lookups see every sheet again.
                             dvSheetName.RowFilter = ""
@@ -99,6 +98,7 @@ Partial Public Class frmMainForm
                     End If
                     'End Change Added
 
+NextRow:
                     'Changed on 26-Oct-2010
                     If i = dtTempView.Count - 1 And SheetWithComments = True Then
                         SheetWithComments = False
@@ -107,9 +107,6 @@ Partial Public Class frmMainForm
                         ' 38, so they are not reset twice.
                         i = intSheetStartInd - 1
                     End If
-
-NextRow:
-                    'Changed on 26-Oct-2010
 
                 Next
                 objWorkBook.Save()

@@ -130,8 +130,9 @@ Partial Public Class frmMainForm
                         ' match here. A failed numeric comparison carries the "@@" suffix and
                         ' never matches, so the rule is skipped. For example, ConditionValue
                         ' ">=18" with a cell of 16 gives "16@@" against "16", which does not
-                        ' match; with a cell of 20 it gives "20", which matches.
-                        If (rngc.value.ToString = theConditionValue) Then
+                        ' match; with a cell of 20 it gives "20", which matches. CStr reads the
+                        ' cell as the assignments above did, and an empty cell as "".
+                        If (CStr(rngc.value) = theConditionValue) Then
                             rngL = CType(oWkshtLookUp.Cells(CInt(dvtemp(idx).Item("LookupRow").ToString), CInt(dvtemp(idx).Item("LookupColumn").ToString)), Excel.Range)
                             If (dvtemp(idx).Item("Expression").ToString = "=""""") Then
                                 If (dvtemp(idx).Item("LogicalCondition").ToString = "Details") Then
@@ -150,7 +151,7 @@ Partial Public Class frmMainForm
                                         ElseIf dvtemp(idx).Item("ConditionValue").ToString = "=""""" Then
                                             ' The rule fails when both this sheet's cell and the
                                             ' lookup cell are empty.
-                                            If rngc.value.ToString = Nothing And dsExcel.Tables(dvtemp(idx).Item("LookupSheet").ToString).Rows(m).Item(CInt(dvtemp(idx).Item("LookupColumn").ToString) - 1).ToString = "" Then
+                                            If CStr(rngc.value) = Nothing And dsExcel.Tables(dvtemp(idx).Item("LookupSheet").ToString).Rows(m).Item(CInt(dvtemp(idx).Item("LookupColumn").ToString) - 1).ToString = "" Then
                                                 blnerr = True
                                                 blnLErr = True
                                                 strErrDetails = dvtemp(idx).Item("Message").ToString
@@ -267,6 +268,10 @@ Partial Public Class frmMainForm
                                             ' blnLErr False, so nothing is recorded for the group.
                                             GoTo GroupDone
                                         End If
+                                        strErrDetails = ""
+                                        strErrRows = ""
+                                        blnerr = False
+                                        blnLErr = False
                                         Dim lblnNotExists As Boolean
                                         lblnNotExists = False
                                         ' Walks this sheet's Column from Row down to its first
@@ -378,7 +383,7 @@ Partial Public Class frmMainForm
                                             strErrDetails = dvtemp(idx).Item("Message").ToString
                                             blnerr = True
                                             blnLErr = True
-                                            strErrRows = CInt(dvtemp(idx).Item("Row").ToString) - 2
+                                            strErrRows = CInt(dvtemp(idx).Item("Row").ToString)
                                         End If
                                     End If
                                 End If

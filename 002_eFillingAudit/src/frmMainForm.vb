@@ -412,9 +412,9 @@ Partial Public Class frmMainForm
                             ' workbook invalid; the probe is the last column's heading cell.
                             varobjSheetNameF = objWorkBook.Worksheets(drSheet(0).ToString)
                             If drSheet(3).ToString = "F" Then
-                                strCellValue = Chr(drSheet(2) + 64) & 1
+                                strCellValue = getColumnName(drSheet(2)) & 1
                             ElseIf drSheet(3).ToString = "V" Then
-                                strCellValue = Chr(drSheet(2) + 64) & CInt(drSheet(5)) - 1
+                                strCellValue = getColumnName(drSheet(2)) & CInt(drSheet(5)) - 1
                             End If
                             Dim strval As String = varobjSheetNameF.Range(strCellValue).value
                         Catch ex As Exception

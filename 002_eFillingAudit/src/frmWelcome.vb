@@ -195,7 +195,7 @@ Public Class frmWelcome
 
             ProgressBar1.Visible = True
 
-            GetFile("http://www.tellania.example/downloads/eFilingAuditUpgrade1617.exe", "000000", "1617", "C:\eFilingTaxAudit1617\Upgrade\eFilingAuditUpgrade1617.exe")
+            GetFile("https://www.tellania.example/downloads/eFilingAuditUpgrade1617.exe", "000000", "1617", "C:\eFilingTaxAudit1617\Upgrade\eFilingAuditUpgrade1617.exe")
 
             cmdDownload.Enabled = True
 
@@ -205,6 +205,9 @@ Public Class frmWelcome
 
         Catch ex As Exception
 
+            cmdDownload.Enabled = True
+
+            ProgressBar1.Visible = False
 
             MessageBox.Show(ex.Message, strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
 
