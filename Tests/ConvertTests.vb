@@ -39,9 +39,8 @@ Public Class ConvertTests
         Assert.Equal({"Please select the XML file."}, Answering(Sub() ClickOnTab(frm.TabPage7, frm.btnCreateExcel)))
     End Sub
 
-    <Fact>
-    Public Sub APreviousYearsWorkbookMovesIntoTheNewTemplate()
-        Dim strOld As String = Path.Combine(Path.GetTempPath(), "efa-" & Guid.NewGuid().ToString("N") & ".xls")
+    ''' <summary>A 2015-16 workbook with two book profit items, moved by Get New Excel; its messages.</summary>
+    Private Function MovePreviousYearsWorkbook(ByVal strOld As String) As List(Of String)
         Dim wbOld As New HSSFWorkbook()
         Dim general = wbOld.CreateSheet("Form29B")
         general.CreateRow(0).CreateCell(0).SetCellValue("Form 29B, assessment year 2015-16")
@@ -67,7 +66,14 @@ Public Class ConvertTests
         frm.txtOlderExcelFile.Text = strOld
         CommonModule.strOlderExcelPath = strOld
 
-        Dim texts As List(Of String) = Answering(Sub() ClickOnTab(frm.TabPage1, frm.cmdGetNewExcel))
+        Return Answering(Sub() ClickOnTab(frm.TabPage1, frm.cmdGetNewExcel))
+    End Function
+
+    <Fact>
+    Public Sub APreviousYearsWorkbookMovesIntoTheNewTemplate()
+        Dim strOld As String = Path.Combine(Path.GetTempPath(), "efa-" & Guid.NewGuid().ToString("N") & ".xls")
+
+        Dim texts As List(Of String) = MovePreviousYearsWorkbook(strOld)
 
         Dim strNew As String = Path.ChangeExtension(strOld, Nothing) & "_2016-17.xls"
         Assert.Equal({"Excel file created: " & strNew}, texts)
@@ -75,6 +81,18 @@ Public Class ConvertTests
         Assert.Equal({"AABCS1234K", "Old Name Limited", "", "Foreign", "Mauritius"}, {TextAt(wb, "PartA!B2"), TextAt(wb, "PartA!B3"), TextAt(wb, "PartA!B4"), TextAt(wb, "PartA!B5"), TextAt(wb, "PartA!B7")})
         Assert.Equal(New Date(2001, 1, 2), CellAt(wb, "PartA!B6").DateCellValue.Value)
         Assert.Equal({"Item 5", "Addition", "5000", "Item 6", "6000", ""}, {TextAt(wb, "BookProfit!A5"), TextAt(wb, "BookProfit!B5"), TextAt(wb, "BookProfit!C5"), TextAt(wb, "BookProfit!A6"), TextAt(wb, "BookProfit!C6"), TextAt(wb, "BookProfit!A7")})
+    End Sub
+
+    <Fact>
+    Public Sub AnOldSheetWithLastRowMovesToItsLastRowOnly()
+        Dim strOld As String = Path.Combine(Path.GetTempPath(), "efa-" & Guid.NewGuid().ToString("N") & ".xls")
+
+        Using New RulesChange("UPDATE ExcelVersion SET LastRow = 1 WHERE SheetName = 'BookProfitItems'")
+            MovePreviousYearsWorkbook(strOld)
+        End Using
+
+        Dim wb = Open(Path.ChangeExtension(strOld, Nothing) & "_2016-17.xls")
+        Assert.Equal({"Item 5", ""}, {TextAt(wb, "BookProfit!A5"), TextAt(wb, "BookProfit!A6")})
     End Sub
 
     <Fact>

@@ -51,4 +51,26 @@ Public Class GeneralInfoTests
         Assert.Contains("valid PAN", CommentAt(wb, "PartA!B2"))
         Assert.Equal("1", ErrorSummary(wb)("PartA"))
     End Sub
+
+    <Fact>
+    Public Sub ADetailSheetWithLastRowIsScannedToItsLastRowOnly()
+        Dim strPath As String = CopyOfSample("BookProfit!C7", "many")
+
+        Using New RulesChange("UPDATE SheetNames SET LastRow = 2 WHERE SheetName = 'BookProfit'")
+            Assert.DoesNotContain(CreateXml(strPath), Function(t) t.StartsWith("Errors were found"))
+        End Using
+
+        Assert.Null(ErrorSummary(Open(strPath)))
+    End Sub
+
+    <Fact>
+    Public Sub AnEmptyCellOfASplitColumnIsMarkedAsMandatory()
+        Dim strPath As String = CopyOfSample("BookProfit!B6", Nothing)
+
+        Using New RulesChange("UPDATE eFilingMaster SET SplitData = '-~1' WHERE SrNo = 10")
+            Assert.Contains(CreateXml(strPath), Function(t) t.StartsWith("Errors were found"))
+        End Using
+
+        Assert.StartsWith("Column No. 2 : Mandatory : Yes.", TextAt(Open(strPath), "BookProfit!D6"))
+    End Sub
 End Class

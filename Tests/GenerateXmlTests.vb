@@ -68,4 +68,29 @@ Public Class GenerateXmlTests
         Assert.Contains("Error found in XML File. Do you want to open the error File?", texts)
         Assert.Contains("CountryOfResidence", File.ReadAllText(Path.Combine(ProgramFolder, "Error.txt")))
     End Sub
+
+    ''' <summary>A first schedule, or a nillable element's anchor, that the written file lacks.</summary>
+    <Theory>
+    <InlineData("INSERT INTO Schedules VALUES (0, 'Missing')")>
+    <InlineData("INSERT INTO NillableElements2 VALUES (2, '<BookProfit>', '<Missing>', '<Other>', '<Other />')")>
+    Public Sub ARuleForAnElementTheFileLacksIsPassedOver(ByVal strSql As String)
+        Dim bookProfit As XElement
+        Using New RulesChange(strSql)
+            bookProfit = XmlOfSample().Root.Element("F29B").Element("BookProfit")
+        End Using
+
+        Assert.Equal({"TotalBookProfit", "BookProfitItem", "BookProfitItem", "BookProfitItem", "TaxPayable"}, bookProfit.Elements().Select(Function(x) x.Name.LocalName))
+    End Sub
+
+    <Fact>
+    Public Sub ALastListedScheduleBeforeTheEndOfTheFileEndsTheOrdering()
+        Dim texts As List(Of String)
+        Using New RulesChange("DELETE FROM Schedules WHERE SrNo = 3", "DELETE FROM XMLOrdering1")
+            texts = CreateXml(CopyOfSample())
+        End Using
+
+        ' Verification is then in no schedule, so the schema finds it missing.
+        Assert.Contains("Error found in XML File. Do you want to open the error File?", texts)
+        Assert.Contains("Verification", File.ReadAllText(Path.Combine(ProgramFolder, "Error.txt")))
+    End Sub
 End Class

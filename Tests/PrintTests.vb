@@ -97,6 +97,30 @@ Public Class PrintTests
     End Sub
 
     <Fact>
+    Public Sub A29BXmlWithMoreTablesThanItsTemplatePrintsTheTablesItKnows()
+        CreateXml(CopyOfSample())
+        Dim strXml As String = File.ReadAllText(Path.Combine(ProgramFolder, "Sample Industries Limited", "AABCS1234K_29B_1617.xml"))
+
+        Assert.Equal("clicked", Print(TestFile(strXml.Replace("</Verification>", "</Verification><Note><Text>x</Text></Note>"))))
+
+        Assert.Equal("AABCS1234K", ReportData().Tables("CompanyDetails").Rows(0)("PAN"))
+    End Sub
+
+    <Fact>
+    Public Sub A3CEBWhoseAnnexureClosesOnAnotherElementsLineIsStillPrinted()
+        Dim strXml As String = TestFile(
+            "<ITR xmlns:ns2=""urn:f3ceb"">" & vbLf &
+            "  <ns2:F3CEB>" & vbLf &
+            "    <ns2:Form_Details><ns2:AssessmentYear>2016</ns2:AssessmentYear></ns2:Form_Details>" & vbLf &
+            "    <ns2:Annexure>" & vbLf & "      <ns2:SectionCode>92C</ns2:SectionCode>" & vbLf & "      <ns2:Amount>1000</ns2:Amount></ns2:Annexure>" & vbLf &
+            "  </ns2:F3CEB>" & vbLf & "</ITR>")
+
+        Assert.Equal("clicked", Print(strXml))
+
+        Assert.Equal("92C", ReportData().Tables("Annexure").Rows(0)("SectionCode1"))
+    End Sub
+
+    <Fact>
     Public Sub PrintWithNoFileChosenIsRefused()
         Assert.Equal("clicked|Please select the XML file", Print(""))
     End Sub

@@ -23,8 +23,6 @@ Partial Public Class frmGeneralInfo
             If strErrMessage = "" Then
                 If UCase(strMandatory) = "TRUE" Then
                     strError = "Mandatory : Yes.  "
-                Else
-                    strError = ""
                 End If
 
                 If strWrongPattern <> "" Then

@@ -117,7 +117,7 @@ Partial Public Class frmGeneralInfo
                                 dvSheetName.RowFilter = "SheetName = '" & dv(StartLoop + k)("SheetName").ToString & "'"
                                 If IsDBNull(dvSheetName(0)("LastRow")) = False Then
                                     intLastrow = Val(dvSheetName(0)("LastRow"))
-                                    intDetailsCount = intLastrow
+                                    intDetailsCount = intLastrow - 1
                                 End If
                                 dvSheetName.RowFilter = ""
 

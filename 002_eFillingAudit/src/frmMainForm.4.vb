@@ -19,8 +19,6 @@ Partial Public Class frmMainForm
             If strErrMessage = "" Then
                 If UCase(strMandatory) = "TRUE" Then
                     strError = "Mandatory : Yes.  "
-                Else
-                    strError = ""
                 End If
                 If strWrongPattern <> "" Then
                     strError &= strWrongPattern

@@ -118,9 +118,9 @@ Partial Public Class frmMainForm
                                 dvSheetName.RowFilter = "SheetName = '" & x(counter + k)("SheetName").ToString & "'"
                                 If Not IsDBNull(dvSheetName(0)("LastRow")) Then
                                     ' LastRow, when set for the sheet, replaces the row count
-                                    ' taken from the sheet.
+                                    ' taken from the sheet; m is the last row's 0-based offset.
                                     m1 = Val(dvSheetName(0)("LastRow"))
-                                    m = m1
+                                    m = m1 - 1
                                 End If
                                 dvSheetName.RowFilter = ""
                                 If m < 0 Then
