@@ -58,6 +58,11 @@ Public Class ConvertTests
             row.CreateCell(1).SetCellValue("Addition")
             row.CreateCell(2).SetCellValue(1000.0 * r)
         Next
+        Return MoveWorkbook(wbOld, strOld)
+    End Function
+
+    ''' <summary>Writes the older workbook to strOld and moves it by Get New Excel; its messages.</summary>
+    Private Function MoveWorkbook(ByVal wbOld As HSSFWorkbook, ByVal strOld As String) As List(Of String)
         Using fs As New FileStream(strOld, FileMode.Create)
             wbOld.Write(fs)
         End Using
@@ -93,6 +98,23 @@ Public Class ConvertTests
 
         Dim wb = Open(Path.ChangeExtension(strOld, Nothing) & "_2016-17.xls")
         Assert.Equal({"Item 5", ""}, {TextAt(wb, "BookProfit!A5"), TextAt(wb, "BookProfit!A6")})
+    End Sub
+
+    <Fact>
+    Public Sub AnEmptyPreviousYearsWorkbookGivesTheTemplateUnchanged()
+        Dim strOld As String = Path.Combine(Path.GetTempPath(), "efa-" & Guid.NewGuid().ToString("N") & ".xls")
+        Dim wbOld As New HSSFWorkbook()
+        Dim general = wbOld.CreateSheet("Form29B")
+        general.CreateRow(0).CreateCell(0).SetCellValue("Form 29B, assessment year 2015-16")
+        For Each strLabel As String In {"Particulars", "PAN", "Name", "Status", "Incorporated", "Country"}
+            general.CreateRow(general.LastRowNum + 1).CreateCell(0).SetCellValue(strLabel)
+        Next
+        general.GetRow(1).CreateCell(1).SetCellValue("Value")
+        wbOld.CreateSheet("BookProfitItems").CreateRow(0).CreateCell(0).SetCellValue("Items of book profit")
+
+        Dim texts As List(Of String) = MoveWorkbook(wbOld, strOld)
+
+        Assert.Equal({"Excel file created: " & Path.ChangeExtension(strOld, Nothing) & "_2016-17.xls"}, texts)
     End Sub
 
     <Fact>

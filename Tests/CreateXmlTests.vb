@@ -59,6 +59,21 @@ Public Class CreateXmlTests
     End Sub
 
     <Fact>
+    Public Sub ADetailRowWhoseResetIsPutOffIsResetWhenItComesFirst()
+        Dim strPath As String = CopyOfSample("BookProfit!C6", "many")
+
+        Using New RulesChange("UPDATE eFilingMaster SET OrderNo = 0, Field1 = 'ResetExcelSkip' WHERE SrNo = 11")
+            CreateXml(strPath)
+            Change(strPath, Sub(wb) CellAt(wb, "BookProfit!C6").SetCellValue(1000.0))
+            CreateXml(strPath)
+        End Using
+
+        Dim wbResult = Open(strPath)
+        Assert.Null(ErrorSummary(wbResult))
+        Assert.Equal("", TextAt(wbResult, "BookProfit!D6"))
+    End Sub
+
+    <Fact>
     Public Sub AWorkbookOfAnotherYearIsRefused()
         Dim strPath As String = CopyOfSample("PartA!B4", "2015-16")
 
