@@ -292,8 +292,9 @@ Public Class efilling
 
     ''' <summary>
     ''' This works line by line. The Annexure and ListAssociatedEnterprises tags must each sit alone
-    ''' on a line; a closing tag that does not leaves the renaming on to the end of the file. The renamed tags must match the column names in XmlData3CEB.sys, because only
-    ''' matching columns are copied.
+    ''' on a line; a closing tag that does not leaves the renaming on to the end of the file. The
+    ''' renamed tags must match the column names in XmlData3CEB.sys, because only matching columns
+    ''' are copied.
     ''' </summary>
     Private Sub ManupulateXMlForSectionCode(ByVal strInputFile As String, ByVal strOutputFile As String)
         Dim strRecord As String

@@ -213,7 +213,8 @@ Partial Public Class frmMainForm
                                     End If
                                     ' The Static lookup changed dvFixed's filter, so it is put
                                     ' back here, found or not, before dvFixed.Item(j) is read
-                                    ' again. Without this, j would point into a different set of rows.
+                                    ' again. Without this, j would point into a different set of
+                                    ' rows.
                                     dvFixed.RowFilter = "ParentName = '" & dsDll.Tables("eFTAFixedDistinctParent").Rows(i).Item("ParentName").ToString & "' and Row <> 'Static'"
 
                                     ' Fewer records than the sequence asks for leaves the cell

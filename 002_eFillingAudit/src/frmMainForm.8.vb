@@ -107,6 +107,7 @@ NextRow:
                         ' 38, so they are not reset twice.
                         i = intSheetStartInd - 1
                     End If
+                    'Changed on 26-Oct-2010
 
                 Next
                 objWorkBook.Save()
