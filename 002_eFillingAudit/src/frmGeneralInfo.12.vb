@@ -130,7 +130,7 @@ Partial Public Class frmGeneralInfo
             ' Tags are compared after Trim, so each schedule tag must sit alone on its line with
             ' no attributes. The indented XmlTextWriter output in GenerateFinalXML gives this
             ' layout. The header ends at the first schedule tag that the file holds, or at its end.
-            Do Until Trim(InputFileHashTable(i)) = "<" & dsDll.Tables("Schedules").Rows(0).Item(strScheduleColumn).ToString & ">" Or dsDll.Tables("Schedules").Select(strScheduleColumn & " = '" & Trim(InputFileHashTable(i)).Trim("<"c, ">"c).Replace("'", "''") & "'").Length > 0 Or i = InputFileHashTable.Count
+            Do Until dsDll.Tables("Schedules").Select(strScheduleColumn & " = '" & Trim(InputFileHashTable(i)).Trim("<"c, ">"c).Replace("'", "''") & "'").Length > 0 Or i = InputFileHashTable.Count
                 objWriter.WriteLine(InputFileHashTable(i))
                 i = i + 1
             Loop

@@ -40,7 +40,7 @@ Partial Public Class frmMainForm
             rdFinalFile.Close()
             inti = 0
             ' The header ends at the first schedule that the file holds, or at its end.
-            Do Until Trim(hsLines(inti)) = "<" & dsDll.Tables("Schedules").Rows(0).Item(strScheduleColumn).ToString & ">" Or dsDll.Tables("Schedules").Select(strScheduleColumn & " = '" & Trim(hsLines(inti)).Trim("<"c, ">"c).Replace("'", "''") & "'").Length > 0 Or inti = hsLines.Count
+            Do Until dsDll.Tables("Schedules").Select(strScheduleColumn & " = '" & Trim(hsLines(inti)).Trim("<"c, ">"c).Replace("'", "''") & "'").Length > 0 Or inti = hsLines.Count
 
                 ' For these forms and years, the header copy stops right after the root form
                 ' element's opening line, even if the first schedule tag has not been reached.
