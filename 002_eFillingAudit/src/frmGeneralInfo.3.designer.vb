@@ -1,4 +1,0 @@
-Partial Class frmGeneralInfo
-    Inherits System.Windows.Forms.Form
-
-End Class
