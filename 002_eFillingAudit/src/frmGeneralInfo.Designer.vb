@@ -1124,7 +1124,7 @@ Partial Class frmGeneralInfo
     Me.lblRegkey.ForeColor = System.Drawing.Color.Black
     Me.lblRegkey.Location = New System.Drawing.Point(8, 353)
     Me.lblRegkey.Name = "lblRegkey"
-    Me.lblRegkey.Size = New System.Drawing.Size(constIntFormulaCol, 15)
+    Me.lblRegkey.Size = New System.Drawing.Size(100, 15)
     Me.lblRegkey.TabIndex = 215
     Me.lblRegkey.Text = "Registration Key"
     '

@@ -225,7 +225,7 @@ Partial Public Class frmGeneralInfo
         dtaTemp.Dispose()
         dsTemp.Dispose()
 
-        dgExcelDetails.Columns(0).MinimumWidth = constIntFormulaCol
+        dgExcelDetails.Columns(0).MinimumWidth = 100
         dgExcelDetails.Columns(0).AutoSizeMode = DataGridViewAutoSizeColumnMode.AllCells
         dgExcelDetails.Columns(0).SortMode = DataGridViewColumnSortMode.NotSortable
         dgExcelDetails.Columns(1).MinimumWidth = 275
@@ -464,7 +464,7 @@ Partial Public Class frmGeneralInfo
             strPnValue = "eFTA"
         End If
         Process.Start("http://www.vendor-cs.example/cusregtion/customerregistration.aspx?donProduct=" & strPnValue & "&pn=" & strPnValue & "&FY=1617&SRNo=" & strDogSrNo)
-        Thread.Sleep(constIntFormulaRow)
+        Thread.Sleep(2000)
         lblRegkey.Visible = True
         txtRegistrationKey.Visible = True
         btnRegister.Visible = True

@@ -441,7 +441,7 @@ EndLoop:
         objReaderFinal.Close()
         File.Delete(strAppPath & "\" & strTempFileName)
         ' CopyDataToDatatable leaves Maximum at the parent count, which may be below 25.
-        ProgressBar1.Maximum = constIntFormulaCol
+        ProgressBar1.Maximum = 100
         ProgressBar1.Value = 25
 
         Dim objReadSch As StreamReader
@@ -459,7 +459,7 @@ EndLoop:
 
         ' XMLOrdering leaves Maximum at the schedule count. Maximum must be reset before Value is
         ' set to 50, because a Value above Maximum throws.
-        ProgressBar1.Maximum = constIntFormulaCol
+        ProgressBar1.Maximum = 100
         ProgressBar1.Value = 50
         InsertNillableElements(strFilePath & "\TempXMLFINALOrdering.xml", strFilePath & "\" & strFileName, "NillableElements2")
         If strFormNo = "3CEB" Then

@@ -285,7 +285,7 @@ Partial Class frmMainForm
         Me.cmbFormNo.Font = New System.Drawing.Font("Arial", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.cmbFormNo.Location = New System.Drawing.Point(142, 68)
         Me.cmbFormNo.Name = "cmbFormNo"
-        Me.cmbFormNo.Size = New System.Drawing.Size(constIntFormulaCol1, 23)
+        Me.cmbFormNo.Size = New System.Drawing.Size(101, 23)
         Me.cmbFormNo.TabIndex = 227
         '
         'dtpDate
@@ -293,7 +293,7 @@ Partial Class frmMainForm
         Me.dtpDate.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
         Me.dtpDate.Location = New System.Drawing.Point(142, 114)
         Me.dtpDate.Name = "dtpDate"
-        Me.dtpDate.Size = New System.Drawing.Size(constIntFormulaCol1, 20)
+        Me.dtpDate.Size = New System.Drawing.Size(101, 20)
         Me.dtpDate.TabIndex = 229
         '
         'lblFormNo
@@ -362,7 +362,7 @@ Partial Class frmMainForm
         Me.btnPrint.FlatAppearance.BorderSize = 0
         Me.btnPrint.Font = New System.Drawing.Font("Arial", 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.btnPrint.ForeColor = System.Drawing.Color.Black
-        Me.btnPrint.Location = New System.Drawing.Point(676, constIntFormulaCol1)
+        Me.btnPrint.Location = New System.Drawing.Point(676, 101)
         Me.btnPrint.Name = "btnPrint"
         Me.btnPrint.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.btnPrint.Size = New System.Drawing.Size(87, 34)
@@ -428,7 +428,7 @@ Partial Class frmMainForm
         Me.cmbAY3.Font = New System.Drawing.Font("Arial", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.cmbAY3.Location = New System.Drawing.Point(111, 41)
         Me.cmbAY3.Name = "cmbAY3"
-        Me.cmbAY3.Size = New System.Drawing.Size(constIntFormulaCol1, 23)
+        Me.cmbAY3.Size = New System.Drawing.Size(101, 23)
         Me.cmbAY3.TabIndex = 241
         '
         'btnBrowseExcelComment
@@ -463,7 +463,7 @@ Partial Class frmMainForm
         Me.lbAYCOMMENT.Font = New System.Drawing.Font("Arial", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lbAYCOMMENT.Location = New System.Drawing.Point(3, 44)
         Me.lbAYCOMMENT.Name = "lbAYCOMMENT"
-        Me.lbAYCOMMENT.Size = New System.Drawing.Size(constIntFormulaCol4, 15)
+        Me.lbAYCOMMENT.Size = New System.Drawing.Size(104, 15)
         Me.lbAYCOMMENT.TabIndex = 242
         Me.lbAYCOMMENT.Text = "Assessment Year"
         '
@@ -472,7 +472,7 @@ Partial Class frmMainForm
         Me.Label9.AutoSize = True
         Me.Label9.Location = New System.Drawing.Point(3, 79)
         Me.Label9.Name = "Label9"
-        Me.Label9.Size = New System.Drawing.Size(constIntFormulaCol4, 13)
+        Me.Label9.Size = New System.Drawing.Size(104, 13)
         Me.Label9.TabIndex = 0
         Me.Label9.Text = "Select MS Excel File"
         '
@@ -658,7 +658,7 @@ Partial Class frmMainForm
         Me.lblAY.Font = New System.Drawing.Font("Arial", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lblAY.Location = New System.Drawing.Point(12, 32)
         Me.lblAY.Name = "lblAY"
-        Me.lblAY.Size = New System.Drawing.Size(constIntFormulaCol4, 15)
+        Me.lblAY.Size = New System.Drawing.Size(104, 15)
         Me.lblAY.TabIndex = 235
         Me.lblAY.Text = "Assessment Year"
         '
@@ -668,7 +668,7 @@ Partial Class frmMainForm
         Me.cmbAY.Font = New System.Drawing.Font("Arial", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.cmbAY.Location = New System.Drawing.Point(142, 29)
         Me.cmbAY.Name = "cmbAY"
-        Me.cmbAY.Size = New System.Drawing.Size(constIntFormulaCol1, 23)
+        Me.cmbAY.Size = New System.Drawing.Size(101, 23)
         Me.cmbAY.TabIndex = 234
         '
         'lblExcelPath
@@ -1046,7 +1046,7 @@ Partial Class frmMainForm
         Me.GroupBox13.Controls.Add(Me.Label10)
         Me.GroupBox13.Location = New System.Drawing.Point(15, 13)
         Me.GroupBox13.Name = "GroupBox13"
-        Me.GroupBox13.Size = New System.Drawing.Size(764, constIntFormulaCol3)
+        Me.GroupBox13.Size = New System.Drawing.Size(764, 103)
         Me.GroupBox13.TabIndex = 248
         Me.GroupBox13.TabStop = False
         '
@@ -1084,7 +1084,7 @@ Partial Class frmMainForm
         Me.cmbFormNo2.Font = New System.Drawing.Font("Arial", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.cmbFormNo2.Location = New System.Drawing.Point(323, 27)
         Me.cmbFormNo2.Name = "cmbFormNo2"
-        Me.cmbFormNo2.Size = New System.Drawing.Size(constIntFormulaCol1, 23)
+        Me.cmbFormNo2.Size = New System.Drawing.Size(101, 23)
         Me.cmbFormNo2.TabIndex = 236
         '
         'Label13
@@ -1103,7 +1103,7 @@ Partial Class frmMainForm
         Me.Label14.Font = New System.Drawing.Font("Arial", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label14.Location = New System.Drawing.Point(7, 31)
         Me.Label14.Name = "Label14"
-        Me.Label14.Size = New System.Drawing.Size(constIntFormulaCol4, 15)
+        Me.Label14.Size = New System.Drawing.Size(104, 15)
         Me.Label14.TabIndex = 239
         Me.Label14.Text = "Assessment Year"
         '
@@ -1113,7 +1113,7 @@ Partial Class frmMainForm
         Me.cmbAY2.Font = New System.Drawing.Font("Arial", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.cmbAY2.Location = New System.Drawing.Point(111, 27)
         Me.cmbAY2.Name = "cmbAY2"
-        Me.cmbAY2.Size = New System.Drawing.Size(constIntFormulaCol1, 23)
+        Me.cmbAY2.Size = New System.Drawing.Size(101, 23)
         Me.cmbAY2.TabIndex = 238
         '
         'cmdGetNewExcel
@@ -1166,7 +1166,7 @@ Partial Class frmMainForm
         Me.Label12.Font = New System.Drawing.Font("Arial", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label12.Location = New System.Drawing.Point(6, 60)
         Me.Label12.Name = "Label12"
-        Me.Label12.Size = New System.Drawing.Size(constIntFormulaCol2, 15)
+        Me.Label12.Size = New System.Drawing.Size(102, 15)
         Me.Label12.TabIndex = 205
         Me.Label12.Text = "Select Excel File  "
         '

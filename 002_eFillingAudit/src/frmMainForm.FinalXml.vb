@@ -434,7 +434,7 @@ SkipAllSchedules:
 
         File.Delete(strAppPath & "\" & strTempFileName)
         ' CopyDataToDatatable leaves Maximum at the parent count, which may be below 25.
-        ProgressBar1.Maximum = constIntFormulaCol
+        ProgressBar1.Maximum = 100
         ProgressBar1.Value = 25
         lblStatus.Text = "Generating Final XML"
         ' This lets the status label repaint before the long ordering pass.
@@ -444,7 +444,7 @@ SkipAllSchedules:
         File.Delete(strFilePath & "\" & "TempXMLFINAL.xml")
         ' XMLOrdering leaves Maximum at the schedule count. Maximum must be reset to 100 before
         ' the value is set to 50.
-        ProgressBar1.Maximum = constIntFormulaCol
+        ProgressBar1.Maximum = 100
 
         ProgressBar1.Value = 50
 
