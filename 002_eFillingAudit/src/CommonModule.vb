@@ -393,7 +393,6 @@ Module CommonModule
     Public Function GetCharVerification(ByVal strData As String, ByVal blnIsNumeric As Boolean, ByVal strExtraChar As String, ByVal blnFloating As Boolean) As Boolean
 
         Dim bln2BValidated As Boolean = True
-        Dim intChr As Integer
         Dim blnDecimal As Boolean
         blnDecimal = False
 

@@ -5,7 +5,6 @@ Imports System.IO
 Partial Public Class frmGeneralInfo
 
     Private Sub ExcelToExcel()
-        Dim objApp As Object
         Dim objRange As Object
         Dim objWorksheet As Object
         Dim LastColumn As Integer

@@ -113,7 +113,6 @@ Partial Public Class frmGeneralInfo
                 Dim count As Integer
                 Dim intDefvalue As Integer
                 Dim intColStartingValue As Integer
-                Dim intCount As Integer
                 Dim intLastCol As Integer
                 Dim k As Long
                 Dim lastk As Integer

@@ -26,8 +26,6 @@ Partial Public Class frmMainForm
                     Return False
                 End If
 
-
-                strTempVal = StrbaseVal
                 ' An empty or non-date MinVal or MaxVal leaves that side of the range open.
                 If IsDate(MinVal) Then
                     If CDate(MinVal) > CDate(strTempVal) Then
@@ -376,15 +374,13 @@ Partial Public Class frmMainForm
 
         Dim strTempSheet As String
 
-        Dim intTemp As Integer
         Dim oConn As New OleDbConnection
 
-        intTemp = 0
         Try
 
             Dim da As OleDbDataAdapter
 
-            Dim strSelect As Object
+            Dim strSelect As String
             Dim strProvider As String
             ' IMEX=1 makes Jet read columns of mixed types as text, so values reach validation as
             ' strings rather than as NULLs.

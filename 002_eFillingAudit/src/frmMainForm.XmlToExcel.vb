@@ -5,57 +5,32 @@ Partial Public Class frmMainForm
 
     Private Sub XMLtoExcel()
         Dim rngFormat As Excel.Range
-        Dim WSheet, WSheetTotal As Object
-        Dim strTotCell(0) As Integer
+        Dim WSheet As Object
         Dim rsTemp As Data.OleDb.OleDbDataAdapter
-        Dim drDummy As Data.OleDb.OleDbDataAdapter
-        Dim fntStyle As Integer
-        Dim PProtectedFlag As Boolean
-        Dim dvFixed, dvFixedDistParent As Data.DataView
-        Dim dvVar, dvVarDistParent As Data.DataView
-        Dim fldData, fldSplitData As Object
+        Dim dvFixed As Data.DataView
+        Dim dvVar As Data.DataView
 
-        Dim fldDuplicate As Data.DataView
+        Dim dvDuplicate As Data.DataView
 
-        Dim dvDummy As Data.DataView
+        Dim dvRecords As Data.DataView
 
-        Dim dvParent As Data.DataView
-        Dim rngHAlign As Excel.Range
-        Dim fn_ret As Boolean
-        Dim Path, FileName, Key, ErrString As String
-        Dim intResult As Integer
         Dim b As Integer
-        Dim intVariableStartRow, intVariableEndRow As Integer
-        Dim intColumn As Integer
-        Dim strAmt As String
-        Dim lblCaption As String
-        Dim familiar_name As String
-        Dim localKey As String
         Dim x, y, z As Integer
-        Dim var, strName, strParentName, strDummyElement As String
-        Dim dsDummy As Data.DataView
-        Dim blnDefault As Boolean
-        Dim lngTrn As Integer
-        Dim drREP As Data.OleDb.OleDbDataAdapter
-        Dim blnTrue As Boolean = False
+        Dim strName, strParentName As String
+        Dim intStartRow As Integer
+        Dim blnSheetOpen As Boolean = False
         Dim dvParentMapping As DataView
         Dim dvEnum As DataView
         Dim iLastRow As Integer
-        Dim slow As Integer
-        Dim strSlowString As String
-        Dim blnflag As Boolean
+        Dim intSequence As Integer
+        Dim strForeignKeyColumn As String
         Dim strForeignName As String
         Dim intActualCount As Integer
-        Dim strActualElementName As String
-        Dim hshSlowCount As New Hashtable
-        Dim tableslow, slowsystemchild, slowsystemforeignkey As String
-        Dim slowascendingCount As Integer
-        Dim blnIsDuplicate As Boolean
-        Dim TaxLiabitiesAmt As String
-        Dim TaxLiabilitiesId As String
+        Dim hshRowCount As New Hashtable
+        Dim intFirstSequence As Integer
+        Dim strStaticElement As String
 
-        Dim slowallowable As String
-        Dim tempnatureStr As String
+        Dim strIdList As String
         Dim DefaultValue As String
         Dim dvinside As DataView
 
@@ -93,7 +68,7 @@ Partial Public Class frmMainForm
             rsTemp = New Data.OleDb.OleDbDataAdapter("Select * from DuplicateElement", conn)
             rsTemp.Fill(dsDll, "DuplicateElement")
             rsTemp.Dispose()
-            fldDuplicate = New DataView(dsDll.Tables("DuplicateElement"))
+            dvDuplicate = New DataView(dsDll.Tables("DuplicateElement"))
 
             rsTemp = New Data.OleDb.OleDbDataAdapter("Select * from ParentMapping", conn)
             rsTemp.Fill(dsDll, "ParentMapping")
@@ -118,24 +93,23 @@ Partial Public Class frmMainForm
 
 
             '' @ fixed table data copied
-            Dim fntArial As Integer
-            dvDummy = New Data.DataView
+            dvRecords = New Data.DataView
 
             For i = 0 To dsDll.Tables("eFTAFixedDistinctParent").Rows.Count - 1
 
                 strParentName = dsDll.Tables("eFTAFixedDistinctParent").Rows(i).Item("ParentName").ToString
 
                 If Not dsMain.Tables.Contains(strParentName) Then
-                    fldDuplicate.RowFilter = "DummyElement like '%:" & strParentName & "'"
-                    If fldDuplicate.Count > 0 Then
-                        strParentName = fldDuplicate.Item(0).Item("ActualElement")
+                    dvDuplicate.RowFilter = "DummyElement like '%:" & strParentName & "'"
+                    If dvDuplicate.Count > 0 Then
+                        strParentName = dvDuplicate.Item(0).Item("ActualElement")
                         ' Stored names carry a prefix up to the first colon, and only the part
                         ' after it is used, so "a:Foo" gives "Foo". A name with no colon is kept
                         ' whole, because InStr returns 0.
                         strParentName = Mid(strParentName, InStr(strParentName, ":", CompareMethod.Text) + 1)
-                        fldDuplicate.RowFilter = ""
+                        dvDuplicate.RowFilter = ""
                     Else
-                        fldDuplicate.RowFilter = ""
+                        dvDuplicate.RowFilter = ""
                         ' Skipped parents do not advance the bar, so it can stop short of Maximum.
                         Continue For
                     End If
@@ -151,10 +125,10 @@ Partial Public Class frmMainForm
                         dvFixed.RowFilter = "ParentName = '" & dsDll.Tables("eFTAFixedDistinctParent").Rows(i).Item("ParentName").ToString & "' and Row <> 'Static'"
                         For j = 0 To dvFixed.Count - 1
                             ' Only one sheet is unprotected at any time. The previous sheet is
-                            ' protected again before the next one is opened, and blnTrue records
+                            ' protected again before the next one is opened, and blnSheetOpen records
                             ' that WSheet has already been set.
                             If dvFixed.Item(j).Item("SheetName").ToString = "" Then Continue For
-                            If blnTrue Then
+                            If blnSheetOpen Then
                                 If WSheet.Name.ToString <> dvFixed.Item(j).Item("SheetName").ToString Then
                                     WSheet.Protect(strWSheetPwd)
                                     WSheet = objWorkBook.Sheets(dvFixed.Item(j).Item("SheetName").ToString)
@@ -163,7 +137,7 @@ Partial Public Class frmMainForm
                             Else
                                 WSheet = objWorkBook.Sheets(dvFixed.Item(j).Item("SheetName").ToString)
                                 WSheet.Unprotect(strWSheetPwd)
-                                blnTrue = True
+                                blnSheetOpen = True
                             End If
                             WSheet.Activate()
                             ' Only rows with real coordinates are written here. Row and Col must
@@ -175,25 +149,25 @@ Partial Public Class frmMainForm
                                 rngFormat.Activate()
                                 strName = dvFixed.Item(j).Item("ElementName").ToString
                                 If dsMain.Tables(strParentName).Columns.Contains(strName) = False Then
-                                    fldDuplicate.RowFilter = "DummyElement like '%:" & strName & "'"
-                                    If fldDuplicate.Count > 0 Then
+                                    dvDuplicate.RowFilter = "DummyElement like '%:" & strName & "'"
+                                    If dvDuplicate.Count > 0 Then
 
-                                        strName = fldDuplicate.Item(0).Item("ActualElement")
+                                        strName = dvDuplicate.Item(0).Item("ActualElement")
                                         strName = Mid(strName, InStr(strName, ":", CompareMethod.Text) + 1)
-                                        fldDuplicate.RowFilter = ""
+                                        dvDuplicate.RowFilter = ""
 
                                         If dsMain.Tables(strParentName).Columns.Contains(strName) = False Then
                                             Continue For
                                         End If
                                     Else
-                                        fldDuplicate.RowFilter = ""
+                                        dvDuplicate.RowFilter = ""
                                         Continue For
                                     End If
                                 End If
                                 ' A new view for each element drops any filter left over from the
                                 ' previous element.
-                                dvDummy.Dispose()
-                                dvDummy = New DataView(dsMain.Tables(strParentName))
+                                dvRecords.Dispose()
+                                dvRecords = New DataView(dsMain.Tables(strParentName))
 
                                 If dvFixed.Item(j).Item("RepeatSequence").ToString = "" Then
                                     x = 0
@@ -206,9 +180,9 @@ Partial Public Class frmMainForm
                                     dvFixed.RowFilter = "ParentName = '" & dsDll.Tables("eFTAFixedDistinctParent").Rows(i).Item("ParentName").ToString & "' and RepeatSequence = " & x + 1 & " and Row = 'Static' and Col ='Static'"
                                     If dvFixed.Count > 0 Then
                                         DefaultValue = dvFixed.Item(0).Item("DefaultValue").ToString
-                                        TaxLiabitiesAmt = dvFixed.Item(0).Item("ElementName").ToString
+                                        strStaticElement = dvFixed.Item(0).Item("ElementName").ToString
 
-                                        dvDummy.RowFilter = TaxLiabitiesAmt & " ='" & DefaultValue & "'"
+                                        dvRecords.RowFilter = strStaticElement & " ='" & DefaultValue & "'"
                                         x = 0
                                     End If
                                     ' The Static lookup changed dvFixed's filter, so it is put
@@ -219,7 +193,7 @@ Partial Public Class frmMainForm
 
                                     ' Fewer records than the sequence asks for leaves the cell
                                     ' untouched.
-                                    If dvDummy.Count <= x Then Continue For
+                                    If dvRecords.Count <= x Then Continue For
                                 End If
                                 If strParentName <> dsDll.Tables("eFTAFixedDistinctParent").Rows(i).Item("ParentName").ToString Then
                                     ' This only works when the mapping parent name is the actual
@@ -228,15 +202,15 @@ Partial Public Class frmMainForm
                                     ' row. A tail that is not a number makes CInt throw, and the
                                     ' Catch block handles it.
                                     x = CInt(Mid(dsDll.Tables("eFTAFixedDistinctParent").Rows(i).Item("ParentName").ToString, strParentName.Length + 1))
-                                    If dvDummy.Count <= x Then Continue For
+                                    If dvRecords.Count <= x Then Continue For
                                 End If
 
                                 If dvFixed.Item(j).Item("SplitData").ToString = "" Then
-                                    rngFormat.Value = dvDummy.Item(x).Item(strName)
+                                    rngFormat.Value = dvRecords.Item(x).Item(strName)
                                 Else
                                     ' The stored value is shown as its ComboVal text. When no Enum
                                     ' row matches, the cell keeps its template value.
-                                    dvEnum.RowFilter = "EnumId='" & dvFixed.Item(j).Item("Enum").ToString & "' and EnumVal ='" & dvDummy.Item(x).Item(strName) & "'"
+                                    dvEnum.RowFilter = "EnumId='" & dvFixed.Item(j).Item("Enum").ToString & "' and EnumVal ='" & dvRecords.Item(x).Item(strName) & "'"
                                     If dvEnum.Count > 0 Then
                                         rngFormat.Value = dvEnum.Item(0).Item("ComboVal").ToString
                                     End If
@@ -262,14 +236,14 @@ Partial Public Class frmMainForm
                 strParentName = dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString
 
                 If Not dsMain.Tables.Contains(strParentName) Then
-                    fldDuplicate.RowFilter = "DummyElement like '%:" & strParentName & "'"
-                    If fldDuplicate.Count > 0 Then
-                        strParentName = fldDuplicate.Item(0).Item("ActualElement")
+                    dvDuplicate.RowFilter = "DummyElement like '%:" & strParentName & "'"
+                    If dvDuplicate.Count > 0 Then
+                        strParentName = dvDuplicate.Item(0).Item("ActualElement")
                         strParentName = Mid(strParentName, InStr(strParentName, ":", CompareMethod.Text) + 1)
                         blnVariable = True
-                        fldDuplicate.RowFilter = ""
+                        dvDuplicate.RowFilter = ""
                     Else
-                        fldDuplicate.RowFilter = ""
+                        dvDuplicate.RowFilter = ""
                         ' On these forms the BusCode section is read from the Form3CDNatureOfBus
                         ' table.
                         If strParentName = "BusCode" And (strFormNo = "3CA-3CD" Or strFormNo = "3CB-3CD") Then
@@ -283,11 +257,11 @@ Partial Public Class frmMainForm
                 Else
                     ' A parent that appears as an actual element of a duplicate is a shared table.
                     ' Its rows are filtered by id and marked as used afterwards.
-                    fldDuplicate.RowFilter = "ActualElement like '%:" & strParentName & "'"
-                    If fldDuplicate.Count > 0 Then
+                    dvDuplicate.RowFilter = "ActualElement like '%:" & strParentName & "'"
+                    If dvDuplicate.Count > 0 Then
                         blnVariable = True
                     End If
-                    fldDuplicate.RowFilter = ""
+                    dvDuplicate.RowFilter = ""
                 End If
 
                 ProgressBar1.Value = ProgressBar1.Value + 1
@@ -298,49 +272,49 @@ Partial Public Class frmMainForm
 
                     If dsMain.Tables(strParentName).Rows.Count > 0 Then
 
-                        dvDummy.Dispose()
-                        dvDummy = New DataView(dsMain.Tables(strParentName))
-                        intActualCount = dvDummy.Count
+                        dvRecords.Dispose()
+                        dvRecords = New DataView(dsMain.Tables(strParentName))
+                        intActualCount = dvRecords.Count
                         If blnVariable Then
                             dvParentMapping.RowFilter = "ChildName = '" & dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString & "'"
                             If dvParentMapping.Count > 0 Then
                                 strForeignName = dvParentMapping.Item(0).Item("ParentName").ToString
 
 
-                                fldDuplicate.RowFilter = "DummyElement like '%:" & dvParentMapping.Item(0).Item("ParentName").ToString & "'"
-                                If fldDuplicate.Count > 0 Then
+                                dvDuplicate.RowFilter = "DummyElement like '%:" & dvParentMapping.Item(0).Item("ParentName").ToString & "'"
+                                If dvDuplicate.Count > 0 Then
                                     ' The suffix is added before the prefix is cut, so "a:Foo"
                                     ' becomes "Foo_Id".
-                                    strSlowString = fldDuplicate.Item(0).Item("ActualElement").ToString & "_Id"
-                                    strSlowString = Mid(strSlowString, InStr(strSlowString, ":", CompareMethod.Text) + 1)
+                                    strForeignKeyColumn = dvDuplicate.Item(0).Item("ActualElement").ToString & "_Id"
+                                    strForeignKeyColumn = Mid(strForeignKeyColumn, InStr(strForeignKeyColumn, ":", CompareMethod.Text) + 1)
                                 Else
-                                    strSlowString = ""
+                                    strForeignKeyColumn = ""
                                 End If
-                                fldDuplicate.RowFilter = ""
+                                dvDuplicate.RowFilter = ""
                             Else
-                                strSlowString = ""
+                                strForeignKeyColumn = ""
                             End If
                             dvParentMapping.RowFilter = ""
                         Else
-                            strSlowString = ""
+                            strForeignKeyColumn = ""
                         End If
 
-                        If strSlowString <> "" Then
-                            If dsMain.Tables(strParentName).Columns.Contains(strSlowString) Then
+                        If strForeignKeyColumn <> "" Then
+                            If dsMain.Tables(strParentName).Columns.Contains(strForeignKeyColumn) Then
 
                                 ' A negative id marks a row as already used (see the marking after
                                 ' the sequence loop), so this filter keeps only rows not yet
                                 ' written.
-                                dvDummy.RowFilter = strSlowString & " >=0"
+                                dvRecords.RowFilter = strForeignKeyColumn & " >=0"
                                 ' A child reuses the row count already recorded for its mapping
                                 ' parent. The distinct-parent query is grouped by ParentName, so
                                 ' Add never sees the same key twice.
-                                If hshSlowCount.ContainsKey(strForeignName) Then
-                                    intActualCount = hshSlowCount.Item(strForeignName)
+                                If hshRowCount.ContainsKey(strForeignName) Then
+                                    intActualCount = hshRowCount.Item(strForeignName)
                                 Else
-                                    intActualCount = dvDummy.Count
+                                    intActualCount = dvRecords.Count
                                 End If
-                                hshSlowCount.Add(dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString, intActualCount)
+                                hshRowCount.Add(dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString, intActualCount)
 
                             Else
                                 GoTo LastVariableParent
@@ -353,7 +327,7 @@ Partial Public Class frmMainForm
                         ' Throws if the parent has no mapping rows without IsRepeat, because
                         ' Item(-1) does not exist.
                         iLastRow = dvVar.Item(dvVar.Count - 1).Item("RepeatSequence")
-                        slowascendingCount = CInt(dvVar.Item(0).Item("RepeatSequence").ToString) - 1
+                        intFirstSequence = CInt(dvVar.Item(0).Item("RepeatSequence").ToString) - 1
 
                         dvParentMapping.RowFilter = "ChildName = '" & dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString & "'"
 
@@ -362,44 +336,44 @@ Partial Public Class frmMainForm
                             strForeignName = dvParentMapping.Item(0).Item("ParentName").ToString
                             ' When no id column came from DuplicateElement, the parent name plus
                             ' "_Id" is used.
-                            If (strSlowString = "") Then
-                                strSlowString = strForeignName & "_Id"
+                            If (strForeignKeyColumn = "") Then
+                                strForeignKeyColumn = strForeignName & "_Id"
                             End If
                         Else
                             strForeignName = ""
-                            strSlowString = ""
+                            strForeignKeyColumn = ""
                         End If
 
 
                         ' The bound iLastRow - 1 is evaluated once when the loop starts, so
                         ' reusing iLastRow as the row counter further down does not change how
-                        ' many sequences run. If RepeatSequence runs from 2 to 4, slow takes 1 to
-                        ' 3, and each pass matches RepeatSequence = slow + 1.
-                        For slow = slowascendingCount To iLastRow - 1
+                        ' many sequences run. If RepeatSequence runs from 2 to 4, intSequence takes 1 to
+                        ' 3, and each pass matches RepeatSequence = intSequence + 1.
+                        For intSequence = intFirstSequence To iLastRow - 1
 
-                            dvVar.RowFilter = "ParentName = '" & dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString & "' and (IsRepeat ='' or IsRepeat is null)  and RepeatSequence = " & slow + 1
+                            dvVar.RowFilter = "ParentName = '" & dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString & "' and (IsRepeat ='' or IsRepeat is null)  and RepeatSequence = " & intSequence + 1
 
 
                             If dvVar.Count = 0 Then
                                 GoTo LastRepeatSequence
                             End If
 
-                            If strSlowString <> "" Then
+                            If strForeignKeyColumn <> "" Then
 
                                 ' BusCode on the 3CA-3CD and 3CB-3CD forms, and UniqueId or
                                 ' UniqueId1 on 3CEB, keep their current filter at this step.
                                 If (dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString = "BusCode" And (strFormNo = "3CA-3CD" Or strFormNo = "3CB-3CD")) Then
                                 ElseIf (dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString = "UniqueId1" Or dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString = "UniqueId") And (strFormNo = "3CEB") Then
 
-                                ElseIf dvDummy.Table.Columns.Contains(strSlowString) = True Then
+                                ElseIf dvRecords.Table.Columns.Contains(strForeignKeyColumn) = True Then
                                     ' Child rows belong to this sequence when their parent id
-                                    ' equals the 0-based slow value.
-                                    dvDummy.RowFilter = strSlowString & " = " & slow
+                                    ' equals the 0-based intSequence value.
+                                    dvRecords.RowFilter = strForeignKeyColumn & " = " & intSequence
                                 Else
                                     ' "1=2" matches no rows, so nothing is written for this
                                     ' sequence.
-                                    dvDummy.RowFilter = "1=2"
-                                    intActualCount = dvDummy.Count
+                                    dvRecords.RowFilter = "1=2"
+                                    intActualCount = dvRecords.Count
                                     GoTo LastRepeatSequence
                                 End If
 
@@ -410,31 +384,31 @@ Partial Public Class frmMainForm
                             ' Rows are narrowed to those whose Static element equals the mapped
                             ' DefaultValue. The filter on dvVar is then restored to the full
                             ' sequence.
-                            If dvVar.Item(0).Item("Field1").ToString = "EX1" Or strSlowString = "" Or (strFormNo = "3CEB" And dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString = "UniqueId") Or dvVar.Item(0).Item("Field3").ToString = "HasDefault" Then
-                                dvVar.RowFilter = "ParentName = '" & dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString & "' and (IsRepeat ='' or IsRepeat is null) and Col ='Static' and RepeatSequence = " & slow + 1
+                            If dvVar.Item(0).Item("Field1").ToString = "EX1" Or strForeignKeyColumn = "" Or (strFormNo = "3CEB" And dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString = "UniqueId") Or dvVar.Item(0).Item("Field3").ToString = "HasDefault" Then
+                                dvVar.RowFilter = "ParentName = '" & dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString & "' and (IsRepeat ='' or IsRepeat is null) and Col ='Static' and RepeatSequence = " & intSequence + 1
                                 If dvVar.Count > 0 Then
-                                    If dvDummy.Table.Columns.Contains(dvVar.Item(0).Item("ElementName").ToString) Then
-                                        dvDummy.RowFilter = dvVar.Item(0).Item("ElementName").ToString & " = '" & dvVar.Item(0).Item("DefaultValue").ToString & "'"
+                                    If dvRecords.Table.Columns.Contains(dvVar.Item(0).Item("ElementName").ToString) Then
+                                        dvRecords.RowFilter = dvVar.Item(0).Item("ElementName").ToString & " = '" & dvVar.Item(0).Item("DefaultValue").ToString & "'"
                                     End If
                                 End If
-                                dvVar.RowFilter = "ParentName = '" & dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString & "' and (IsRepeat ='' or IsRepeat is null) " & " and RepeatSequence = " & slow + 1
+                                dvVar.RowFilter = "ParentName = '" & dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString & "' and (IsRepeat ='' or IsRepeat is null) " & " and RepeatSequence = " & intSequence + 1
                             End If
 
                             If strFormNo = "3CA-3CD" Or strFormNo = "3CB-3CD" Then
                                 If dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString = "Form3cdDebitPlTotAllw" Then
                                     ' Sequence 0 takes rows with an Allowable value, and sequence
                                     ' 1 takes the rest.
-                                    If slow = 0 Then
-                                        dvDummy.RowFilter = "Allowable <> '' and Allowable is not null"
+                                    If intSequence = 0 Then
+                                        dvRecords.RowFilter = "Allowable <> '' and Allowable is not null"
                                     Else
-                                        dvDummy.RowFilter = "Allowable = '' or Allowable is  null"
+                                        dvRecords.RowFilter = "Allowable = '' or Allowable is  null"
                                     End If
 
                                 ElseIf dsMain.Tables("Form_Details").Rows(0).Item("AssessmentYear").ToString = "2013" And dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString = "Form3cdProfGainsTax" Then
-                                    If slow = 1 Then
-                                        dvDummy.RowFilter = "NameOfParty <> '' and NameOfParty is not null"
-                                    ElseIf slow = 0 Then
-                                        dvDummy.RowFilter = "NameOfParty = '' or NameOfParty is null"
+                                    If intSequence = 1 Then
+                                        dvRecords.RowFilter = "NameOfParty <> '' and NameOfParty is not null"
+                                    ElseIf intSequence = 0 Then
+                                        dvRecords.RowFilter = "NameOfParty = '' or NameOfParty is null"
                                     End If
 
                                     'For  a.y 2013-14 form 3cd changed as table have  added changes not implemented
@@ -446,48 +420,48 @@ Partial Public Class frmMainForm
                                     ' give "_Id In (4,7)". The values go in unquoted, so they must
                                     ' be numeric.
                                     dvinside = New DataView(dsMain.Tables(dsDll.Tables("eFTAVariableDistinctParent").Rows(i + 1).Item("ParentName")))
-                                    dvVar.RowFilter = "ParentName = '" & dsDll.Tables("eFTAVariableDistinctParent").Rows(i + 1).Item("ParentName").ToString & "' and (IsRepeat ='' or IsRepeat is null) and Col ='Static' and RepeatSequence = " & slow + 1
+                                    dvVar.RowFilter = "ParentName = '" & dsDll.Tables("eFTAVariableDistinctParent").Rows(i + 1).Item("ParentName").ToString & "' and (IsRepeat ='' or IsRepeat is null) and Col ='Static' and RepeatSequence = " & intSequence + 1
                                     If dvVar.Count > 0 Then
 
                                         dvinside.RowFilter = dvVar.Item(0).Item("ElementName").ToString & " = '" & dvVar.Item(0).Item("DefaultValue").ToString & "'"
                                         If dvinside.Count > 0 Then
                                             For b = 0 To dvinside.Count - 1
                                                 If b = 0 Then
-                                                    tempnatureStr = dvinside(b).Item(1)
+                                                    strIdList = dvinside(b).Item(1)
                                                 Else
-                                                    tempnatureStr = tempnatureStr & "," & dvinside(b).Item(1)
+                                                    strIdList = strIdList & "," & dvinside(b).Item(1)
                                                 End If
 
                                             Next
 
-                                            dvDummy.RowFilter = dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString & "_Id In (" & tempnatureStr & ")"
+                                            dvRecords.RowFilter = dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString & "_Id In (" & strIdList & ")"
                                         Else
-                                            dvDummy.RowFilter = "1=2"
-                                            intActualCount = dvDummy.Count
+                                            dvRecords.RowFilter = "1=2"
+                                            intActualCount = dvRecords.Count
                                             GoTo LastRepeatSequence
                                         End If
                                     End If
                                     dvinside.Dispose()
-                                    dvVar.RowFilter = "ParentName = '" & dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString & "' and (IsRepeat ='' or IsRepeat is null) " & " and RepeatSequence = " & slow + 1
+                                    dvVar.RowFilter = "ParentName = '" & dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString & "' and (IsRepeat ='' or IsRepeat is null) " & " and RepeatSequence = " & intSequence + 1
 
                                 ElseIf dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString = "Additions" Or dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString = "Deductions" Then
                                     ' Additions and Deductions write every row, with no filter.
-                                    dvDummy.RowFilter = ""
-                                ElseIf dvVar.Item(0).Item("Field3").ToString = "ReferPK" And strSlowString <> "" Then
-                                    If dvDummy.Table.Columns.Contains(strSlowString) Then
-                                        dvDummy.RowFilter = strSlowString & ">=0"
+                                    dvRecords.RowFilter = ""
+                                ElseIf dvVar.Item(0).Item("Field3").ToString = "ReferPK" And strForeignKeyColumn <> "" Then
+                                    If dvRecords.Table.Columns.Contains(strForeignKeyColumn) Then
+                                        dvRecords.RowFilter = strForeignKeyColumn & ">=0"
                                     Else
-                                        dvDummy.RowFilter = "1=2"
-                                        intActualCount = dvDummy.Count
+                                        dvRecords.RowFilter = "1=2"
+                                        intActualCount = dvRecords.Count
                                         GoTo LastRepeatSequence
                                     End If
                                 ElseIf dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString = "AddressDetails" Or dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString = "AddressDetails1" Then
-                                    Dim natureStr As String
+                                    Dim strIds As String
                                     ' Dropping the last three characters turns the id column name
                                     ' into its table name, for example "Foo_Id" becomes "Foo".
-                                    ' This needs strSlowString to hold at least three characters.
-                                    dvVar.RowFilter = "ParentName = '" & Mid(strSlowString, 1, strSlowString.Length - 3) & "' and Col ='Static' and RepeatSequence =  " & slow + 1
-                                    dvinside = New DataView(dsMain.Tables(Mid(strSlowString, 1, strSlowString.Length - 3)))
+                                    ' This needs strForeignKeyColumn to hold at least three characters.
+                                    dvVar.RowFilter = "ParentName = '" & Mid(strForeignKeyColumn, 1, strForeignKeyColumn.Length - 3) & "' and Col ='Static' and RepeatSequence =  " & intSequence + 1
+                                    dvinside = New DataView(dsMain.Tables(Mid(strForeignKeyColumn, 1, strForeignKeyColumn.Length - 3)))
 
                                     If dvVar.Count > 0 Then
 
@@ -497,31 +471,31 @@ Partial Public Class frmMainForm
                                             For b = 0 To dvinside.Count - 1
 
                                                 If b = 0 Then
-                                                    natureStr = dvinside(b).Item(strSlowString)
+                                                    strIds = dvinside(b).Item(strForeignKeyColumn)
 
                                                 Else
 
-                                                    natureStr = natureStr & "," & dvinside(b).Item(strSlowString)
+                                                    strIds = strIds & "," & dvinside(b).Item(strForeignKeyColumn)
                                                 End If
 
 
                                             Next
-                                            dvDummy.RowFilter = strSlowString & " In (" & natureStr & ")"
+                                            dvRecords.RowFilter = strForeignKeyColumn & " In (" & strIds & ")"
                                         Else
-                                            dvDummy.RowFilter = "1=2"
-                                            intActualCount = dvDummy.Count
+                                            dvRecords.RowFilter = "1=2"
+                                            intActualCount = dvRecords.Count
                                             GoTo LastRepeatSequence
                                         End If
 
 
                                     End If
                                     dvinside.Dispose()
-                                    dvVar.RowFilter = "ParentName = '" & dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString & "' and (IsRepeat ='' or IsRepeat is null) " & " and RepeatSequence = " & slow + 1
+                                    dvVar.RowFilter = "ParentName = '" & dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString & "' and (IsRepeat ='' or IsRepeat is null) " & " and RepeatSequence = " & intSequence + 1
                                 End If
 
                             ElseIf strFormNo = "3CEB" And dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString = "Transactions" Then
                                 Dim dvuniqueid As DataView
-                                Dim natureStr As String
+                                Dim strIds As String
                                 dvuniqueid = New DataView(dsMain.Tables("UniqueId"))
 
                                 ' Only UniqueId rows mapped to the same sheet as this section are
@@ -537,42 +511,42 @@ Partial Public Class frmMainForm
                                         For b = 0 To dvuniqueid.Count - 1
 
                                             If b = 0 Then
-                                                natureStr = dvuniqueid(b).Item(2)
+                                                strIds = dvuniqueid(b).Item(2)
 
                                             Else
 
-                                                natureStr = natureStr & "," & dvuniqueid(b).Item(2)
+                                                strIds = strIds & "," & dvuniqueid(b).Item(2)
                                             End If
 
 
                                         Next
-                                        dvDummy.RowFilter = dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString & "_Id In (" & natureStr & ")"
+                                        dvRecords.RowFilter = dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString & "_Id In (" & strIds & ")"
                                     Else
-                                        dvDummy.RowFilter = "1=2"
-                                        intActualCount = dvDummy.Count
+                                        dvRecords.RowFilter = "1=2"
+                                        intActualCount = dvRecords.Count
                                         GoTo LastRepeatSequence
                                     End If
 
 
                                 End If
                                 dvuniqueid.Dispose()
-                                dvVar.RowFilter = "ParentName = '" & dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString & "' and (IsRepeat ='' or IsRepeat is null) " & " and RepeatSequence = " & slow + 1
+                                dvVar.RowFilter = "ParentName = '" & dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString & "' and (IsRepeat ='' or IsRepeat is null) " & " and RepeatSequence = " & intSequence + 1
 
                             End If
                             ' Counted again after all filters, because only these rows are
                             ' written.
-                            intActualCount = dvDummy.Count
+                            intActualCount = dvRecords.Count
                             ' Each repeat sequence starts at its own StartRow. The x-th matching
                             ' record goes to StartRow + x, so StartRow 12 with three records fills
                             ' rows 12, 13 and 14.
-                            lngTrn = CInt(dvVar.Item(0).Item("StartRow").ToString)
+                            intStartRow = CInt(dvVar.Item(0).Item("StartRow").ToString)
                             iLastRow = -1
                             For x = 0 To intActualCount - 1
                                 iLastRow = iLastRow + 1
                                 y = x
                                 For j = 0 To dvVar.Count - 1
                                     If dvVar.Item(j).Item("SheetName").ToString = "" Then Continue For
-                                    If blnTrue Then
+                                    If blnSheetOpen Then
                                         If WSheet.Name.ToString <> dvVar.Item(j).Item("SheetName").ToString Then
                                             WSheet.Protect(strWSheetPwd)
                                             WSheet = objWorkBook.Sheets(dvVar.Item(j).Item("SheetName").ToString)
@@ -581,21 +555,21 @@ Partial Public Class frmMainForm
                                     Else
                                         WSheet = objWorkBook.Sheets(dvVar.Item(j).Item("SheetName").ToString)
                                         WSheet.Unprotect(strWSheetPwd)
-                                        blnTrue = True
+                                        blnSheetOpen = True
                                     End If
                                     WSheet.Activate()
                                     If UCase(dvVar.Item(j).Item("Row").ToString) = "DETAILS" And UCase(dvVar.Item(j).Item("Col").ToString) <> "" And UCase(dvVar.Item(j).Item("Col").ToString) <> "STATIC" Then
                                         z = dvVar.Item(j).Item("Col").ToString
-                                        rngFormat = WSheet.Cells(iLastRow + lngTrn, z)
+                                        rngFormat = WSheet.Cells(iLastRow + intStartRow, z)
                                         rngFormat.Activate()
                                         If dsMain.Tables(strParentName).Columns.Contains(dvVar.Item(j).Item("ElementName").ToString) Then
                                             If dvVar.Item(j).Item("SplitData").ToString = "" Then
-                                                rngFormat.Value = dvDummy.Item(y).Item(dvVar.Item(j).Item("ElementName").ToString)
+                                                rngFormat.Value = dvRecords.Item(y).Item(dvVar.Item(j).Item("ElementName").ToString)
                                             Else
                                                 ' The stored value is translated through the Enum
                                                 ' table. When there is no match, the cell is left
                                                 ' unchanged.
-                                                dvEnum.RowFilter = "EnumId='" & dvVar.Item(j).Item("Enum").ToString & "' and EnumVal ='" & dvDummy.Item(y).Item(dvVar.Item(j).Item("ElementName").ToString) & "'"
+                                                dvEnum.RowFilter = "EnumId='" & dvVar.Item(j).Item("Enum").ToString & "' and EnumVal ='" & dvRecords.Item(y).Item(dvVar.Item(j).Item("ElementName").ToString) & "'"
                                                 If dvEnum.Count > 0 Then
                                                     rngFormat.Value = dvEnum.Item(0).Item("ComboVal").ToString
                                                 End If
@@ -605,12 +579,12 @@ Partial Public Class frmMainForm
                                             ' For BusCode, the value sits in a column named after
                                             ' the mapping's ParentName, not after its ElementName.
                                             If dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString = "BusCode" And (strFormNo = "3CA-3CD" Or strFormNo = "3CB-3CD") Then
-                                                If dvDummy.Table.Columns.Contains(dvVar.Item(j).Item("ParentName").ToString) Then
-                                                    rngFormat.Value = dvDummy.Item(y).Item(dvVar.Item(j).Item("ParentName").ToString)
+                                                If dvRecords.Table.Columns.Contains(dvVar.Item(j).Item("ParentName").ToString) Then
+                                                    rngFormat.Value = dvRecords.Item(y).Item(dvVar.Item(j).Item("ParentName").ToString)
                                                 End If
                                             ElseIf dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString = "SectionCode" And strFormNo = "3CEB" Then
-                                                If dvDummy.Table.Columns.Contains(dvVar.Item(j).Item("ParentName").ToString & "1") Then
-                                                    rngFormat.Value = dvDummy.Item(y).Item(dvVar.Item(j).Item("ParentName").ToString & "1")
+                                                If dvRecords.Table.Columns.Contains(dvVar.Item(j).Item("ParentName").ToString & "1") Then
+                                                    rngFormat.Value = dvRecords.Item(y).Item(dvVar.Item(j).Item("ParentName").ToString & "1")
                                                 End If
                                             End If
                                         End If
@@ -624,10 +598,10 @@ LastRepeatSequence:
                             ' them. The view's filter excludes -1, so each assignment drops row 0
                             ' from the view, and the loop marks the first intActualCount rows one
                             ' after another.
-                            If dvDummy.Table.Columns.Contains(strSlowString) Then dvDummy.RowFilter = strSlowString & " >=0"
+                            If dvRecords.Table.Columns.Contains(strForeignKeyColumn) Then dvRecords.RowFilter = strForeignKeyColumn & " >=0"
                             For x = 0 To intActualCount - 1
-                                If dvDummy.Table.Columns.Contains(strSlowString) Then
-                                    dvDummy(0).Item(strSlowString) = -1
+                                If dvRecords.Table.Columns.Contains(strForeignKeyColumn) Then
+                                    dvRecords(0).Item(strForeignKeyColumn) = -1
                                 End If
                             Next
                         End If
@@ -653,8 +627,8 @@ LastVariableParent:
 
             dvFixed.Dispose()
             dvVar.Dispose()
-            fldDuplicate.Dispose()
-            dvDummy.Dispose()
+            dvDuplicate.Dispose()
+            dvRecords.Dispose()
             dvParentMapping.Dispose()
             dvSheetName.Dispose()
             dsMain.Dispose()
