@@ -6,11 +6,10 @@ Partial Public Class frmGeneralInfo
 
     'TO UPDATE ERROR IN SUMMARY SHEET
     Private Sub UpdateErrorSummary()
-        Dim xlsWSheet, xlsFSheet As Object
+        Dim xlsWSheet As Object
         Dim xlsCel As Object
-        Dim col As Char
-        Dim colint As String
-        Dim colArinteger As String
+        Dim strErrCol As String
+        Dim strErrColNo As String
 
 
         Dim htSheetErr As New Hashtable
@@ -70,17 +69,17 @@ Partial Public Class frmGeneralInfo
 
                         ' Column letters of the one after the sheet's last data column: Columns = 3
                         ' gives "D", and Columns = 26 gives "AA".
-                        colint = getColumnName(CInt(dvSheetName(0).Item("Columns").ToString) + 1)
-                        colArinteger = CInt(dvSheetName(0).Item("Columns").ToString) + 1
+                        strErrCol = getColumnName(CInt(dvSheetName(0).Item("Columns").ToString) + 1)
+                        strErrColNo = CInt(dvSheetName(0).Item("Columns").ToString) + 1
                         HideUnhideColumn(xlsCel, xlsWSheet, _
-                            colint & "1:" & colint & "65536", False)
+                            strErrCol & "1:" & strErrCol & "65536", False)
 
                         ' The arithmetic binds before the string joins, so StartRow = 10 gives
                         ' "D6:D9", the four rows above the first detail row, merged into one
                         ' header.
-                        xlsCel = xlsWSheet.Range(colint _
+                        xlsCel = xlsWSheet.Range(strErrCol _
                                     & CInt(dvSheetName(0).Item("StartRow").ToString) - 4 _
-                                    & ":" & colint & CInt(dvSheetName(0).Item("StartRow").ToString) - 1)
+                                    & ":" & strErrCol & CInt(dvSheetName(0).Item("StartRow").ToString) - 1)
 
                         xlsCel.Activate()
                         xlsWSheet.Unprotect(strWSheetPwd)
@@ -104,7 +103,7 @@ Partial Public Class frmGeneralInfo
 
                             ' Every listed row counts as one error, and further errors on the same
                             ' row are added on new lines.
-                            xlsCel = xlsWSheet.Cells(CInt(strArrErrRows(j)), CInt(colArinteger))
+                            xlsCel = xlsWSheet.Cells(CInt(strArrErrRows(j)), CInt(strErrColNo))
                             xlsCel.Activate()
                             xlsWSheet.Unprotect(strWSheetPwd)
                             xlsCel.Interior.ColorIndex = 38

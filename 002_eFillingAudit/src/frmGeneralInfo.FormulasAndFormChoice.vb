@@ -38,17 +38,13 @@ Partial Public Class frmGeneralInfo
         Dim dtEvalForm As New DataView(dsDll.Tables("EvaluateFormula"))
 
         Dim intI As Integer
-        Dim objForm As Object
+        Dim objDataSheet As Object
 
 
-        Dim strTemp As String
         Dim strRow As String
-        Dim bln2BValidated As Boolean
-        Dim bThrowError As Boolean
+        Dim blnFormulaFailed As Boolean
 
-
-        bThrowError = False
-        bln2BValidated = False
+        blnFormulaFailed = False
 
         Try
             'If there are no formulas to be evaluated then there is no need to proceed
@@ -59,10 +55,10 @@ Partial Public Class frmGeneralInfo
             End If
 
             ''Unprotect the DATA sheet
-            objForm = CType(objWorkBook.Sheets("DATA"), Excel.Worksheet)
+            objDataSheet = CType(objWorkBook.Sheets("DATA"), Excel.Worksheet)
             ' The DATA sheet must be unprotected before formulas can be written and is protected
             ' again afterwards.
-            objForm.Unprotect(strWSheetPwd)
+            objDataSheet.Unprotect(strWSheetPwd)
 
             For intI = 0 To dtEvalForm.Count - 1
                 If InStr(dtEvalForm(intI).Item("ValidationFormula").ToString, "@Row", vbTextCompare) > 0 Then
@@ -79,12 +75,12 @@ Partial Public Class frmGeneralInfo
                         ' Replace with count -1 swaps every @Row, case-insensitively. The formula
                         ' goes into the scratch cell and its computed value is read back on the
                         ' next line.
-                        objForm.Cells(constIntFormulaRow, constIntFormulaCol).Formula = "=" & Replace(dtEvalForm(intI).Item("ValidationFormula").ToString, "@Row", intRow + 2, 1, -1, vbTextCompare)
+                        objDataSheet.Cells(constIntFormulaRow, constIntFormulaCol).Formula = "=" & Replace(dtEvalForm(intI).Item("ValidationFormula").ToString, "@Row", intRow + 2, 1, -1, vbTextCompare)
                         ''Check if the value is equal to the Output value specified in the table to determine if the validation is false
-                        If UCase(objForm.Cells(constIntFormulaRow, constIntFormulaCol).Value.ToString) = UCase(dtEvalForm(intI).Item("Output").ToString) Or objForm.Cells(constIntFormulaRow, constIntFormulaCol).Value.ToString = "-2146826273" Then
+                        If UCase(objDataSheet.Cells(constIntFormulaRow, constIntFormulaCol).Value.ToString) = UCase(dtEvalForm(intI).Item("Output").ToString) Or objDataSheet.Cells(constIntFormulaRow, constIntFormulaCol).Value.ToString = "-2146826273" Then
                             ''Since the value is equal to the Output value mentioned in the table - The validation is false
 
-                            bln2BValidated = True
+                            blnFormulaFailed = True
                             ' Failures are only recorded against an existing row of the error
                             ' table for this sheet and column. No new row is ever added.
                             If dtTempView.Count > 0 Then
@@ -110,16 +106,16 @@ Partial Public Class frmGeneralInfo
 
                         End If
                         ' Clears the scratch cell so no formula is left behind in the sheet.
-                        objForm.Cells(constIntFormulaRow, constIntFormulaCol).Formula = ""
+                        objDataSheet.Cells(constIntFormulaRow, constIntFormulaCol).Formula = ""
                     Next
                     ' dtTempView and dvSheetName are shared fields, so their filters are reset
                     ' after use.
                     dtTempView.RowFilter = ""
                 Else
 
-                    objForm.Cells(constIntFormulaRow, constIntFormulaCol).Formula = "=" & dtEvalForm(intI).Item("ValidationFormula").ToString
-                    If UCase(objForm.Cells(constIntFormulaRow, constIntFormulaCol).Value.ToString) = UCase(dtEvalForm(intI).Item("Output").ToString) Or objForm.Cells(constIntFormulaRow, constIntFormulaCol).Value.ToString = "-2146826273" Then
-                        bln2BValidated = True
+                    objDataSheet.Cells(constIntFormulaRow, constIntFormulaCol).Formula = "=" & dtEvalForm(intI).Item("ValidationFormula").ToString
+                    If UCase(objDataSheet.Cells(constIntFormulaRow, constIntFormulaCol).Value.ToString) = UCase(dtEvalForm(intI).Item("Output").ToString) Or objDataSheet.Cells(constIntFormulaRow, constIntFormulaCol).Value.ToString = "-2146826273" Then
+                        blnFormulaFailed = True
                         strRow = ""
 
                         dvSheetName.RowFilter = "SheetName ='" & dtEvalForm(intI).Item("ErrorSheetName").ToString & "'"
@@ -156,19 +152,19 @@ Partial Public Class frmGeneralInfo
                         End If
                         dtTempView.RowFilter = ""
                     End If
-                    objForm.Cells(constIntFormulaRow, constIntFormulaCol).Formula = ""
+                    objDataSheet.Cells(constIntFormulaRow, constIntFormulaCol).Formula = ""
 
                 End If
             Next
-            objForm.Protect(strWSheetPwd)
+            objDataSheet.Protect(strWSheetPwd)
             ' True when at least one formula produced its Output value.
-            ExecuteFormula = bln2BValidated
+            ExecuteFormula = blnFormulaFailed
         Catch ex As Exception
             MessageBox.Show("Evaluate Special Validation :-" & intI & ex.Message, strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
             ' On any error the sheet is re-protected and the Excel objects are released. Returning
             ' True makes the caller treat the check as failed.
-            If objForm IsNot Nothing Then objForm.Protect(strWSheetPwd)
-            releaseObject(objForm)
+            If objDataSheet IsNot Nothing Then objDataSheet.Protect(strWSheetPwd)
+            releaseObject(objDataSheet)
             releaseObject(objWorkBook)
             releaseObject(objExcel)
             ExecuteFormula = True

@@ -119,7 +119,7 @@ Partial Public Class frmGeneralInfo
         GetExcelProcess()
         Try
             Dim blnDataError As Boolean
-            Dim blnSpesialError As Boolean
+            Dim blnDetailError As Boolean
             Dim blnValidationError As Boolean
             objWorkBook = objExcel.Workbooks.Open(strExcelPath, False, False)
             Dim da As OleDbDataAdapter
@@ -258,7 +258,7 @@ Partial Public Class frmGeneralInfo
                 validateExcelData = False
                 Exit Function
             End If
-            blnSpesialError = SetAndValidateData(True)
+            blnDetailError = SetAndValidateData(True)
             ResetCommentsAndColour()
             blnValidationError = SpecialValidation()
             ' A True result from ExecuteFormula counts as a validation error.
@@ -269,7 +269,7 @@ Partial Public Class frmGeneralInfo
             releaseObject(objWorkBook)
             releaseObject(objExcel)
             ' The workbook passes only when all three checks report no error.
-            If blnDataError Or blnSpesialError Or blnValidationError Then
+            If blnDataError Or blnDetailError Or blnValidationError Then
                 validateExcelData = False
             Else
                 validateExcelData = True

@@ -9,7 +9,7 @@ Partial Public Class frmMainForm
 
     Private Sub ExcelToExcel()
         Dim objAuditWorkSheet As Object
-        Dim re As Object
+        Dim rngCell As Object
         Try
             StoreExcelProcess()
 
@@ -20,46 +20,41 @@ Partial Public Class frmMainForm
             ' the end.
             objWorkBook = objExcel.Workbooks.Open(strNewExcelPath, False, False)
 
-            Dim objLogWorkSheet As Object
-            Dim strNewCellValue As String
-            Dim strOldCellValue As String
 
             Dim strNewSheetName As String
-            Dim strOldSheetName As String
             Dim intCellCount As Integer
             Dim intEndRow As Integer
-            Dim blnWOpenClose As Boolean
-            Dim dgvDllDetails As DataView
-            Dim dgvSheetNames As DataView
+            Dim blnSheetOpen As Boolean
+            Dim dvDllDetails As DataView
+            Dim dvSheetNames As DataView
             Dim rowSel As String
             Dim colSel As String
-            Dim sRowFilter As String
-            Dim dlltablename As String
+            Dim strNewStartRow As String
             Dim elementCount As Integer
             Dim StartRowSel As String
-            Dim HAvalue As Integer
-            Dim objCmd As OleDb.OleDbDataAdapter
-            Dim newline As String
+            Dim intLastColumn As Integer
+            Dim daMaster As OleDb.OleDbDataAdapter
+            Dim strSql As String
 
             ' Val of the first four characters gives the starting year, so "2014-15" gives 2014.
             ' 3CEB from that year uses the E2E mapping table. Both results are stored under the
             ' name "eFilingMaster", so the code below reads either the same way.
             If cmbFormNo2.Text = "3CEB" And Val(Mid(cmbAY2.Text, 1, 4)) >= 2014 Then
-                newline = "select * from eFilingMasterE2E"
+                strSql = "select * from eFilingMasterE2E"
             Else
-                newline = "select * from eFilingMaster"
+                strSql = "select * from eFilingMaster"
             End If
-            objCmd = New OleDb.OleDbDataAdapter(newline, conn)
-            objCmd.Fill(dsDll, "eFilingMaster")
-            objCmd.Dispose()
-            dgvDllDetails = New DataView(dsDll.Tables("eFilingMaster"))
+            daMaster = New OleDb.OleDbDataAdapter(strSql, conn)
+            daMaster.Fill(dsDll, "eFilingMaster")
+            daMaster.Dispose()
+            dvDllDetails = New DataView(dsDll.Tables("eFilingMaster"))
 
-            dgvSheetNames = New DataView(dsDll.Tables("Sheet Names"))
+            dvSheetNames = New DataView(dsDll.Tables("Sheet Names"))
 
             ReadExcelData(strOlderExcelPath, dsDll.Tables("OldSheetName"))
 
 
-            blnWOpenClose = False
+            blnSheetOpen = False
 
             Dim strTable As String
             strTable = "ExcelVersion"
@@ -107,25 +102,25 @@ Partial Public Class frmMainForm
                                 For row As Integer = CInt(dsDll.Tables(strTable).Rows(i).Item("StartRow").ToString) - 2 To dsExcel.Tables(strNewSheetName).Rows.Count - 1
                                     If dsExcel.Tables(strNewSheetName).Rows(row).Item(CInt(Val(dsDll.Tables(strTable).Rows(i).Item("LastColumn").ToString))).ToString <> "" Then
                                         strExlValue = dsExcel.Tables(strNewSheetName).Rows(row).Item(CInt(Val(dsDll.Tables(strTable).Rows(i).Item("LastColumn").ToString))).ToString
-                                        re = objAuditWorkSheet.Cells(row + 2, Val(dsDll.Tables(strTable).Rows(i).Item("LastColumn").ToString) + 1)
-                                        re.value = strExlValue
+                                        rngCell = objAuditWorkSheet.Cells(row + 2, Val(dsDll.Tables(strTable).Rows(i).Item("LastColumn").ToString) + 1)
+                                        rngCell.value = strExlValue
                                     End If
                                 Next
                             End If
                         End If
                     End If
-                    dgvDllDetails.RowFilter = "ParentName = '" & dsDll.Tables(strTable).Rows(i).Item("ParentName").ToString & "' and ElementName ='" & dsDll.Tables(strTable).Rows(i).Item("ElementName").ToString & "' and (colourcode = '24' or colourcode ='' or colourcode is null)"
+                    dvDllDetails.RowFilter = "ParentName = '" & dsDll.Tables(strTable).Rows(i).Item("ParentName").ToString & "' and ElementName ='" & dsDll.Tables(strTable).Rows(i).Item("ElementName").ToString & "' and (colourcode = '24' or colourcode ='' or colourcode is null)"
                     ' When ParentName and ElementName match several mapping rows, RepeatSequence
                     ' picks the one for this ExcelVersion row.
-                    If dgvDllDetails.Count > 1 Then
-                        dgvDllDetails.RowFilter = "ParentName = '" & dsDll.Tables(strTable).Rows(i).Item("ParentName").ToString & "' and ElementName ='" & dsDll.Tables(strTable).Rows(i).Item("ElementName").ToString & "' and RepeatSequence ='" & dsDll.Tables(strTable).Rows(i).Item("RepeatSequence").ToString & "'  and (colourcode = '24' or colourcode ='' or colourcode is null)"
+                    If dvDllDetails.Count > 1 Then
+                        dvDllDetails.RowFilter = "ParentName = '" & dsDll.Tables(strTable).Rows(i).Item("ParentName").ToString & "' and ElementName ='" & dsDll.Tables(strTable).Rows(i).Item("ElementName").ToString & "' and RepeatSequence ='" & dsDll.Tables(strTable).Rows(i).Item("RepeatSequence").ToString & "'  and (colourcode = '24' or colourcode ='' or colourcode is null)"
                     End If
 
-                    For j = 0 To dgvDllDetails.Count - 1
+                    For j = 0 To dvDllDetails.Count - 1
                         rowSel = dsDll.Tables(strTable).Rows(i).Item("Row").ToString
                         colSel = dsDll.Tables(strTable).Rows(i).Item("Col").ToString
                         StartRowSel = dsDll.Tables(strTable).Rows(i).Item("StartRow").ToString
-                        HAvalue = Val(dsDll.Tables(strTable).Rows(i).Item("LastColumn").ToString)
+                        intLastColumn = Val(dsDll.Tables(strTable).Rows(i).Item("LastColumn").ToString)
                         If dsDll.Tables(strTable).Rows(i).Item("LastRow").ToString <> "" Then
                             ' LastRow counts rows from StartRow. LastRow 20 with StartRow 6 ends at
                             ' sheet row 25, table row 23, so the limit is 24, one past it. A blank
@@ -135,24 +130,24 @@ Partial Public Class frmMainForm
                             elementCount = dsExcel.Tables(strNewSheetName).Rows.Count
                         End If
 
-                        mRowNo = dgvDllDetails(j).Item("Row").ToString
-                        mColNo = dgvDllDetails(j).Item("Col").ToString
-                        sRowFilter = dgvDllDetails(j).Item("StartRow").ToString
-                        strSheetname = dgvDllDetails(j).Item("SheetName").ToString
-                        dgvSheetNames.RowFilter = "SheetName='" & strSheetname & "'"
+                        mRowNo = dvDllDetails(j).Item("Row").ToString
+                        mColNo = dvDllDetails(j).Item("Col").ToString
+                        strNewStartRow = dvDllDetails(j).Item("StartRow").ToString
+                        strSheetname = dvDllDetails(j).Item("SheetName").ToString
+                        dvSheetNames.RowFilter = "SheetName='" & strSheetname & "'"
 
                         ' When no Sheet Names row matches, intCellCount and intEndRow keep
                         ' whatever values an earlier pass left.
-                        If dgvSheetNames.Count > 0 Then
-                            intCellCount = Val(dgvSheetNames(0).Item("LastColumn").ToString)
-                            If dgvSheetNames(0).Item("LastRow").ToString <> "" Then
-                                intEndRow = Val(dgvSheetNames(0).Item("LastRow").ToString) + Val(sRowFilter) - 2
+                        If dvSheetNames.Count > 0 Then
+                            intCellCount = Val(dvSheetNames(0).Item("LastColumn").ToString)
+                            If dvSheetNames(0).Item("LastRow").ToString <> "" Then
+                                intEndRow = Val(dvSheetNames(0).Item("LastRow").ToString) + Val(strNewStartRow) - 2
                             ElseIf dsExcel.Tables.Contains(strNewSheetName) Then
                                 intEndRow = dsExcel.Tables(strNewSheetName).Rows.Count
                             End If
                         End If
                         ' Clears the filter so the view is not left narrowed for the next lookup.
-                        dgvSheetNames.RowFilter = ""
+                        dvSheetNames.RowFilter = ""
 
                         ' A numeric Row on both sides means a single cell. "DETAILS" on both sides
                         ' means a repeating block. Any other combination copies nothing.
@@ -161,7 +156,7 @@ Partial Public Class frmMainForm
 
                                 ' Dates are rewritten as yyyy-MM-dd. A value that does not parse
                                 ' becomes empty and is not written.
-                                If UCase(dgvDllDetails(j).Item("Validation").ToString) = "DATE" Then
+                                If UCase(dvDllDetails(j).Item("Validation").ToString) = "DATE" Then
                                     ' rowSel/colSel give the cell in the old workbook, read at
                                     ' table index (Row - 2, Col - 1). mRowNo/mColNo give the
                                     ' target cell in the new workbook. Row 10, Col 3 reads
@@ -182,7 +177,7 @@ Partial Public Class frmMainForm
                                     ' Only one worksheet is left unprotected at a time. The
                                     ' previous one is protected again before switching, and the
                                     ' first write opens and unprotects a sheet.
-                                    If blnWOpenClose = True Then
+                                    If blnSheetOpen = True Then
                                         If objAuditWorkSheet.Name.ToString <> strSheetname Then
                                             objAuditWorkSheet.Protect(strWSheetPwd)
                                             objAuditWorkSheet = objWorkBook.Sheets(strSheetname)
@@ -191,11 +186,11 @@ Partial Public Class frmMainForm
                                     Else
                                         objAuditWorkSheet = objWorkBook.Sheets(strSheetname)
                                         objAuditWorkSheet.Unprotect(strWSheetPwd)
-                                        blnWOpenClose = True
+                                        blnSheetOpen = True
                                     End If
 
-                                    re = objAuditWorkSheet.Cells(Val(mRowNo), Val(mColNo))
-                                    re.value = strExlValue
+                                    rngCell = objAuditWorkSheet.Cells(Val(mRowNo), Val(mColNo))
+                                    rngCell.value = strExlValue
 
                                 End If
                             End If
@@ -203,8 +198,8 @@ Partial Public Class frmMainForm
                             If UCase(rowSel) = "DETAILS" And UCase(mRowNo) = "DETAILS" Then
                                 ' Skips this mapping row when any row or column setting it needs
                                 ' is not numeric.
-                                If Not IsNumeric(sRowFilter) Or Not IsNumeric(StartRowSel) Or Not IsNumeric(mColNo) Then
-                                    GoTo line
+                                If Not IsNumeric(strNewStartRow) Or Not IsNumeric(StartRowSel) Or Not IsNumeric(mColNo) Then
+                                    GoTo NextMapping
                                 End If
                                 ' The block stops at the smaller of the two limits: the mapping's
                                 ' LastRow window and the Sheet Names LastRow window.
@@ -213,19 +208,19 @@ Partial Public Class frmMainForm
                                 End If
                                 If dsExcel.Tables.Contains(strNewSheetName) Then
                                     For row As Integer = CInt(StartRowSel) - 2 To intEndRow - 1
-                                        Dim flag As Boolean = False
+                                        Dim blnHasValue As Boolean = False
                                         ' A row continues the block only if one of its first
-                                        ' HAvalue columns is neither blank nor "(Select)". The
-                                        ' first row failing this ends the block. With HAvalue 4,
+                                        ' intLastColumn columns is neither blank nor "(Select)". The
+                                        ' first row failing this ends the block. With intLastColumn 4,
                                         ' columns 0-3 are checked.
-                                        For col As Integer = 0 To HAvalue - 1
+                                        For col As Integer = 0 To intLastColumn - 1
                                             If Trim(dsExcel.Tables(strNewSheetName).Rows(row).Item(col).ToString) <> "" And Trim(dsExcel.Tables(strNewSheetName).Rows(row).Item(col).ToString) <> "(Select)" Then
-                                                flag = True
+                                                blnHasValue = True
                                                 Exit For
                                             End If
                                         Next
-                                        If Not flag = True Then Exit For
-                                        If UCase(dgvDllDetails(j).Item("Validation").ToString) = "DATE" Then
+                                        If Not blnHasValue = True Then Exit For
+                                        If UCase(dvDllDetails(j).Item("Validation").ToString) = "DATE" Then
                                             If IsDate(dsExcel.Tables(strNewSheetName).Rows(row).Item(CInt(colSel) - 1).ToString) Then
                                                 strExlValue = Format(Convert.ToDateTime(dsExcel.Tables(strNewSheetName).Rows(row).Item(CInt(colSel) - 1).ToString), "yyyy-MM-dd")
                                             Else
@@ -236,7 +231,7 @@ Partial Public Class frmMainForm
                                         End If
 
                                         If strExlValue <> "" Then
-                                            If blnWOpenClose = True Then
+                                            If blnSheetOpen = True Then
                                                 If objAuditWorkSheet.Name.ToString <> strSheetname Then
                                                     objAuditWorkSheet.Protect(strWSheetPwd)
                                                     objAuditWorkSheet = objWorkBook.Sheets(strSheetname)
@@ -245,18 +240,18 @@ Partial Public Class frmMainForm
                                             Else
                                                 objAuditWorkSheet = objWorkBook.Sheets(strSheetname)
                                                 objAuditWorkSheet.Unprotect(strWSheetPwd)
-                                                blnWOpenClose = True
+                                                blnSheetOpen = True
                                             End If
                                             ' Target row realigns the block to the new start row.
                                             ' With StartRow 6 in the old sheet and StartRow 8 in
                                             ' the mapping, the first old row (table row 4) becomes
                                             ' 4 - 6 + 8 + 2 = sheet row 8.
-                                            re = objAuditWorkSheet.Cells(Val(row - Val(StartRowSel) + Val(sRowFilter) + 2), Val(mColNo))
-                                            re.value = strExlValue
+                                            rngCell = objAuditWorkSheet.Cells(Val(row - Val(StartRowSel) + Val(strNewStartRow) + 2), Val(mColNo))
+                                            rngCell.value = strExlValue
                                         End If
                                     Next
                                 End If
-line:
+NextMapping:
                             End If
                         End If
                     Next
@@ -272,7 +267,7 @@ line:
             lblExToExStatus.Visible = False
             KillProcess()
             releaseObject(objAuditWorkSheet)
-            releaseObject(re)
+            releaseObject(rngCell)
             releaseObject(objWorkBook)
             releaseObject(objExcel)
 
@@ -285,7 +280,7 @@ line:
             lblExToExStatus.Visible = False
             KillProcess()
             releaseObject(objAuditWorkSheet)
-            releaseObject(re)
+            releaseObject(rngCell)
             releaseObject(objWorkBook)
             releaseObject(objExcel)
             End

@@ -12,10 +12,10 @@ Partial Public Class frmMainForm
     ''' </summary>
     Private Function validateExcelData() As Boolean
 
-        Dim bolCheck1 As Boolean
-        Dim bolCheck2 As Boolean
-        Dim bolCheck3 As Boolean
-        Dim blFailed As Boolean
+        Dim bolDetailError As Boolean
+        Dim bolFixedError As Boolean
+        Dim bolSpecialError As Boolean
+        Dim blnValid As Boolean
         Dim oleReader As OleDb.OleDbDataAdapter
         Dim objReader
 
@@ -151,7 +151,7 @@ Partial Public Class frmMainForm
 
             ' strFinYear is read right after this first pass, so the pass must stay before the
             ' year check. If strFinYear is Nothing, .Length throws and the Catch handles it.
-            bolCheck2 = SetAndValidateData(False)
+            bolFixedError = SetAndValidateData(False)
 
             ' A 7-character value shaped like "YYYY-YY" is cut to its first four characters.
             If strFinYear.Length = 7 Then
@@ -183,39 +183,39 @@ Partial Public Class frmMainForm
                 KillProcess()
                 releaseObject(objWorkBook)
                 releaseObject(objExcel)
-                blFailed = False
+                blnValid = False
                 GoTo Exit1
             End If
 
-            bolCheck1 = SetAndValidateData(True) 'Evaluate Data
+            bolDetailError = SetAndValidateData(True) 'Evaluate Data
 
             ' This runs between the data evaluation and the special validation.
             Call ResetCommentsAndColour() 'Reset comments and colour
 
-            bolCheck3 = SpecialValidation() 'Special Validation on Columns
+            bolSpecialError = SpecialValidation() 'Special Validation on Columns
 
-            ' ExecuteFormula always runs. Its True sets bolCheck3, but its False never clears a
-            ' True from SpecialValidation.
+            ' ExecuteFormula always runs. Its True sets bolSpecialError, but its False never clears
+            ' a True from SpecialValidation.
             If ExecuteFormula() = True Then
-                bolCheck3 = True
+                bolSpecialError = True
             End If
 
             KillProcess()
             releaseObject(objWorkBook)
             releaseObject(objExcel)
 
-            ' blFailed is True only when all three checks returned False.
-            If bolCheck2 = True Or bolCheck1 = True Or bolCheck3 = True Then
-                blFailed = False
+            ' blnValid is True only when all three checks returned False.
+            If bolFixedError = True Or bolDetailError = True Or bolSpecialError = True Then
+                blnValid = False
             Else
-                blFailed = True
+                blnValid = True
             End If
 
         Catch ex As Exception
             ' End after the message stops the whole application, so the caller never receives
-            ' blFailed on this path.
+            ' blnValid on this path.
             MessageBox.Show("Validate Excel Data :-" & ex.Message, strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            blFailed = False
+            blnValid = False
             KillProcess()
             releaseObject(objWorkBook)
             releaseObject(objExcel)
@@ -223,7 +223,7 @@ Partial Public Class frmMainForm
 
         End Try
 Exit1:
-        Return blFailed
+        Return blnValid
     End Function
 
     ''' <summary>
@@ -231,11 +231,11 @@ Exit1:
     ''' </summary>
     Private Function validateExcelDataComment() As Boolean
 
-        Dim bolCheck1 As Boolean
-        Dim bolCheck2 As Boolean
-        Dim bolCheck3 As Boolean
+        Dim bolDetailError As Boolean
+        Dim bolFixedError As Boolean
+        Dim bolSpecialError As Boolean
 
-        Dim blFailed As Boolean
+        Dim blnValid As Boolean
         Dim oleReader As OleDb.OleDbDataAdapter
         Dim objReader
 
@@ -359,7 +359,7 @@ Exit1:
 
             ' strFinYear is read right after this first pass, so the pass must stay before the
             ' year check.
-            bolCheck2 = SetAndValidateData(False)
+            bolFixedError = SetAndValidateData(False)
 
             If strFinYear.Length = 7 Then
                 strFinYear = Mid(strFinYear, 1, 4)
@@ -385,19 +385,19 @@ Exit1:
                 KillProcess()
                 releaseObject(objWorkBook)
                 releaseObject(objExcel)
-                blFailed = False
+                blnValid = False
                 GoTo Exit2
             End If
 
-            bolCheck1 = SetAndValidateData(True)
+            bolDetailError = SetAndValidateData(True)
 
             Call ResetCommentsAndColour() 'Reset comments and colour
 
-            bolCheck3 = SpecialValidation() 'Special Validation on Columns
+            bolSpecialError = SpecialValidation() 'Special Validation on Columns
 
-            ' A True from ExecuteFormula sets bolCheck3, but its False never clears it.
+            ' A True from ExecuteFormula sets bolSpecialError, but its False never clears it.
             If ExecuteFormula() = True Then
-                bolCheck3 = True
+                bolSpecialError = True
             End If
 
 
@@ -405,18 +405,18 @@ Exit1:
             releaseObject(objWorkBook)
             releaseObject(objExcel)
 
-            ' blFailed is True only when all three checks returned False.
-            If bolCheck2 = True Or bolCheck1 = True Or bolCheck3 = True Then
-                blFailed = False
+            ' blnValid is True only when all three checks returned False.
+            If bolFixedError = True Or bolDetailError = True Or bolSpecialError = True Then
+                blnValid = False
             Else
-                blFailed = True
+                blnValid = True
             End If
 
         Catch ex As Exception
             ' End after the message stops the whole application, so the caller never receives
-            ' blFailed on this path.
+            ' blnValid on this path.
             MessageBox.Show("Validate Excel Data :-" & ex.Message, strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            blFailed = False
+            blnValid = False
             KillProcess()
             releaseObject(objWorkBook)
             releaseObject(objExcel)
@@ -425,7 +425,7 @@ Exit1:
         End Try
 
 Exit2:
-        Return blFailed
+        Return blnValid
 
     End Function
 

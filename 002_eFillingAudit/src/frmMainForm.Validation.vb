@@ -152,11 +152,9 @@ Partial Public Class frmMainForm
                     If dr(0).Item("IsEnum") = True Then
                         strWrongPattern = ""
                         'Validate the Enum Pattern
-                        Dim str As String
                         Dim strMatch() As String
                         Dim strEnum As String
-                        str = dr(0).Item("Pattern").ToString
-                        strMatch = str.Split("|"c)
+                        strMatch = dr(0).Item("Pattern").ToString.Split("|"c)
                         For Each strEnum In strMatch
                             If strFldVal = strEnum Then
                                 Return True
@@ -178,14 +176,14 @@ Partial Public Class frmMainForm
                         strWrongPattern = ""
                         Return True
                     ElseIf dr(0).Item("Pattern").ToString = "FloatingPercentage" Or dr(0).Item("Pattern").ToString = "FloatingPercentage1" Then
-                        Dim pentFlt As String
+                        Dim strPercentLimit As String
                         ' FloatingPercentage1 allows values up to 10000; FloatingPercentage allows
                         ' up to 100. Decimal places are limited by the form-level FractionDigit.
                         If dr(0).Item("Pattern").ToString = "FloatingPercentage1" Then
-                            pentFlt = "10000"
-                        Else : pentFlt = "100"
+                            strPercentLimit = "10000"
+                        Else : strPercentLimit = "100"
                         End If
-                        If Val(strFldVal) > Val(pentFlt) Then
+                        If Val(strFldVal) > Val(strPercentLimit) Then
                             strWrongPattern = dr(0).Item("ErrMessages").ToString
                             Return False
                         End If
@@ -278,14 +276,9 @@ Partial Public Class frmMainForm
                         Return True 'return true if pattern blank
                     End If
 
-                    Dim Arr1 As String
-                    Arr1 = dr(0).Item("Pattern").ToString
-                    If Arr1 = "" Then
-                        Return True
-                    End If
                     Dim Match As Match
                     Dim pass As Boolean
-                    Match = Regex.Match(strFldVal, Arr1)
+                    Match = Regex.Match(strFldVal, dr(0).Item("Pattern").ToString)
                     pass = Match.Success
                     If pass = False Then
                         strWrongPattern = dr(0).Item("ErrMessages").ToString
@@ -312,10 +305,10 @@ Partial Public Class frmMainForm
                             Return True
                         End If
                     Next
-                    Dim strEnum() As DataRow
-                    strEnum = dsDll.Tables("EnumErrorMsg").Select("EnumId ='" & EnumId & "'")
-                    If strEnum.Length > 0 Then
-                        strWrongPattern = strEnum(0).Item("ErrMessages").ToString
+                    Dim drEnumMsg() As DataRow
+                    drEnumMsg = dsDll.Tables("EnumErrorMsg").Select("EnumId ='" & EnumId & "'")
+                    If drEnumMsg.Length > 0 Then
+                        strWrongPattern = drEnumMsg(0).Item("ErrMessages").ToString
                     End If
                     Return False
                 Else
