@@ -12,31 +12,27 @@ Partial Public Class frmGeneralInfo
         ' strWrongPattern and the form-level MinVal and MaxVal are shared state. Only the DATE and
         ' DOUBLE checks read MinVal and MaxVal, so the caller must set them before each call.
         strWrongPattern = ""
-        Dim DefaultValue As String
 
         Select Case UCase(strDatatype)
             Case "DATE"
-                DefaultValue = StrbaseVal
-                If Not IsDate(DefaultValue) Then Return False
-                Dim Str11 As String
-                Str11 = StrbaseVal
+                If Not IsDate(StrbaseVal) Then Return False
                 ' The date bounds apply only when MinVal or MaxVal parse as dates. A blank or
                 ' non-date bound means that side has no limit.
                 If IsDate(MinVal) Then
-                    If CDate(MinVal) > CDate(Str11) Then
+                    If CDate(MinVal) > CDate(StrbaseVal) Then
                         Return False
                     End If
                 End If
                 If IsDate(MaxVal) Then
-                    If CDate(MaxVal) < CDate(Str11) Then
+                    If CDate(MaxVal) < CDate(StrbaseVal) Then
                         Return False
                     End If
                 End If
-                Dim Str1 As Date
-                Str1 = CDate(DefaultValue)
+                Dim dtValue As Date
+                dtValue = CDate(StrbaseVal)
                 ' StrbaseVal is ByRef, so a valid date is written back to the caller as
                 ' yyyy-MM-dd. Month and day are zero-padded, so month 7, day 3 gives "-07-03".
-                StrbaseVal = Str1.Year & "-" & Format(Str1.Month, "00") & "-" & Format(Str1.Day, "00")
+                StrbaseVal = dtValue.Year & "-" & Format(dtValue.Month, "00") & "-" & Format(dtValue.Day, "00")
                 Return True
             Case "STRING"
                 If MaxLen <> "" Then
@@ -65,23 +61,19 @@ Partial Public Class frmGeneralInfo
                 End If
                 Return True
             Case "LONG"
-                Dim Str1 As String
-                Str1 = StrbaseVal
-                If Not IsNumeric(Str1) Then Return False
-                If GetCharVerification(Str1, True, "-", True) = False Then Return False
-                If Int(Str1) <> Val(Str1) Then Return False
+                If Not IsNumeric(StrbaseVal) Then Return False
+                If GetCharVerification(StrbaseVal, True, "-", True) = False Then Return False
+                If Int(StrbaseVal) <> Val(StrbaseVal) Then Return False
                 ' Int equals Val for "5.0", so the check above lets it through. This dot test is
                 ' what rejects it.
-                If InStr(Str1, ".", CompareMethod.Text) > 0 Then Return False
+                If InStr(StrbaseVal, ".", CompareMethod.Text) > 0 Then Return False
                 Return True
             Case "UNSIGNEDLONG"
-                Dim Str1 As String
-                Str1 = StrbaseVal
-                If Not IsNumeric(Str1) Then Return False
-                If GetCharVerification(Str1, True, "", True) = False Then Return False
-                If Val(Str1) < 0 Then Return False
-                If Int(Str1) <> Val(Str1) Then Return False
-                If InStr(Str1, ".", CompareMethod.Text) > 0 Then Return False
+                If Not IsNumeric(StrbaseVal) Then Return False
+                If GetCharVerification(StrbaseVal, True, "", True) = False Then Return False
+                If Val(StrbaseVal) < 0 Then Return False
+                If Int(StrbaseVal) <> Val(StrbaseVal) Then Return False
+                If InStr(StrbaseVal, ".", CompareMethod.Text) > 0 Then Return False
             ' UNSIGNEDLONG has no Return of its own. A value that passes its checks falls through
             ' to the final Return True.
             Case "NCNAME"
@@ -90,13 +82,11 @@ Partial Public Class frmGeneralInfo
                 End If
                 Return True
             Case "INTEGER"
-                Dim Str1 As String
-                Str1 = StrbaseVal
-                If Not IsNumeric(Str1) Then Return False
-                If Int(Str1) <> Val(Str1) Then Return False
-                If InStr(Str1, ".", CompareMethod.Text) > 0 Then Return False
+                If Not IsNumeric(StrbaseVal) Then Return False
+                If Int(StrbaseVal) <> Val(StrbaseVal) Then Return False
+                If InStr(StrbaseVal, ".", CompareMethod.Text) > 0 Then Return False
                 If MaxLen <> "" Then
-                    If Str1.Length > Val(MaxLen) Then Return False
+                    If StrbaseVal.Length > Val(MaxLen) Then Return False
                 End If
                 Return True
             Case "FLOAT"
@@ -106,14 +96,12 @@ Partial Public Class frmGeneralInfo
                 End If
                 Return True
             Case "UNSIGNEDINT"
-                Dim Str1 As String
-                Str1 = StrbaseVal
-                If Not IsNumeric(Str1) Then Return False
-                If Int(Str1) < 0 Then Return False
-                If Int(Str1) <> Val(Str1) Then Return False
-                If InStr(Str1, ".", CompareMethod.Text) > 0 Then Return False
+                If Not IsNumeric(StrbaseVal) Then Return False
+                If Int(StrbaseVal) < 0 Then Return False
+                If Int(StrbaseVal) <> Val(StrbaseVal) Then Return False
+                If InStr(StrbaseVal, ".", CompareMethod.Text) > 0 Then Return False
                 If MaxLen <> "" Then
-                    If Str1.Length > Val(MaxLen) Then Return False
+                    If StrbaseVal.Length > Val(MaxLen) Then Return False
                 End If
                 Return True
             Case "UNSIGNEDFLOAT"

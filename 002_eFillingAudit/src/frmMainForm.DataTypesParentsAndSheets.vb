@@ -17,28 +17,25 @@ Partial Public Class frmMainForm
 
         Select Case UCase(strDatatype)
             Case "DATE"
-                Dim strTempVal As String
                 Dim dtTempval As Date
 
-                strTempVal = StrbaseVal
-
-                If IsDate(strTempVal) = False Then
+                If IsDate(StrbaseVal) = False Then
                     Return False
                 End If
 
                 ' An empty or non-date MinVal or MaxVal leaves that side of the range open.
                 If IsDate(MinVal) Then
-                    If CDate(MinVal) > CDate(strTempVal) Then
+                    If CDate(MinVal) > CDate(StrbaseVal) Then
                         Return False
                     End If
                 End If
                 If IsDate(MaxVal) Then
-                    If CDate(MaxVal) < CDate(strTempVal) Then
+                    If CDate(MaxVal) < CDate(StrbaseVal) Then
                         Return False
                     End If
                 End If
 
-                dtTempval = strTempVal
+                dtTempval = StrbaseVal
 
                 ' For example, a value that parses to 7 March 2021 becomes "2021-03-07". Month and
                 ' day are zero-padded so the text sorts and compares in date order.
@@ -104,27 +101,25 @@ Partial Public Class frmMainForm
 
             Case "LONG"
 
-                Dim strTempVal As String
-                strTempVal = StrbaseVal
 
                 ' IsNumeric runs first so that Int and Val below only see numeric text.
-                If IsNumeric(strTempVal) = False Then
+                If IsNumeric(StrbaseVal) = False Then
                     Return False
                 End If
 
-                If GetCharVerification(strTempVal, True, "-", True) = False Then
+                If GetCharVerification(StrbaseVal, True, "-", True) = False Then
                     Return False
                 End If
 
                 ' This rejects fractional values such as "5.5", where Int gives 5 and Val gives
                 ' 5.5.
-                If Int(strTempVal) <> Val(strTempVal) Then
+                If Int(StrbaseVal) <> Val(StrbaseVal) Then
                     Return False
                 End If
 
                 ' "5.0" passes the Int/Val test because both give 5, so the decimal point is
                 ' rejected separately.
-                If InStr(strTempVal, ".", CompareMethod.Text) > 0 Then
+                If InStr(StrbaseVal, ".", CompareMethod.Text) > 0 Then
                     Return False
                 End If
 
@@ -132,26 +127,24 @@ Partial Public Class frmMainForm
 
             Case "UNSIGNEDLONG"
 
-                Dim strTempVal As String
-                strTempVal = StrbaseVal
 
-                If IsNumeric(strTempVal) = False Then
+                If IsNumeric(StrbaseVal) = False Then
                     Return False
                 End If
 
-                If GetCharVerification(strTempVal, True, "", True) = False Then
+                If GetCharVerification(StrbaseVal, True, "", True) = False Then
                     Return False
                 End If
 
-                If Val(strTempVal) < 0 Then
+                If Val(StrbaseVal) < 0 Then
                     Return False
                 End If
 
-                If Int(strTempVal) <> Val(strTempVal) Then
+                If Int(StrbaseVal) <> Val(StrbaseVal) Then
                     Return False
                 End If
 
-                If InStr(strTempVal, ".", CompareMethod.Text) > 0 Then
+                If InStr(StrbaseVal, ".", CompareMethod.Text) > 0 Then
                     Return False
                 End If
 
@@ -168,23 +161,21 @@ Partial Public Class frmMainForm
 
             Case "INTEGER"
 
-                Dim strTempVal As String
-                strTempVal = StrbaseVal
 
-                If IsNumeric(strTempVal) = False Then
+                If IsNumeric(StrbaseVal) = False Then
                     Return False
                 End If
 
-                If Int(strTempVal) <> Val(strTempVal) Then
+                If Int(StrbaseVal) <> Val(StrbaseVal) Then
                     Return False
                 End If
 
-                If InStr(strTempVal, ".", CompareMethod.Text) > 0 Then
+                If InStr(StrbaseVal, ".", CompareMethod.Text) > 0 Then
                     Return False
                 End If
 
                 If MaxLen <> "" Then
-                    If strTempVal.Length > Val(MaxLen) Then
+                    If StrbaseVal.Length > Val(MaxLen) Then
                         Return False
                     End If
                 End If
@@ -206,28 +197,26 @@ Partial Public Class frmMainForm
 
 
             Case "UNSIGNEDINT"
-                Dim strTempVal As String
-                strTempVal = StrbaseVal
 
-                If IsNumeric(strTempVal) = False Then
+                If IsNumeric(StrbaseVal) = False Then
                     Return False
                 End If
 
                 ' Int rounds down, so "-0.5" becomes -1 and is rejected here.
-                If Int(strTempVal) < 0 Then
+                If Int(StrbaseVal) < 0 Then
                     Return False
                 End If
 
-                If Int(strTempVal) <> Val(strTempVal) Then
+                If Int(StrbaseVal) <> Val(StrbaseVal) Then
                     Return False
                 End If
 
-                If InStr(strTempVal, ".", CompareMethod.Text) > 0 Then
+                If InStr(StrbaseVal, ".", CompareMethod.Text) > 0 Then
                     Return False
                 End If
 
                 If MaxLen <> "" Then
-                    If strTempVal.Length > Val(MaxLen) Then
+                    If StrbaseVal.Length > Val(MaxLen) Then
                         Return False
                     End If
                 End If
