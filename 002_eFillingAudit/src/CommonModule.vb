@@ -41,7 +41,6 @@ Module CommonModule
     Public strLICXMLFile As String
     Public Sub StoreExcelProcess()
         Dim myProcess As System.Diagnostics.Process() 'Get the list of process currently running this will also see windows service
-        Dim Running As Boolean = False
         aryExcel.Clear()
         Try
             myProcess = System.Diagnostics.Process.GetProcessesByName("Excel")
@@ -149,9 +148,7 @@ Module CommonModule
         ws.Close()
     End Sub
     Public Sub GetFile(ByRef sUrl As Object, ByVal strProductSrNo As String, ByVal strFYyr As String, ByVal strFileName As String)
-        Dim frmInfo As frmGeneralInfo
-        frmInfo = frmGeneralInfo
-        DownLoad(strFYyr, sUrl, strFileName, frmInfo.ProgressBar1)
+        DownLoad(strFYyr, sUrl, strFileName, frmGeneralInfo.ProgressBar1)
         frmGeneralInfo.ProgressBar1.Visible = False
         MessageBox.Show("Download Completed!", "eFilingAudit", MessageBoxButtons.OK, MessageBoxIcon.Information)
     End Sub
@@ -345,14 +342,14 @@ Module CommonModule
 
     End Sub
     Public Sub CheckDateFormat()
-        Dim strCurDate As Short
+        Dim shtCurDay As Short
         If IsNumeric(Now.ToString.Substring(0, 2)) = True Then
-            strCurDate = Now.ToString.Substring(0, 2)
+            shtCurDay = Now.ToString.Substring(0, 2)
         Else
-            strCurDate = Now.ToString.Substring(0, 1)
+            shtCurDay = Now.ToString.Substring(0, 1)
         End If
 
-        If strCurDate <> Date.Now.Day Then
+        If shtCurDay <> Date.Now.Day Then
             If MessageBox.Show("Please Change Your Date Regional Settings to 'dd/mm/yyyy'" & vbCrLf & "Do You Want to Change it Now?", strMessageboxCaption, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
                 End
             Else
@@ -433,7 +430,7 @@ Module CommonModule
     Public Sub ShowReleaseNote()
         Try
 
-            If Not System.IO.File.Exists(Application.StartupPath & "\" & "ReleaseNote.pdf") Then
+            If Not System.IO.File.Exists(Application.StartupPath & "\" & strReleaseNoteFileName) Then
 
                 MessageBox.Show("Could not find Release Note.", strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
 
@@ -443,7 +440,7 @@ Module CommonModule
 
             If DialogResult.Yes = MessageBox.Show("This Release Note requires Adobe Reader. Do you have the required application on your machine?", strMessageboxCaption, MessageBoxButtons.YesNo, MessageBoxIcon.Question) Then
 
-                Process.Start(Application.StartupPath & "\" & "ReleaseNote.pdf")
+                Process.Start(Application.StartupPath & "\" & strReleaseNoteFileName)
 
             Else
 

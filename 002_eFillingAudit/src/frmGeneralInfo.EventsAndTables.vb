@@ -12,7 +12,6 @@ Partial Public Class frmGeneralInfo
 
     Private Sub ManupulateTable(ByVal strTableName As String, ByVal strTableNewName As String, ByVal intColumnindex As Integer)
 
-        Dim clmDescription As New DataColumn
         Dim dcPrimary As New DataColumn
         Dim dcDesc As New DataColumn
         Dim dcTextForeignKey As New DataColumn
@@ -20,10 +19,7 @@ Partial Public Class frmGeneralInfo
         Dim rel As DataRelation
         Dim Prkey(1) As DataColumn
 
-        Dim dtChild As New DataTable
-        Dim dtText As New DataTable
-
-        clmDescription = dsMain.Tables(strTableName).Columns.Item(strTableNewName)
+        Dim dtText As DataTable
 
         dsMain.Tables(strTableName).Columns.RemoveAt(intColumnindex)
 

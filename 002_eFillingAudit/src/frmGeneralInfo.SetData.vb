@@ -109,43 +109,43 @@ Partial Public Class frmGeneralInfo
                 ProgressBar1.Value = ProgressBar1.Value + 1
                 lblStatus.Text = "Validating Excel Data[Detail Sheet] : " & dvSheetName(i).Item("SheetName").ToString
                 dvVariableSheet.RowFilter = "SheetName = '" & dvSheetName(i).Item("SheetName").ToString & "' and Col <> 'Static'"
-                Dim intSetData As Integer
+                Dim intEndIndex As Integer
                 Dim count As Integer
-                Dim intDefvalue As Integer
+                Dim intStartRow As Integer
                 Dim intColStartingValue As Integer
                 Dim intLastCol As Integer
                 Dim k As Long
                 Dim lastk As Integer
-                Dim blnval As Boolean
+                Dim blnHasValue As Boolean
                 intColStartingValue = CInt(dvSheetName(i).Item("StartCol"))
-                intDefvalue = CInt(dvSheetName(i).Item("StartRow"))
+                intStartRow = CInt(dvSheetName(i).Item("StartRow"))
                 count = CInt(dvSheetName(i).Item("Columns"))
                 intLastCol = CInt(dvSheetName(i).Item("LastColumn"))
-                ' intSetData is one past the last dsExcel row scanned. With LastRow set, the last
+                ' intEndIndex is one past the last dsExcel row scanned. With LastRow set, the last
                 ' data row is LastRow + StartRow - 1, at k = LastRow + StartRow - 3. For example,
                 ' StartRow 5 and LastRow 100 end at sheet row 104. Otherwise every row loaded into
                 ' dsExcel is scanned.
                 If Not IsDBNull(dvSheetName(i).Item("LastRow")) Then
-                    intSetData = Val(dvSheetName(i).Item("LastRow")) + intDefvalue - 2
+                    intEndIndex = Val(dvSheetName(i).Item("LastRow")) + intStartRow - 2
                 Else
-                    intSetData = dsExcel.Tables(dvSheetName(i).Item("SheetName").ToString).Rows.Count
+                    intEndIndex = dsExcel.Tables(dvSheetName(i).Item("SheetName").ToString).Rows.Count
 
                 End If
                 ' dsExcel row k maps to sheet row k + 2. For example, StartRow 5 starts at k = 3.
                 ' The same offset is passed to Validation below.
-                For k = intDefvalue - 2 To intSetData - 1
+                For k = intStartRow - 2 To intEndIndex - 1
                     ' A row whose first column is blank or "(Select)" is still checked if any
                     ' column up to LastColumn - 1 holds data. A fully empty row ends the scan of
                     ' this sheet, so later rows are never checked.
                     If Trim(dsExcel.Tables(dvSheetName(i).Item("SheetName")).Rows(k)(0).ToString) = "" Or Trim(dsExcel.Tables(dvSheetName(i).Item("SheetName")).Rows(k)(0).ToString) = "(Select)" Then
-                        blnval = False
+                        blnHasValue = False
                         For lastk = 1 To intLastCol - 1
                             If Trim(dsExcel.Tables(dvSheetName(i).Item("SheetName")).Rows(k)(lastk).ToString) <> "" And Trim(dsExcel.Tables(dvSheetName(i).Item("SheetName")).Rows(k)(lastk).ToString) <> "(Select)" Then
-                                blnval = True
+                                blnHasValue = True
                                 Exit For
                             End If
                         Next
-                        If blnval = False Then
+                        If blnHasValue = False Then
                             Exit For
                         End If
 
@@ -203,8 +203,6 @@ Partial Public Class frmGeneralInfo
                             End If
                             If UCase(strMandatory) = "TRUE" Or (UCase(strMandatory) <> "TRUE" And strExlValue <> "") Then
                                 Validation(CInt(dvVariableSheet(j).Item("SrNo").ToString), k + 2)
-                                If UCase(mRowNo) <> "STATIC" Then
-                                End If
                             End If
                         End If
                     Next

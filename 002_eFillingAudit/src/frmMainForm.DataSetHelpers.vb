@@ -14,7 +14,6 @@ Partial Public Class frmMainForm
     ''' value is written as its own element under the parent row when the DataSet is saved as XML.
     ''' </summary>
     Private Sub ManupulateTable(ByVal strTableName As String, ByVal strTableNewName As String, ByVal intColumnindex As Integer)
-        Dim dcOldDataValue As New DataColumn
         Dim dcNewParentKey As New DataColumn
         Dim dcNewDataValue As New DataColumn
         Dim dcNewForeignKey As New DataColumn
@@ -22,10 +21,6 @@ Partial Public Class frmMainForm
         Dim drNewRelation As DataRelation
         Dim arrPrimaryKey(1) As DataColumn
         Dim dtNew As DataTable
-        Dim dtNewevent As New DataTable
-        Dim dtnewRow As New DataTable
-
-        dcOldDataValue = dsMain.Tables(strTableName).Columns(strTableNewName)
 
         ' The column at intColumnindex is dropped, so the child table added below can take the
         ' name strTableNewName without clashing.
@@ -87,7 +82,6 @@ Partial Public Class frmMainForm
         Dim dvSum As DataView
         Try
             If dsMain.Tables("Form3cdDeprAllw").Rows.Count > 0 Then
-                dtNewDepreciation = New DataTable
                 ' Clone copies only the schema, so the merged table starts empty.
                 dtNewDepreciation = dsMain.Tables("Form3cdDeprAllw").Clone
                 dvNewDepreciation = New DataView(dtNewDepreciation)
