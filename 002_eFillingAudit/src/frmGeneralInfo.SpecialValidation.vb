@@ -11,7 +11,7 @@ Partial Public Class frmGeneralInfo
     ''' entry.
     ''' </summary>
     Private Function SpecialValidation() As Boolean
-        Dim errWorkBook As Boolean
+        Dim blnSheetSet As Boolean
         Dim dtView As DataView = New DataView(dsDll.Tables("SpecialValidation"))
         Dim result, Errorfound As Boolean
         Dim found As Boolean = False
@@ -20,7 +20,7 @@ Partial Public Class frmGeneralInfo
 
         Dim ExcelValue As String
         Dim strError, strRowNo As String
-        Dim messageDisplay As Boolean = False
+        Dim blnRuleFailed As Boolean = False
         Dim OrError As Boolean
         Try
             For i As Integer = 1 To intMaxExpressionId
@@ -40,19 +40,19 @@ Partial Public Class frmGeneralInfo
                         End If
                         ' A failing Unique rule only raises the overall flag here.
                         If result = True Then
-                            messageDisplay = True
+                            blnRuleFailed = True
                         End If
                     Else
-                        ' errWorkBook only marks that objOneworksheet has been set. The sheet
+                        ' blnSheetSet only marks that objOneworksheet has been set. The sheet
                         ' object is kept across rules and groups and fetched again only when the
                         ' sheet name changes.
-                        If errWorkBook Then
+                        If blnSheetSet Then
                             If objOneworksheet.Name <> dtView(ruleIdx)("ExcelSheet").ToString Then
                                 objOneworksheet = CType(objWorkBook.Sheets(dtView(ruleIdx)("ExcelSheet").ToString), Excel.Worksheet)
                             End If
                         Else
                             objOneworksheet = CType(objWorkBook.Sheets(dtView(ruleIdx)("ExcelSheet").ToString), Excel.Worksheet)
-                            errWorkBook = True
+                            blnSheetSet = True
                         End If
 
                         ' LookupSheet must name an existing sheet for every non-Unique rule. An
@@ -370,7 +370,7 @@ Partial Public Class frmGeneralInfo
                                     End If
                                 End If
                             ElseIf dtView(ruleIdx)("ConditionValue").ToString = "<>" Then
-                                Dim ExcelValues As Long = 0
+                                Dim lngSumTotal As Long = 0
                                 If dtView(ruleIdx)("Expression").ToString = "Details" Then
                                     strError = ""
                                     strRowNo = ""
@@ -384,7 +384,7 @@ Partial Public Class frmGeneralInfo
                                             ' Every summed lookup cell must convert to a whole
                                             ' number; otherwise CLng raises and the Catch ends the
                                             ' application.
-                                            ExcelValues = ExcelValues + CLng(dsExcel.Tables(dtView(ruleIdx)("LookupSheet").ToString).Rows(k).Item(CInt(dtView(ruleIdx)("LookupColumn").ToString) - 1).ToString)
+                                            lngSumTotal = lngSumTotal + CLng(dsExcel.Tables(dtView(ruleIdx)("LookupSheet").ToString).Rows(k).Item(CInt(dtView(ruleIdx)("LookupColumn").ToString) - 1).ToString)
                                         End If
                                     Next
                                     If dtView(ruleIdx)("LogicalCondition").ToString = "SUM" Then
@@ -392,7 +392,7 @@ Partial Public Class frmGeneralInfo
                                         ' branch, must also convert to a whole number. For
                                         ' example, an anchor of 300 with lookup rows of 100, 150
                                         ' and 50 sums to 300 and passes.
-                                        If CLng(ExcelValue) <> ExcelValues Then
+                                        If CLng(ExcelValue) <> lngSumTotal Then
                                             strError = dtView(ruleIdx)("Message").ToString
                                             found = True
                                             result = True
@@ -401,10 +401,10 @@ Partial Public Class frmGeneralInfo
                                     End If
                                 End If
                             ElseIf dtView(ruleIdx)("ConditionValue").ToString = ">100" Or dtView(ruleIdx)("ConditionValue").ToString = ">99" Then
-                                Dim lvalue, ExcelValueDecimal As Double
-                                lvalue = 0
+                                Dim dblSumValue, dblTestValue As Double
+                                dblSumValue = 0
                                 ' The threshold is the text after ">", which gives 100 or 99.
-                                ExcelValueDecimal = Val(Mid(dtView(ruleIdx)("ConditionValue").ToString, 2))
+                                dblTestValue = Val(Mid(dtView(ruleIdx)("ConditionValue").ToString, 2))
                                 If dtView(ruleIdx)("Expression").ToString = "Details" Then
                                     strError = ""
                                     strRowNo = ""
@@ -423,9 +423,9 @@ Partial Public Class frmGeneralInfo
                                             If Not IsNumeric(dsExcel.Tables(dtView(ruleIdx)("ExcelSheet").ToString).Rows(k).Item(CInt(dtView(ruleIdx)("Column").ToString) - 1).ToString) Then
                                                 Continue For
                                             End If
-                                            lvalue = lvalue + Val(dsExcel.Tables(dtView(ruleIdx)("ExcelSheet").ToString).Rows(k).Item(CInt(dtView(ruleIdx)("Column").ToString) - 1).ToString)
+                                            dblSumValue = dblSumValue + Val(dsExcel.Tables(dtView(ruleIdx)("ExcelSheet").ToString).Rows(k).Item(CInt(dtView(ruleIdx)("Column").ToString) - 1).ToString)
                                         Next
-                                        If lvalue > ExcelValueDecimal Then
+                                        If dblSumValue > dblTestValue Then
                                             strError = dtView(ruleIdx)("Message").ToString
                                             found = True
                                             result = True
@@ -445,8 +445,8 @@ Partial Public Class frmGeneralInfo
                                             If Not IsNumeric(dsExcel.Tables(dtView(ruleIdx)("ExcelSheet").ToString).Rows(k).Item(CInt(dtView(ruleIdx)("Column").ToString) - 1).ToString) Then
                                                 Continue For
                                             End If
-                                            lvalue = Val(dsExcel.Tables(dtView(ruleIdx)("ExcelSheet").ToString).Rows(k).Item(CInt(dtView(ruleIdx)("Column").ToString) - 1).ToString)
-                                            If lvalue > ExcelValueDecimal Then
+                                            dblSumValue = Val(dsExcel.Tables(dtView(ruleIdx)("ExcelSheet").ToString).Rows(k).Item(CInt(dtView(ruleIdx)("Column").ToString) - 1).ToString)
+                                            If dblSumValue > dblTestValue Then
                                                 strError = dtView(ruleIdx)("Message").ToString
                                                 found = True
                                                 result = True
@@ -466,7 +466,7 @@ Partial Public Class frmGeneralInfo
                             ' reported once per group after the loop.
                             If dtView(ruleIdx)("LogicalCondition").ToString = "" Or dtView(ruleIdx)("LogicalCondition").ToString = "SUM" Then
                                 If found = True Then
-                                    messageDisplay = True
+                                    blnRuleFailed = True
                                     ' The failure is recorded against the lookup sheet and column,
                                     ' not against the anchor sheet.
                                     dtTempView.RowFilter = "SheetName = '" & dtView(ruleIdx)("LookupSheet").ToString & "' and Col = '" & dtView(ruleIdx)("LookupColumn").ToString & "'"
@@ -538,7 +538,7 @@ NextExp:
                 ' view raises and the Catch ends the application.
                 If dtView(0)("LogicalCondition").ToString <> "" And dtView(0)("LogicalCondition").ToString <> "SUM" Then
                     If result = True Then
-                        messageDisplay = True
+                        blnRuleFailed = True
                         ' Details groups with a non-Details expression report against the lookup
                         ' column. All other groups report against the anchor column.
                         If (dtView(0)("LogicalCondition").ToString = "Details") And (Not dtView(0)("Expression").ToString = "Details") Then
@@ -572,7 +572,7 @@ NextExp:
             objoneCell = Nothing
             objTwoCell = Nothing
             objTwoworksheet = Nothing
-            SpecialValidation = messageDisplay
+            SpecialValidation = blnRuleFailed
             Exit Function
         Catch ex As Exception
             ' After the COM objects are released, End stops the whole application, so no caller

@@ -12,21 +12,21 @@ Partial Public Class frmMainForm
         ' through one show in the other.
         dsDllCopy = dsDll
         ' Making all element string. Otherwise data is reflected odd.
-        Dim x = New DataView(dsDllCopy.Tables("eFilingMaster"))
+        Dim dvMaster = New DataView(dsDllCopy.Tables("eFilingMaster"))
 
         ReDim arr(0)
 
         Dim m, k, m1 As Integer
         Dim b As Integer = 0
         Try
-            x.RowFilter = "Validation = 'Date'"
-            For i = 0 To x.Count - 1
+            dvMaster.RowFilter = "Validation = 'Date'"
+            For i = 0 To dvMaster.Count - 1
                 ' DataColumn.DataType can only change while the table holds no rows, so this must
                 ' run before any row is added. Date elements are later stored as "yyyy-MM-dd"
                 ' text.
-                dsMain.Tables(x(i)("ParentName").ToString).Columns(x(i)("ElementName").ToString).DataType = GetType(System.String)
+                dsMain.Tables(dvMaster(i)("ParentName").ToString).Columns(dvMaster(i)("ElementName").ToString).DataType = GetType(System.String)
             Next
-            x.RowFilter = ""
+            dvMaster.RowFilter = ""
 
             ' The root table gets one row with id "0". Child rows point to it through the root _Id
             ' column set below.
@@ -53,19 +53,19 @@ Partial Public Class frmMainForm
                 ' Only tables that are still empty are filled. A table that already has rows is
                 ' skipped unless it matches the case below.
                 If dsMain.Tables(dsDll.Tables("eFilingMasterDistinctParent").Rows(i)("ParentName").ToString).Rows.Count = 0 Then
-                    x.RowFilter = "ParentName = '" & dsDll.Tables("eFilingMasterDistinctParent").Rows(i)("ParentName").ToString & "'"
-                    x.Sort = "OrderNo"
+                    dvMaster.RowFilter = "ParentName = '" & dsDll.Tables("eFilingMasterDistinctParent").Rows(i)("ParentName").ToString & "'"
+                    dvMaster.Sort = "OrderNo"
                     Dim inc As Integer = 0
                     Dim RptSequence As Integer = 1
                     Dim RptSequenceCount As Integer = -1
 
-                    If IsDBNull(x(0)("RepeatSequence")) Then
+                    If IsDBNull(dvMaster(0)("RepeatSequence")) Then
                         inc = 0
                         Array.Resize(arr, 0)
                         RptSequenceCount = 0
                     Else
-                        inc = x(0)("RepeatSequence").ToString
-                        Array.Resize(arr, x(x.Count - 1)("RepeatSequence").ToString)
+                        inc = dvMaster(0)("RepeatSequence").ToString
+                        Array.Resize(arr, dvMaster(dvMaster.Count - 1)("RepeatSequence").ToString)
                         RptSequenceCount = -1
                     End If
 
@@ -76,11 +76,11 @@ Partial Public Class frmMainForm
                         ' values 1,1,1,2,2 give arr = {3, 2} and RptSequenceCount = 1. Runs must
                         ' be contiguous, and there can be no more runs than the last row's
                         ' RepeatSequence, because arr is sized from it.
-                        For j = 1 To x.Count - 1
-                            If inc <> CInt(x(j)("RepeatSequence")) Then
+                        For j = 1 To dvMaster.Count - 1
+                            If inc <> CInt(dvMaster(j)("RepeatSequence")) Then
                                 RptSequenceCount += 1
                                 arr.SetValue(RptSequence, RptSequenceCount)
-                                inc = x(j)("RepeatSequence")
+                                inc = dvMaster(j)("RepeatSequence")
                                 RptSequence = 1
                             Else
                                 RptSequence = RptSequence + 1
@@ -101,8 +101,8 @@ Partial Public Class frmMainForm
                             counter = counter + (arr(k - 1) - 1)
                             ' "DontRepeatParent" in Field2 restarts shtNotFound at 0 for this
                             ' group.
-                            If Not IsDBNull(x(counter + k)("Field2")) Then
-                                If x(counter + k)("Field2").ToString = "DontRepeatParent" Then
+                            If Not IsDBNull(dvMaster(counter + k)("Field2")) Then
+                                If dvMaster(counter + k)("Field2").ToString = "DontRepeatParent" Then
                                     shtNotFound = 0
                                 End If
                             End If
@@ -110,12 +110,12 @@ Partial Public Class frmMainForm
 
                         ' Rows with IsRepeat set, and parents without repeat groups, produce a
                         ' single row.
-                        If IsDBNull(x(counter + k)("IsRepeat")) Then
+                        If IsDBNull(dvMaster(counter + k)("IsRepeat")) Then
                             If arr.Length = 0 Then
                                 m = 0
                             Else
-                                m = dsExcel.Tables(x(counter + k)("SheetName").ToString).Rows.Count - 4
-                                dvSheetName.RowFilter = "SheetName = '" & x(counter + k)("SheetName").ToString & "'"
+                                m = dsExcel.Tables(dvMaster(counter + k)("SheetName").ToString).Rows.Count - 4
+                                dvSheetName.RowFilter = "SheetName = '" & dvMaster(counter + k)("SheetName").ToString & "'"
                                 If Not IsDBNull(dvSheetName(0)("LastRow")) Then
                                     ' LastRow, when set for the sheet, replaces the row count
                                     ' taken from the sheet; m is the last row's 0-based offset.
@@ -134,8 +134,8 @@ Partial Public Class frmMainForm
                         ' m is an inclusive bound, so m = 0 copies exactly one row and a negative
                         ' m copies none.
                         For m1 = 0 To m
-                            If UCase(x(counter + k)("Row").ToString) = "DETAILS" Then
-                                dvSheetName.RowFilter = "SheetName = '" & x(counter + k)("SheetName").ToString & "'"
+                            If UCase(dvMaster(counter + k)("Row").ToString) = "DETAILS" Then
+                                dvSheetName.RowFilter = "SheetName = '" & dvMaster(counter + k)("SheetName").ToString & "'"
                                 Dim intColumns As Integer = dvSheetName(0)("Columns")
                                 Dim intLastColumn As Integer = dvSheetName(0)("LastColumn")
                                 Dim intStartColumn As Integer = dvSheetName(0)("StartCol")
@@ -143,10 +143,10 @@ Partial Public Class frmMainForm
                                 ' Startrow is the sheet row number, and subtracting 2 gives the
                                 ' DataTable index, so Startrow 5 with m1 = 0 reads Rows(3).
                                 ' StartCol is 1-based, hence the -1.
-                                If dsExcel.Tables(x(counter + k)("SheetName").ToString).Rows.Item(m1 + CInt(x(counter + k)("Startrow").ToString) - 2).Item(intStartColumn - 1).ToString = "" Or dsExcel.Tables(x(counter + k)("SheetName").ToString).Rows.Item(m1 + CInt(x(counter + k)("Startrow").ToString) - 2).Item(intStartColumn - 1).ToString = "(Select)" Then
+                                If dsExcel.Tables(dvMaster(counter + k)("SheetName").ToString).Rows.Item(m1 + CInt(dvMaster(counter + k)("Startrow").ToString) - 2).Item(intStartColumn - 1).ToString = "" Or dsExcel.Tables(dvMaster(counter + k)("SheetName").ToString).Rows.Item(m1 + CInt(dvMaster(counter + k)("Startrow").ToString) - 2).Item(intStartColumn - 1).ToString = "(Select)" Then
                                     Dim blnBlank As Boolean = False
                                     For s = intStartColumn - 1 To intLastColumn - 1
-                                        If dsExcel.Tables(x(counter + k)("SheetName").ToString).Rows.Item(m1 + CInt(x(counter + k)("Startrow").ToString) - 2).Item(s).ToString <> "" And dsExcel.Tables(x(counter + k)("SheetName").ToString).Rows.Item(m1 + CInt(x(counter + k)("Startrow").ToString) - 2).Item(s).ToString <> "(Select)" Then
+                                        If dsExcel.Tables(dvMaster(counter + k)("SheetName").ToString).Rows.Item(m1 + CInt(dvMaster(counter + k)("Startrow").ToString) - 2).Item(s).ToString <> "" And dsExcel.Tables(dvMaster(counter + k)("SheetName").ToString).Rows.Item(m1 + CInt(dvMaster(counter + k)("Startrow").ToString) - 2).Item(s).ToString <> "(Select)" Then
                                             blnBlank = True
                                             Exit For
                                         End If
@@ -163,25 +163,25 @@ Partial Public Class frmMainForm
                             End If
                             Dim intTempRow As Integer
                             Dim intBlankRow As Integer
-                            Dim cnt As Boolean
+                            Dim blnHasValue As Boolean
 
                             If arr.Length = 0 Then
-                                b = x.Count
+                                b = dvMaster.Count
                             Else
                                 b = arr(k)
                             End If
 
-                            If UCase(x(counter + k)("Row").ToString) <> "DETAILS" Then
+                            If UCase(dvMaster(counter + k)("Row").ToString) <> "DETAILS" Then
                                 intBlankRow = 0
-                                cnt = False
+                                blnHasValue = False
                                 For j = 0 To b - 1
                                     intTempRow = j + counter + k
-                                    If UCase(x(intTempRow)("Row").ToString) = "STATIC" Then
+                                    If UCase(dvMaster(intTempRow)("Row").ToString) = "STATIC" Then
                                         intBlankRow = intBlankRow + 1
-                                    ElseIf UCase(x(intTempRow)("Row").ToString) <> "DETAILS" Then
-                                        If Not IsDBNull(x(intTempRow)("ExcelValue")) Then
-                                            If x(intTempRow)("ExcelValue").ToString <> "" And x(intTempRow)("ExcelValue").ToString <> "(Select)" Then
-                                                cnt = True
+                                    ElseIf UCase(dvMaster(intTempRow)("Row").ToString) <> "DETAILS" Then
+                                        If Not IsDBNull(dvMaster(intTempRow)("ExcelValue")) Then
+                                            If dvMaster(intTempRow)("ExcelValue").ToString <> "" And dvMaster(intTempRow)("ExcelValue").ToString <> "(Select)" Then
+                                                blnHasValue = True
                                                 Exit For
                                             End If
                                         End If
@@ -189,12 +189,12 @@ Partial Public Class frmMainForm
                                 Next
                                 ' A group made only of STATIC rows is always written, even with no
                                 ' entered values.
-                                If intBlankRow = b Then cnt = True
+                                If intBlankRow = b Then blnHasValue = True
 
                                 ' Skips a group whose non-static values are all empty or
                                 ' "(Select)". On the first pass this counts against shtNotFound
                                 ' like a missing sheet.
-                                If cnt = False Then
+                                If blnHasValue = False Then
                                     If m1 = 0 Then shtNotFound -= 1
                                     Exit For
                                 End If
@@ -205,41 +205,41 @@ Partial Public Class frmMainForm
                                 Dim intTempRow1 As Integer
                                 intTempRow1 = j + counter + k
 
-                                If UCase(x(intTempRow1)("Row").ToString) <> "DETAILS" Then
-                                    If UCase(x(intTempRow1)("Validation").ToString) = "DATE" Then
-                                        If IsDate(x(intTempRow1)("ExcelValue")) Then
+                                If UCase(dvMaster(intTempRow1)("Row").ToString) <> "DETAILS" Then
+                                    If UCase(dvMaster(intTempRow1)("Validation").ToString) = "DATE" Then
+                                        If IsDate(dvMaster(intTempRow1)("ExcelValue")) Then
                                             ' The column was made String above, so the formatted
                                             ' text is stored as is.
-                                            row.Item(x(intTempRow1)("ElementName")) = Format(Convert.ToDateTime(x(intTempRow1)("ExcelValue")), "yyyy-MM-dd")
+                                            row.Item(dvMaster(intTempRow1)("ElementName")) = Format(Convert.ToDateTime(dvMaster(intTempRow1)("ExcelValue")), "yyyy-MM-dd")
                                         End If
-                                    ElseIf x(intTempRow1)("Enum").ToString = "" Then
-                                        row.Item(x(intTempRow1)("ElementName")) = x(intTempRow1)("ExcelValue")
-                                    ElseIf x(intTempRow1)("ExcelValue").ToString <> "(Select)" Then
-                                        row.Item(x(intTempRow1)("ElementName")) = x(intTempRow1)("ExcelValue")
+                                    ElseIf dvMaster(intTempRow1)("Enum").ToString = "" Then
+                                        row.Item(dvMaster(intTempRow1)("ElementName")) = dvMaster(intTempRow1)("ExcelValue")
+                                    ElseIf dvMaster(intTempRow1)("ExcelValue").ToString <> "(Select)" Then
+                                        row.Item(dvMaster(intTempRow1)("ElementName")) = dvMaster(intTempRow1)("ExcelValue")
                                     End If
-                                ElseIf UCase(x(intTempRow1)("Col").ToString) <> "STATIC" Then
+                                ElseIf UCase(dvMaster(intTempRow1)("Col").ToString) <> "STATIC" Then
                                     Dim SplitText() As String
                                     Dim SplitVal() As String
-                                    If InStr(x(intTempRow1)("SplitData").ToString, "~", CompareMethod.Text) > 0 Then
+                                    If InStr(dvMaster(intTempRow1)("SplitData").ToString, "~", CompareMethod.Text) > 0 Then
                                         ' SplitData holds "separator~index". With "/~1" and a cell
                                         ' "AB/123", the element gets "123". If the cell lacks the
                                         ' separator, the element is left unset.
-                                        SplitText = x(intTempRow1)("SplitData").ToString.Split("~")
-                                        If InStr(dsExcel.Tables(x(intTempRow1)("SheetName").ToString).Rows.Item(CInt(x(intTempRow1)("StartRow")) - 2 + m1).Item((CInt(x(intTempRow1)("Col")) - 1)).ToString, SplitText(0), CompareMethod.Text) > 0 Then
-                                            SplitVal = dsExcel.Tables(x(intTempRow1)("SheetName").ToString).Rows.Item(CInt(x(intTempRow1)("StartRow")) - 2 + m1).Item((CInt(x(intTempRow1)("Col")) - 1)).Split(SplitText(0))
-                                            row.Item(x(intTempRow1)("ElementName")) = SplitVal(Val(SplitText(1)))
+                                        SplitText = dvMaster(intTempRow1)("SplitData").ToString.Split("~")
+                                        If InStr(dsExcel.Tables(dvMaster(intTempRow1)("SheetName").ToString).Rows.Item(CInt(dvMaster(intTempRow1)("StartRow")) - 2 + m1).Item((CInt(dvMaster(intTempRow1)("Col")) - 1)).ToString, SplitText(0), CompareMethod.Text) > 0 Then
+                                            SplitVal = dsExcel.Tables(dvMaster(intTempRow1)("SheetName").ToString).Rows.Item(CInt(dvMaster(intTempRow1)("StartRow")) - 2 + m1).Item((CInt(dvMaster(intTempRow1)("Col")) - 1)).Split(SplitText(0))
+                                            row.Item(dvMaster(intTempRow1)("ElementName")) = SplitVal(Val(SplitText(1)))
                                         End If
-                                    ElseIf UCase(x(intTempRow1)("Validation").ToString) = "DATE" Then
-                                        If IsDate(dsExcel.Tables(x(intTempRow1)("SheetName").ToString).Rows.Item(CInt(x(intTempRow1)("StartRow")) - 2 + m1).Item((CInt(x(intTempRow1)("Col")) - 1))) Then
-                                            row.Item(x(intTempRow1)("ElementName")) = Format(Convert.ToDateTime(dsExcel.Tables(x(intTempRow1)("SheetName").ToString).Rows.Item(CInt(x(intTempRow1)("StartRow")) - 2 + m1).Item((CInt(x(intTempRow1)("Col")) - 1))), "yyyy-MM-dd")
+                                    ElseIf UCase(dvMaster(intTempRow1)("Validation").ToString) = "DATE" Then
+                                        If IsDate(dsExcel.Tables(dvMaster(intTempRow1)("SheetName").ToString).Rows.Item(CInt(dvMaster(intTempRow1)("StartRow")) - 2 + m1).Item((CInt(dvMaster(intTempRow1)("Col")) - 1))) Then
+                                            row.Item(dvMaster(intTempRow1)("ElementName")) = Format(Convert.ToDateTime(dsExcel.Tables(dvMaster(intTempRow1)("SheetName").ToString).Rows.Item(CInt(dvMaster(intTempRow1)("StartRow")) - 2 + m1).Item((CInt(dvMaster(intTempRow1)("Col")) - 1))), "yyyy-MM-dd")
                                         End If
-                                    ElseIf x(intTempRow1)("Enum").ToString = "" Then
-                                        row.Item(x(intTempRow1)("ElementName")) = dsExcel.Tables(x(intTempRow1)("SheetName").ToString).Rows.Item(CInt(x(intTempRow1)("StartRow")) - 2 + m1).Item((CInt(x(intTempRow1)("Col")) - 1))
-                                    ElseIf dsExcel.Tables(x(intTempRow1)("SheetName").ToString).Rows.Item(CInt(x(intTempRow1)("StartRow")) - 2 + m1).Item((CInt(x(intTempRow1)("Col")) - 1)).ToString <> "(Select)" Then
-                                        row.Item(x(intTempRow1)("ElementName")) = dsExcel.Tables(x(intTempRow1)("SheetName").ToString).Rows.Item(CInt(x(intTempRow1)("StartRow")) - 2 + m1).Item((CInt(x(intTempRow1)("Col")) - 1))
+                                    ElseIf dvMaster(intTempRow1)("Enum").ToString = "" Then
+                                        row.Item(dvMaster(intTempRow1)("ElementName")) = dsExcel.Tables(dvMaster(intTempRow1)("SheetName").ToString).Rows.Item(CInt(dvMaster(intTempRow1)("StartRow")) - 2 + m1).Item((CInt(dvMaster(intTempRow1)("Col")) - 1))
+                                    ElseIf dsExcel.Tables(dvMaster(intTempRow1)("SheetName").ToString).Rows.Item(CInt(dvMaster(intTempRow1)("StartRow")) - 2 + m1).Item((CInt(dvMaster(intTempRow1)("Col")) - 1)).ToString <> "(Select)" Then
+                                        row.Item(dvMaster(intTempRow1)("ElementName")) = dsExcel.Tables(dvMaster(intTempRow1)("SheetName").ToString).Rows.Item(CInt(dvMaster(intTempRow1)("StartRow")) - 2 + m1).Item((CInt(dvMaster(intTempRow1)("Col")) - 1))
                                     End If
                                 Else
-                                    row.Item(x(intTempRow1)("ElementName")) = x(intTempRow1)("ExcelValue")
+                                    row.Item(dvMaster(intTempRow1)("ElementName")) = dvMaster(intTempRow1)("ExcelValue")
                                 End If
 
                             Next
@@ -260,7 +260,7 @@ Partial Public Class frmMainForm
                                 Dim strParentName As String
                                 Dim blnCol As Boolean
                                 strParentName = dsDll.Tables("eFilingMasterDistinctParent").Rows(i)("ParentName").ToString
-                                If UCase(x(0)("Field1").ToString) = "EX1" Then
+                                If UCase(dvMaster(0)("Field1").ToString) = "EX1" Then
                                     blnCol = True
                                 Else
                                     blnCol = False
@@ -274,7 +274,7 @@ Partial Public Class frmMainForm
                                 ' only the first call may pass blnCol True. For EX1 the call gets
                                 ' this table's current row count, otherwise shtNotFound.
                                 While strParentName <> ""
-                                    If UCase(x(0)("Field1").ToString) = "EX1" Then
+                                    If UCase(dvMaster(0)("Field1").ToString) = "EX1" Then
                                         strParentName = UpdateParentTable(strParentName, blnCol, dsMain.Tables(dsDll.Tables("eFilingMasterDistinctParent").Rows(i)("ParentName").ToString).Rows.Count)
                                         blnCol = False
                                     Else
@@ -290,7 +290,7 @@ Partial Public Class frmMainForm
                                     Dim dvParentMapping As New DataView(dsDllCopy.Tables("ParentMapping"))
                                     dvParentMapping.RowFilter = "ChildName = '" & dsDll.Tables("eFilingMasterDistinctParent").Rows(i)("ParentName").ToString & "'"
                                     If dvParentMapping.Count > 0 Then
-                                        If UCase(x(counter + k)("Field1").ToString) = "EX" Or UCase(x(counter + k)("Field1").ToString) = "EX1" Then
+                                        If UCase(dvMaster(counter + k)("Field1").ToString) = "EX" Or UCase(dvMaster(counter + k)("Field1").ToString) = "EX1" Then
                                             ' Rows.Count is read before the Add below, so it
                                             ' equals the new row's zero-based index. With two rows
                                             ' present, the link gets 2.
@@ -311,12 +311,12 @@ Partial Public Class frmMainForm
                         ' rows.
                         shtNotFound += 1
                     Next
-                    x.RowFilter = ""
+                    dvMaster.RowFilter = ""
                 ElseIf Val(Mid(cmbAY.Text, 1, 4)) >= 2014 And (strFormNo = "3CA-3CD" And dsDll.Tables("eFilingMasterDistinctParent").Rows(i)("ParentName").ToString = "F3CA" Or strFormNo = "3CB-3CD" And dsDll.Tables("eFilingMasterDistinctParent").Rows(i)("ParentName").ToString = "F3CB") Then
-                    x.RowFilter = "ParentName = '" & dsDll.Tables("eFilingMasterDistinctParent").Rows(i)("ParentName").ToString & "'"
-                    x.Sort = "OrderNo"
-                    For intRow As Integer = 0 To x.Count - 1
-                        dsMain.Tables(x(intRow)("ParentName").ToString).Rows(0).Item(x(intRow)("ElementName")) = dsExcel.Tables(x(intRow)("SheetName").ToString).Rows.Item(CInt(x(intRow)("Row")) - 2).Item(CInt(x(intRow)("Col")) - 1)
+                    dvMaster.RowFilter = "ParentName = '" & dsDll.Tables("eFilingMasterDistinctParent").Rows(i)("ParentName").ToString & "'"
+                    dvMaster.Sort = "OrderNo"
+                    For intRow As Integer = 0 To dvMaster.Count - 1
+                        dsMain.Tables(dvMaster(intRow)("ParentName").ToString).Rows(0).Item(dvMaster(intRow)("ElementName")) = dsExcel.Tables(dvMaster(intRow)("SheetName").ToString).Rows.Item(CInt(dvMaster(intRow)("Row")) - 2).Item(CInt(dvMaster(intRow)("Col")) - 1)
                     Next
                 End If
             Next

@@ -21,8 +21,8 @@ Partial Public Class frmMainForm
         Dim arrError(10) As String
         Dim counter As Integer
 
-        Dim Index2 As Integer
-        Dim intCount1 As Integer
+        Dim intRowIndex As Integer
+        Dim intLastIndex As Integer
 
         Dim strErrorRow As String
 
@@ -71,7 +71,7 @@ Partial Public Class frmMainForm
                     intEndCol = 0
                     ' Defaults to the last row of the data table. A configured LastRow overrides
                     ' it: with LastRow 50 and RowStart 5, rows run from index 3 to index 53.
-                    intCount1 = dsExcel.Tables(dvValidationFormula(intCount)("SheetName").ToString).Rows.Count - 1
+                    intLastIndex = dsExcel.Tables(dvValidationFormula(intCount)("SheetName").ToString).Rows.Count - 1
 
                     dvSheetName.RowFilter = "sheetname ='" & dvValidationFormula(intCount)("SheetName").ToString & "'"
                     ' StartCol is 1-based and becomes a zero-based index. The row loop stops at
@@ -81,15 +81,15 @@ Partial Public Class frmMainForm
                         intEndCol = intEndCol - 1
                     End If
                     If Not IsDBNull(dvSheetName.Item(0)("LastRow")) Then
-                        intCount1 = CInt(dvSheetName.Item(0)("LastRow"))
-                        intCount1 = intCount1 + CInt(dvValidationFormula(intCount)("RowStart").ToString) - 2
+                        intLastIndex = CInt(dvSheetName.Item(0)("LastRow"))
+                        intLastIndex = intLastIndex + CInt(dvValidationFormula(intCount)("RowStart").ToString) - 2
                     End If
                     dvSheetName.RowFilter = ""
 
-                    ' "@Row" is replaced with Index2 + 2, so index 3 evaluates sheet row 5.
-                    For Index2 = CInt(dvValidationFormula(intCount)("RowStart").ToString) - 2 To intCount1 Step 1
+                    ' "@Row" is replaced with intRowIndex + 2, so index 3 evaluates sheet row 5.
+                    For intRowIndex = CInt(dvValidationFormula(intCount)("RowStart").ToString) - 2 To intLastIndex Step 1
 
-                        If dsExcel.Tables(dvValidationFormula(intCount)("SheetName").ToString).Rows(Index2).Item(intEndCol).ToString = "" Then
+                        If dsExcel.Tables(dvValidationFormula(intCount)("SheetName").ToString).Rows(intRowIndex).Item(intEndCol).ToString = "" Then
                             Exit For
                         Else
                             If dvValidationFormula(intCount)("SheetName").ToString = "18" Then
@@ -97,28 +97,28 @@ Partial Public Class frmMainForm
                                 ' The combined rule runs only if one of the columns at arrColumn
                                 ' 0, 1, 2, 4 or 5 is empty. The columns are 1-based, hence the -
                                 ' 1.
-                                If dsExcel.Tables(dvValidationFormula(intCount)("SheetName").ToString).Rows(Index2).Item(arrColumn(0) - 1).ToString = "" Or dsExcel.Tables(dvValidationFormula(intCount)("SheetName").ToString).Rows(Index2).Item(arrColumn(1) - 1).ToString = "" Or dsExcel.Tables(dvValidationFormula(intCount)("SheetName").ToString).Rows(Index2).Item(arrColumn(2) - 1).ToString = "" Or dsExcel.Tables(dvValidationFormula(intCount)("SheetName").ToString).Rows(Index2).Item(arrColumn(4) - 1).ToString = "" Or dsExcel.Tables(dvValidationFormula(intCount)("SheetName").ToString).Rows(Index2).Item(arrColumn(5) - 1).ToString = "" Then
+                                If dsExcel.Tables(dvValidationFormula(intCount)("SheetName").ToString).Rows(intRowIndex).Item(arrColumn(0) - 1).ToString = "" Or dsExcel.Tables(dvValidationFormula(intCount)("SheetName").ToString).Rows(intRowIndex).Item(arrColumn(1) - 1).ToString = "" Or dsExcel.Tables(dvValidationFormula(intCount)("SheetName").ToString).Rows(intRowIndex).Item(arrColumn(2) - 1).ToString = "" Or dsExcel.Tables(dvValidationFormula(intCount)("SheetName").ToString).Rows(intRowIndex).Item(arrColumn(4) - 1).ToString = "" Or dsExcel.Tables(dvValidationFormula(intCount)("SheetName").ToString).Rows(intRowIndex).Item(arrColumn(5) - 1).ToString = "" Then
                                     ' Each of the six rules gets its own scratch cell, so all are
                                     ' evaluated before any is read. Replace with count -1 swaps
                                     ' every "@Row" without regard to case.
-                                    wSheet.Cells(constIntFormulaRow, constIntFormulaCol).Formula = "=" & Replace(arrFormula(0), "@Row", Index2 + 2, 1, -1, CompareMethod.Text)
-                                    wSheet.Cells(constIntFormulaRow1, constIntFormulaCol1).Formula = "=" & Replace(arrFormula(1), "@Row", Index2 + 2, 1, -1, CompareMethod.Text)
-                                    wSheet.Cells(constIntFormulaRow2, constIntFormulaCol2).Formula = "=" & Replace(arrFormula(2), "@Row", Index2 + 2, 1, -1, CompareMethod.Text)
-                                    wSheet.Cells(constIntFormulaRow3, constIntFormulaCol3).Formula = "=" & Replace(arrFormula(3), "@Row", Index2 + 2, 1, -1, CompareMethod.Text)
-                                    wSheet.Cells(constIntFormulaRow4, constIntFormulaCol4).Formula = "=" & Replace(arrFormula(4), "@Row", Index2 + 2, 1, -1, CompareMethod.Text)
-                                    wSheet.Cells(constIntFormulaRow5, constIntFormulaCol5).Formula = "=" & Replace(arrFormula(5), "@Row", Index2 + 2, 1, -1, CompareMethod.Text)
+                                    wSheet.Cells(constIntFormulaRow, constIntFormulaCol).Formula = "=" & Replace(arrFormula(0), "@Row", intRowIndex + 2, 1, -1, CompareMethod.Text)
+                                    wSheet.Cells(constIntFormulaRow1, constIntFormulaCol1).Formula = "=" & Replace(arrFormula(1), "@Row", intRowIndex + 2, 1, -1, CompareMethod.Text)
+                                    wSheet.Cells(constIntFormulaRow2, constIntFormulaCol2).Formula = "=" & Replace(arrFormula(2), "@Row", intRowIndex + 2, 1, -1, CompareMethod.Text)
+                                    wSheet.Cells(constIntFormulaRow3, constIntFormulaCol3).Formula = "=" & Replace(arrFormula(3), "@Row", intRowIndex + 2, 1, -1, CompareMethod.Text)
+                                    wSheet.Cells(constIntFormulaRow4, constIntFormulaCol4).Formula = "=" & Replace(arrFormula(4), "@Row", intRowIndex + 2, 1, -1, CompareMethod.Text)
+                                    wSheet.Cells(constIntFormulaRow5, constIntFormulaCol5).Formula = "=" & Replace(arrFormula(5), "@Row", intRowIndex + 2, 1, -1, CompareMethod.Text)
                                     ' One TRUE result, or the first cell showing -2146826273,
                                     ' sends all six cells to ValidationErrorList. Only the fourth
                                     ' call passes 1 as its last argument.
                                     If UCase(wSheet.Cells(constIntFormulaRow, constIntFormulaCol).Value.ToString) = "TRUE" Or UCase(wSheet.Cells(constIntFormulaRow1, constIntFormulaCol1).Value.ToString) = "TRUE" Or UCase(wSheet.Cells(constIntFormulaRow2, constIntFormulaCol2).Value.ToString) = "TRUE" Or UCase(wSheet.Cells(constIntFormulaRow3, constIntFormulaCol3).Value.ToString) = "TRUE" Or UCase(wSheet.Cells(constIntFormulaRow4, constIntFormulaCol4).Value.ToString) = "TRUE" Or UCase(wSheet.Cells(constIntFormulaRow5, constIntFormulaCol5).Value.ToString) = "TRUE" Or wSheet.Cells(constIntFormulaRow, constIntFormulaCol).Value.ToString = "-2146826273" Then
                                         ExecuteFormula = True
                                         ValidationCondition4 = False
-                                        ValidationErrorList(wSheet, constIntFormulaRow, constIntFormulaCol, arrColumn(0), arrError(0), Index2, 0)
-                                        ValidationErrorList(wSheet, constIntFormulaRow1, constIntFormulaCol1, arrColumn(1), arrError(1), Index2, 0)
-                                        ValidationErrorList(wSheet, constIntFormulaRow2, constIntFormulaCol2, arrColumn(2), arrError(2), Index2, 0)
-                                        ValidationErrorList(wSheet, constIntFormulaRow3, constIntFormulaCol3, arrColumn(3), arrError(3), Index2, 1)
-                                        ValidationErrorList(wSheet, constIntFormulaRow4, constIntFormulaCol4, arrColumn(4), arrError(4), Index2, 0)
-                                        ValidationErrorList(wSheet, constIntFormulaRow5, constIntFormulaCol5, arrColumn(5), arrError(5), Index2, 0)
+                                        ValidationErrorList(wSheet, constIntFormulaRow, constIntFormulaCol, arrColumn(0), arrError(0), intRowIndex, 0)
+                                        ValidationErrorList(wSheet, constIntFormulaRow1, constIntFormulaCol1, arrColumn(1), arrError(1), intRowIndex, 0)
+                                        ValidationErrorList(wSheet, constIntFormulaRow2, constIntFormulaCol2, arrColumn(2), arrError(2), intRowIndex, 0)
+                                        ValidationErrorList(wSheet, constIntFormulaRow3, constIntFormulaCol3, arrColumn(3), arrError(3), intRowIndex, 1)
+                                        ValidationErrorList(wSheet, constIntFormulaRow4, constIntFormulaCol4, arrColumn(4), arrError(4), intRowIndex, 0)
+                                        ValidationErrorList(wSheet, constIntFormulaRow5, constIntFormulaCol5, arrColumn(5), arrError(5), intRowIndex, 0)
                                     End If
                                     wSheet.Cells(constIntFormulaRow1, constIntFormulaCol1).Formula = ""
                                     wSheet.Cells(constIntFormulaRow2, constIntFormulaCol2).Formula = ""
@@ -127,7 +127,7 @@ Partial Public Class frmMainForm
                                     wSheet.Cells(constIntFormulaRow5, constIntFormulaCol5).Formula = ""
                                 End If
                             Else
-                                wSheet.Cells(constIntFormulaRow, constIntFormulaCol).Formula = "=" & Replace(dvValidationFormula(intCount)("ValidationFormula").ToString, "@Row", Index2 + 2, 1, -1, CompareMethod.Text)
+                                wSheet.Cells(constIntFormulaRow, constIntFormulaCol).Formula = "=" & Replace(dvValidationFormula(intCount)("ValidationFormula").ToString, "@Row", intRowIndex + 2, 1, -1, CompareMethod.Text)
                                 ' The result is compared with the rule's Output without regard to
                                 ' case; a match means the row fails. The value -2146826273 also
                                 ' counts as a failure.
@@ -138,16 +138,16 @@ Partial Public Class frmMainForm
                                         ' this row would pass that, the hit is dropped,
                                         ' description included. For example, 250 existing
                                         ' characters plus ",12345" makes 256.
-                                        If Len(dtTempView.Item(0)("ErrRows") & "," & Replace(dvValidationFormula(intCount)("Row").ToString, "@Row", Index2 + 2, 1, -1, CompareMethod.Text)) <= 255 Then
+                                        If Len(dtTempView.Item(0)("ErrRows") & "," & Replace(dvValidationFormula(intCount)("Row").ToString, "@Row", intRowIndex + 2, 1, -1, CompareMethod.Text)) <= 255 Then
                                             If dtTempView.Item(0)("ErrDesc").ToString = "" Then
                                                 dtTempView.Item(0)("ErrDesc") = dvValidationFormula(intCount)("ErrorDesc").ToString
-                                                dtTempView.Item(0)("ErrRows") = Replace(dvValidationFormula(intCount)("Row").ToString, "@Row", Index2 + 2, 1, -1, CompareMethod.Text)
+                                                dtTempView.Item(0)("ErrRows") = Replace(dvValidationFormula(intCount)("Row").ToString, "@Row", intRowIndex + 2, 1, -1, CompareMethod.Text)
                                             ElseIf InStr(dtTempView.Item(0)("ErrDesc").ToString, dvValidationFormula(intCount)("ErrorDesc").ToString, CompareMethod.Text) <= 0 Then
                                                 dtTempView.Item(0)("ErrDesc") = dvValidationFormula(intCount)("ErrorDesc").ToString
-                                                dtTempView.Item(0)("ErrRows") = Replace(dvValidationFormula(intCount)("Row").ToString, "@Row", Index2 + 2, 1, -1, CompareMethod.Text)
+                                                dtTempView.Item(0)("ErrRows") = Replace(dvValidationFormula(intCount)("Row").ToString, "@Row", intRowIndex + 2, 1, -1, CompareMethod.Text)
                                             Else
                                                 dtTempView.Item(0)("ErrDesc") = dvValidationFormula(intCount)("ErrorDesc").ToString
-                                                dtTempView.Item(0)("ErrRows") = dtTempView.Item(0)("ErrRows") & "," & Replace(dvValidationFormula(intCount)("Row").ToString, "@Row", Index2 + 2, 1, -1, CompareMethod.Text)
+                                                dtTempView.Item(0)("ErrRows") = dtTempView.Item(0)("ErrRows") & "," & Replace(dvValidationFormula(intCount)("Row").ToString, "@Row", intRowIndex + 2, 1, -1, CompareMethod.Text)
                                             End If
                                         End If
                                     End If

@@ -21,7 +21,7 @@ Partial Public Class frmMainForm
 
         Dim objCell As Object
         Dim blnIsSheetSelect As Boolean = False
-        Dim SheetName As Object
+        Dim objSheet As Object
         blnErrorFound = False
         Dim strTableName As String
 
@@ -48,16 +48,16 @@ Partial Public Class frmMainForm
                     If blnIsSheetSelect = True Then
                         ' The worksheet is fetched again only when the sheet name changes between
                         ' consecutive rules.
-                        If SheetName.Name.ToString <> strSheetname Then
-                            SheetName = CType(objWorkBook.Sheets(strSheetname), Excel.Worksheet)
+                        If objSheet.Name.ToString <> strSheetname Then
+                            objSheet = CType(objWorkBook.Sheets(strSheetname), Excel.Worksheet)
                         End If
                     Else
-                        SheetName = CType(objWorkBook.Sheets(strSheetname), Excel.Worksheet)
+                        objSheet = CType(objWorkBook.Sheets(strSheetname), Excel.Worksheet)
                         blnIsSheetSelect = True
                     End If
 
                     Try
-                        objCell = CType(SheetName.Cells(Val(mRowNo), Val(mColNo)), Excel.Range)
+                        objCell = CType(objSheet.Cells(Val(mRowNo), Val(mColNo)), Excel.Range)
                         strExlValue = IIf(IsDBNull(objCell.Offset(0, 0).Value), "", objCell.Offset(0, 0).Value)
                         ' SplitData "sep~n" keeps piece n of the value split on sep, e.g. "/~1"
                         ' turns "2012/13" into "13".
@@ -74,7 +74,7 @@ Partial Public Class frmMainForm
                         Me.lblStatus.Text = ""
                         Me.lblStatus.Visible = False
                         KillProcess()
-                        releaseObject(SheetName)
+                        releaseObject(objSheet)
                         releaseObject(objCell)
                         releaseObject(objWorkBook)
                         releaseObject(objExcel)
@@ -113,7 +113,7 @@ Partial Public Class frmMainForm
 
             Next
             ' Only the sheet read from last is protected before the workbook is saved.
-            SheetName.Protect(strWSheetPwd)
+            objSheet.Protect(strWSheetPwd)
             objWorkBook.Save()
             Me.ProgressBar1.Visible = False
             Me.lblStatus.Text = ""
@@ -235,7 +235,7 @@ Partial Public Class frmMainForm
         End If
 
         ' Releases the COM references held by this call.
-        releaseObject(SheetName)
+        releaseObject(objSheet)
         releaseObject(objCell)
 
         SetAndValidateData = blnErrorFound

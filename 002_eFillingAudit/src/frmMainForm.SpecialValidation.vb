@@ -19,9 +19,9 @@ Partial Public Class frmMainForm
 
         ' One view is reused for every group by changing its RowFilter.
         Dim dvtemp As New DataView(dsDll.Tables("SpecialValidation"))
-        Dim blnerr, blnColU, ErrorFlg, blnLErr, blnTempFlg As Boolean
+        Dim blnerr, blnRuleFailed, ErrorFlg, blnLErr, blnTempFlg As Boolean
         blnerr = False
-        blnColU = False
+        blnRuleFailed = False
 
         Dim rngc, rngL As Object
         Dim oWksht, oWkshtLookUp As Object
@@ -46,7 +46,7 @@ Partial Public Class frmMainForm
                             blnLErr = CheckUniqueValue(dvtemp(idx).Item("ExcelSheet").ToString, CInt(dvtemp(idx).Item("Column").ToString), CInt(dvtemp(idx).Item("Row").ToString), dvtemp(idx).Item("Message").ToString, True, CInt(dvtemp(idx).Item("LookupColumn").ToString), CInt(dvtemp(idx).Item("LookupRow").ToString))
                         End If
                         If blnLErr = True Then
-                            blnColU = True
+                            blnRuleFailed = True
                         End If
                     Else
                         ' The worksheet is kept across rules and groups and fetched again only
@@ -272,8 +272,8 @@ Partial Public Class frmMainForm
                                         strErrRows = ""
                                         blnerr = False
                                         blnLErr = False
-                                        Dim lblnNotExists As Boolean
-                                        lblnNotExists = False
+                                        Dim lblnExists As Boolean
+                                        lblnExists = False
                                         ' Walks this sheet's Column from Row down to its first
                                         ' empty cell. Each value is searched for in the lookup
                                         ' column from LookupRow down to that column's first empty
@@ -282,22 +282,21 @@ Partial Public Class frmMainForm
                                             If (dsExcel.Tables(dvtemp(idx).Item("ExcelSheet").ToString).Rows(n).Item(CInt(dvtemp(idx).Item("Column").ToString) - 1).ToString = "") Then
                                                 Exit For
                                             Else
-                                                lblnNotExists = False
+                                                lblnExists = False
                                                 theConditionValue = dsExcel.Tables(dvtemp(idx).Item("ExcelSheet").ToString).Rows(n).Item(CInt(dvtemp(idx).Item("Column").ToString) - 1).ToString
                                                 For m As Integer = dvtemp(idx).Item("LookupRow").ToString - 2 To dsExcel.Tables(dvtemp(idx).Item("LookupSheet").ToString).Rows.Count - 1
                                                     If (dsExcel.Tables(dvtemp(idx).Item("LookupSheet").ToString).Rows(m).Item(CInt(dvtemp(idx).Item("LookupColumn").ToString) - 1).ToString = "") Then
                                                         Exit For
                                                     ElseIf (theConditionValue = dsExcel.Tables(dvtemp(idx).Item("LookupSheet").ToString).Rows(m).Item(CInt(dvtemp(idx).Item("LookupColumn").ToString) - 1).ToString) Then
-                                                        lblnNotExists = True
+                                                        lblnExists = True
                                                         Exit For
                                                     End If
                                                 Next
 
-                                                ' lblnNotExists is True only when the value was
-                                                ' found in the lookup column, so this marks values
-                                                ' missing from it. The error is reported on sheet
-                                                ' row n + 2.
-                                                If Not lblnNotExists Then
+                                                ' A value missing from the lookup column is
+                                                ' marked, and the error is reported on sheet row
+                                                ' n + 2.
+                                                If Not lblnExists Then
                                                     blnerr = True
                                                     blnLErr = True
                                                     strErrDetails = dvtemp(idx).Item("Message").ToString
@@ -388,7 +387,7 @@ Partial Public Class frmMainForm
                                     End If
                                 End If
                             ElseIf dvtemp(idx).Item("ConditionValue").ToString = "<>" Then
-                                Dim dblSumTotal As Long = 0
+                                Dim lngSumTotal As Long = 0
                                 If dvtemp(idx).Item("Expression").ToString = "Details" Then
                                     strErrDetails = ""
                                     strErrRows = ""
@@ -402,7 +401,7 @@ Partial Public Class frmMainForm
                                                 ' Values are rounded by CLng into a Long sum. A
                                                 ' non-numeric entry makes CLng throw, which reaches
                                                 ' the outer handler and ends the application.
-                                                dblSumTotal = dblSumTotal + CLng(dsExcel.Tables(dvtemp(idx).Item("LookupSheet").ToString).Rows(m).Item(CInt(dvtemp(idx).Item("LookupColumn").ToString) - 1).ToString)
+                                                lngSumTotal = lngSumTotal + CLng(dsExcel.Tables(dvtemp(idx).Item("LookupSheet").ToString).Rows(m).Item(CInt(dvtemp(idx).Item("LookupColumn").ToString) - 1).ToString)
                                             End If
                                         End If
                                     Next
@@ -410,7 +409,7 @@ Partial Public Class frmMainForm
                                         ' theConditionValue holds the cell at Row and Column. For
                                         ' example, a cell of 300 with lookup rows 100, 150 and 50
                                         ' sums to 300 and passes.
-                                        If CLng(theConditionValue) <> dblSumTotal Then
+                                        If CLng(theConditionValue) <> lngSumTotal Then
                                             strErrDetails = dvtemp(idx).Item("Message").ToString
                                             blnerr = True
                                             blnLErr = True
@@ -484,7 +483,7 @@ Partial Public Class frmMainForm
                             ' recorded as soon as they fail, against LookupSheet and LookupColumn.
                             If dvtemp(idx).Item("LogicalCondition").ToString = "" Or dvtemp(idx).Item("LogicalCondition").ToString = "SUM" Then
                                 If blnerr Then
-                                    blnColU = True
+                                    blnRuleFailed = True
                                     dtTempView.RowFilter = "SheetName = '" & dvtemp(idx).Item("LookupSheet").ToString & "' and Col = '" & dvtemp(idx).Item("LookupColumn").ToString & "'"
                                     For j = 0 To dtTempView.Count - 1
                                         ' A "Details" entry collects rows across rules, while a
@@ -555,7 +554,7 @@ GroupDone:
                 ' dvtemp(0) requires at least one rule in every group id.
                 If dvtemp(0).Item("LogicalCondition").ToString <> "" And dvtemp(0).Item("LogicalCondition").ToString <> "SUM" Then
                     If blnLErr Then
-                        blnColU = True
+                        blnRuleFailed = True
                         ' A Details group with a non-Details expression is recorded against the
                         ' lookup field; every other group is recorded against the rule's own sheet
                         ' and column.
@@ -596,7 +595,7 @@ GroupDone:
             rngL = Nothing
             oWkshtLookUp = Nothing
 
-            SpecialValidation = blnColU
+            SpecialValidation = blnRuleFailed
 
         Catch ex As Exception
             MessageBox.Show("Special Validation :-" & ex.Message, strMessageboxCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
