@@ -15,13 +15,13 @@ Partial Public Class frmGeneralInfo
         Dim intLastColumn As Integer
         Dim intColumns As Integer
         Dim strSplitData() As String
-        Dim StrColName() As String
+        Dim strSplitValues() As String
         Dim InfValidCol As Boolean
-        Dim aryCopy As DataView
+        Dim dvParentMapping As DataView
         Dim tblColCount As Integer
         Dim StartLoop As Integer
         Dim CountRepRows As Integer
-        Dim IsValRowEnt As Boolean
+        Dim blnRowHasValue As Boolean
 
         Try
             ' Date columns become String so that the "yyyy-MM-dd" text written below fits.
@@ -56,7 +56,7 @@ Partial Public Class frmGeneralInfo
                 If dsMain.Tables(dsDll.Tables("eFilingMasterDistinctParent").Rows(i)("ParentName").ToString).Rows.Count = 0 Then
                     dv.RowFilter = "ParentName = '" & dsDll.Tables("eFilingMasterDistinctParent").Rows(i)("ParentName").ToString & "'"
                     dv.Sort = "OrderNo"
-                    Dim prevIdentify As Integer = 0
+                    Dim intPrevSequence As Integer = 0
                     Dim RepSeq As Integer = 1
                     Dim intRepeatCount As Integer = -1
                     ' A null RepeatSequence on the first row means the parent has no groups. The
@@ -64,11 +64,11 @@ Partial Public Class frmGeneralInfo
                     ' whole view. Otherwise the array is sized to the last row's sequence number,
                     ' and the count starts at -1 so the first increment writes slot 0.
                     If IsDBNull(dv(0)("RepeatSequence")) Then
-                        prevIdentify = 0
+                        intPrevSequence = 0
                         Array.Resize(intRepeatSequence, 0)
                         intRepeatCount = 0
                     Else
-                        prevIdentify = dv(0)("RepeatSequence").ToString
+                        intPrevSequence = dv(0)("RepeatSequence").ToString
                         Array.Resize(intRepeatSequence, dv(dv.Count - 1)("RepeatSequence").ToString)
                         intRepeatCount = -1
                     End If
@@ -76,12 +76,12 @@ Partial Public Class frmGeneralInfo
                     ' Counts consecutive rows that share a RepeatSequence, so slot n holds the
                     ' size of group n. The sequence 1,1,1,2,2 gives {3,2}, and intRepeatCount ends
                     ' at 1.
-                    If prevIdentify <> 0 Then
+                    If intPrevSequence <> 0 Then
                         For j = 1 To dv.Count - 1
-                            If prevIdentify <> CInt(dv(j)("RepeatSequence")) Then
+                            If intPrevSequence <> CInt(dv(j)("RepeatSequence")) Then
                                 intRepeatCount = intRepeatCount + 1
                                 intRepeatSequence.SetValue(RepSeq, intRepeatCount)
-                                prevIdentify = dv(j)("RepeatSequence")
+                                intPrevSequence = dv(j)("RepeatSequence")
                                 RepSeq = 1
                             Else
                                 RepSeq = RepSeq + 1
@@ -144,16 +144,16 @@ Partial Public Class frmGeneralInfo
                                     intColumns = dvSheetName(0)("Columns")
                                     intLastColumn = dvSheetName(0)("LastColumn")
                                     dvSheetName.RowFilter = ""
-                                    IsValRowEnt = False
+                                    blnRowHasValue = False
                                     For tblColCount = 0 To intLastColumn - 1
                                         If dsExcel.Tables(dv(StartLoop + k)("SheetName").ToString).Rows(l + CInt(dv(StartLoop + k)("Startrow").ToString) - 2)(tblColCount).ToString <> "" And _
                                             dsExcel.Tables(dv(StartLoop + k)("SheetName").ToString).Rows(l + CInt(dv(StartLoop + k)("Startrow").ToString) - 2)(tblColCount).ToString <> "(Select)" Then
-                                            IsValRowEnt = True
+                                            blnRowHasValue = True
                                             Exit For
                                         End If
                                     Next
 
-                                    If IsValRowEnt = False Then
+                                    If blnRowHasValue = False Then
                                         ' No rows were added for this group, so the coming
                                         ' increment of CountRepRows is cancelled in advance.
                                         If l = 0 Then
@@ -225,8 +225,8 @@ Partial Public Class frmGeneralInfo
                                         If InStr(dv(rCount)("SplitData").ToString, "~", CompareMethod.Text) > 0 Then
                                             strSplitData = dv(rCount)("SplitData").ToString.Split("~"c)
                                             ' Col is 1-based, hence the minus one.
-                                            StrColName = dsExcel.Tables(dv(rCount)("SheetName").ToString).Rows(CInt(dv(rCount)("StartRow")) - 2 + l)(CInt(dv(rCount)("Col")) - 1).Split(strSplitData(0))
-                                            If StrColName.Length > 1 Then drGenrated.Item(dv(rCount)("ElementName")) = StrColName(Val(strSplitData(1)))
+                                            strSplitValues = dsExcel.Tables(dv(rCount)("SheetName").ToString).Rows(CInt(dv(rCount)("StartRow")) - 2 + l)(CInt(dv(rCount)("Col")) - 1).Split(strSplitData(0))
+                                            If strSplitValues.Length > 1 Then drGenrated.Item(dv(rCount)("ElementName")) = strSplitValues(Val(strSplitData(1)))
                                         Else
                                             If UCase(dv(rCount)("Validation").ToString) = "DATE" Then
                                                 If IsDate(dsExcel.Tables(dv(rCount)("SheetName").ToString).Rows(CInt(dv(rCount)("StartRow")) - 2 + l)(CInt(dv(rCount)("Col")) - 1)) Then
@@ -280,9 +280,9 @@ Partial Public Class frmGeneralInfo
                                 Loop
 
                                 If Not drGenrated.Table.Columns(drGenrated.Table.Columns.Count - 1).ColumnName = strRootElementId Then
-                                    aryCopy = New DataView(dsDllCopy.Tables("ParentMapping"))
-                                    aryCopy.RowFilter = "ChildName = '" & dsDll.Tables("eFilingMasterDistinctParent").Rows(i)("ParentName").ToString & "'"
-                                    If aryCopy.Count > 0 Then
+                                    dvParentMapping = New DataView(dsDllCopy.Tables("ParentMapping"))
+                                    dvParentMapping.RowFilter = "ChildName = '" & dsDll.Tables("eFilingMasterDistinctParent").Rows(i)("ParentName").ToString & "'"
+                                    If dvParentMapping.Count > 0 Then
                                         If UCase(dv(StartLoop + k)("Field1").ToString) = "EX" Or UCase(dv(StartLoop + k)("Field1").ToString) = "EX1" Then
                                             ' The row count is taken before Rows.Add, so it equals
                                             ' the zero-based position of the new row.

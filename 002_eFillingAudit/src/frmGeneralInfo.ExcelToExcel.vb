@@ -20,7 +20,7 @@ Partial Public Class frmGeneralInfo
         Dim StartRowInput As String
         Dim LastColumnOut As Integer
         Dim LastRowOut As Integer
-        Dim mInterval As Integer
+        Dim intRowIndex As Integer
         Dim startColumn As Integer
 
         Try
@@ -41,7 +41,7 @@ Partial Public Class frmGeneralInfo
 
             ReadExcelData(strOlderExcelPath, dsDll.Tables("OldSheetName"))
 
-            Dim Sheetcreated As Boolean = False
+            Dim blnSheetOpen As Boolean = False
             strTableName = "ExcelVersion"
             ProgressBar1.Visible = True
             ProgressBar1.Maximum = dsDll.Tables(strTableName).Rows.Count
@@ -129,7 +129,7 @@ Partial Public Class frmGeneralInfo
 
                                 ' Only one sheet is left unprotected at a time. The sheet in use
                                 ' is protected again before another is opened.
-                                If Sheetcreated = True Then
+                                If blnSheetOpen = True Then
                                     If Not objWorksheet.Name.ToString = strSheetname Then
                                         objWorksheet.Protect(strWSheetPwd)
                                         objWorksheet = CType(objWorkBook.Sheets(strSheetname), Excel.Worksheet)
@@ -140,7 +140,7 @@ Partial Public Class frmGeneralInfo
 
                                     objWorksheet = CType(objWorkBook.Sheets(strSheetname), Excel.Worksheet)
                                     objWorksheet.Unprotect(strWSheetPwd)
-                                    Sheetcreated = True
+                                    blnSheetOpen = True
 
                                 End If
 
@@ -162,13 +162,13 @@ Partial Public Class frmGeneralInfo
                         End If
 
                         If dsExcel.Tables.Contains(strValue) Then
-                            For mInterval = CInt(StartRowInput) - 2 To LastRow - 1
+                            For intRowIndex = CInt(StartRowInput) - 2 To LastRow - 1
 
 
-                                Dim StrRowIsBlankFlag As Boolean = False
+                                Dim blnRowHasValue As Boolean = False
                                 For startColumn = 0 To LastColumnOut - 1
-                                    If Not Trim(dsExcel.Tables(strValue).Rows(mInterval).Item(startColumn).ToString) = "" And Not Trim(dsExcel.Tables(strValue).Rows(mInterval).Item(startColumn).ToString) = "(Select)" Then
-                                        StrRowIsBlankFlag = True
+                                    If Not Trim(dsExcel.Tables(strValue).Rows(intRowIndex).Item(startColumn).ToString) = "" And Not Trim(dsExcel.Tables(strValue).Rows(intRowIndex).Item(startColumn).ToString) = "(Select)" Then
+                                        blnRowHasValue = True
                                         Exit For
                                     End If
 
@@ -176,26 +176,26 @@ Partial Public Class frmGeneralInfo
                                 ' The detail copy stops at the first row whose first LastColumnOut
                                 ' cells are all blank or "(Select)". Rows after that gap are never
                                 ' copied.
-                                If StrRowIsBlankFlag = False Then
+                                If blnRowHasValue = False Then
 
                                     Exit For
 
                                 End If
 
                                 If UCase(dvMaster.Item(j)("Validation").ToString) = "DATE" Then
-                                    If IsDate(dsExcel.Tables(strValue).Rows(mInterval).Item(CInt(inputCol) - 1).ToString) Then
-                                        strExlValue = Format(Convert.ToDateTime(dsExcel.Tables(strValue).Rows(mInterval).Item(CInt(inputCol) - 1).ToString), "yyyy-MM-dd")
+                                    If IsDate(dsExcel.Tables(strValue).Rows(intRowIndex).Item(CInt(inputCol) - 1).ToString) Then
+                                        strExlValue = Format(Convert.ToDateTime(dsExcel.Tables(strValue).Rows(intRowIndex).Item(CInt(inputCol) - 1).ToString), "yyyy-MM-dd")
                                     Else
                                         strExlValue = ""
                                     End If
                                 Else
-                                    strExlValue = dsExcel.Tables(strValue).Rows(mInterval).Item(CInt(inputCol) - 1).ToString
+                                    strExlValue = dsExcel.Tables(strValue).Rows(intRowIndex).Item(CInt(inputCol) - 1).ToString
                                 End If
 
                                 If strExlValue <> "" Then
 
 
-                                    If Sheetcreated = True Then
+                                    If blnSheetOpen = True Then
                                         If Not objWorksheet.Name.ToString = strSheetname Then
                                             objWorksheet.Protect(strWSheetPwd)
                                             objWorksheet = CType(objWorkBook.Sheets(strSheetname), Excel.Worksheet)
@@ -206,15 +206,15 @@ Partial Public Class frmGeneralInfo
 
                                         objWorksheet = CType(objWorkBook.Sheets(strSheetname), Excel.Worksheet)
                                         objWorksheet.Unprotect(strWSheetPwd)
-                                        Sheetcreated = True
+                                        blnSheetOpen = True
 
                                     End If
 
                                     ' Maps the source row back to the output sheet with the same
                                     ' offset. With StartRow 10 in and 6 out, the first pass has
-                                    ' mInterval 8, so 8 - 10 + 6 + 2 = 6 and the first detail row
+                                    ' intRowIndex 8, so 8 - 10 + 6 + 2 = 6 and the first detail row
                                     ' lands on the output StartRow.
-                                    objRange = CType(objWorksheet.Cells(Val(mInterval - Val(StartRowInput) + Val(StartRowOutput) + 2), Val(mColNo)), Excel.Range)
+                                    objRange = CType(objWorksheet.Cells(Val(intRowIndex - Val(StartRowInput) + Val(StartRowOutput) + 2), Val(mColNo)), Excel.Range)
                                     objRange.value = strExlValue
 
 
@@ -228,7 +228,7 @@ Partial Public Class frmGeneralInfo
                 Next
             Next
 
-            If Sheetcreated Then objWorksheet.Protect(strWSheetPwd)
+            If blnSheetOpen Then objWorksheet.Protect(strWSheetPwd)
             objWorkBook.Save()
             ProgressBar1.Visible = False
             lblStatus.Text = ""

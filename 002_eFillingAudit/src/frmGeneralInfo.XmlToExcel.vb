@@ -9,30 +9,27 @@ Partial Public Class frmGeneralInfo
         Dim objCellRange As Object
         Dim objWorkSheet As Object
         Dim iCellRows, iCellColumn As Integer
-        Dim arrCol(0), iCellCol As Integer
+        Dim iCellCol As Integer
         Dim k As Integer
         Dim strEXParentName As String
         Dim m As Integer
         Dim strJoinColumn As String
         Dim blnShowData As Boolean
         Dim blnSheetFirst As Boolean
-        Dim XMLParentCount As Integer
-        Dim strParentId As String
-        Dim strDummSheet As String
+        Dim strStaticValue As String
+        Dim strStaticElement As String
         Dim dvParentMapping As DataView
         Dim iEXRow As Integer
-        Dim intPreviousCount As Integer
         Dim strActualColumnName As String
-        Dim strTransColumnName As String
+        Dim strForeignName As String
         Dim icount As Integer
         Dim intCount As Integer
         Dim intWChildCount As Integer
         Dim intMin As Integer
         Dim iMax As Integer
-        Dim ArrList As Hashtable
+        Dim hshRowCount As Hashtable
 
-        XMLParentCount = 0
-        ArrList = New Hashtable
+        hshRowCount = New Hashtable
 
         StoreExcelProcess()
 
@@ -43,7 +40,7 @@ Partial Public Class frmGeneralInfo
         Try
 
             Dim objParentMapping As OleDbDataAdapter
-            Dim objVariable As Integer
+            Dim intRecord As Integer
 
             Dim dvFixed As DataView
             Dim dvVariable As DataView
@@ -176,23 +173,23 @@ FillFixedCell:
                         dvUnique.Dispose()
                         dvUnique = New DataView(dsMain.Tables(strEXParentName))
                         If dvFixed(j)!RepeatSequence.ToString = "" Then
-                            objVariable = 0
+                            intRecord = 0
                         Else
                             ' RepeatSequence is one-based: 3 selects row index 2. A Static row
                             ' with the same sequence instead filters the table by its element =
                             ' default value and takes the first match.
-                            objVariable = CInt(dvFixed(j)!RepeatSequence.ToString) - 1
-                            dvFixed.RowFilter = "ParentName = '" & dsDll.Tables("eFTAFixedDistinctParent").Rows(i)!ParentName.ToString & "' and RepeatSequence = " & objVariable + 1 & " and Row = 'Static' and Col ='Static'"
+                            intRecord = CInt(dvFixed(j)!RepeatSequence.ToString) - 1
+                            dvFixed.RowFilter = "ParentName = '" & dsDll.Tables("eFTAFixedDistinctParent").Rows(i)!ParentName.ToString & "' and RepeatSequence = " & intRecord + 1 & " and Row = 'Static' and Col ='Static'"
                             If dvFixed.Count > 0 Then
-                                strParentId = dvFixed(0)!DefaultValue.ToString
-                                strDummSheet = dvFixed(0)!ElementName.ToString
-                                dvUnique.RowFilter = strDummSheet & " ='" & strParentId & "'"
-                                objVariable = 0
+                                strStaticValue = dvFixed(0)!DefaultValue.ToString
+                                strStaticElement = dvFixed(0)!ElementName.ToString
+                                dvUnique.RowFilter = strStaticElement & " ='" & strStaticValue & "'"
+                                intRecord = 0
                             End If
                             ' j indexes the cell filter, so the Static lookup filter must be
                             ' replaced by it, found or not, before dvFixed(j) is read again.
                             dvFixed.RowFilter = "ParentName = '" & dsDll.Tables("eFTAFixedDistinctParent").Rows(i)!ParentName.ToString & "' and Row <> 'Static'"
-                            If dvUnique.Count <= objVariable Then
+                            If dvUnique.Count <= intRecord Then
                                 ' Leaves the cell loop, so the remaining cells of this parent are
                                 ' skipped when the table has no row at that index.
                                 Exit For
@@ -204,19 +201,19 @@ FillFixedCell:
                             ' mapping "Address2" resolved to "Address" (length 7) gives Mid(...,8)
                             ' = "2", so row index 2. This replaces any index taken from
                             ' RepeatSequence.
-                            objVariable = CInt(Mid(dsDll.Tables("eFTAFixedDistinctParent").Rows(i)!ParentName.ToString, strEXParentName.Length + 1))
-                            If dvUnique.Count <= objVariable Then
+                            intRecord = CInt(Mid(dsDll.Tables("eFTAFixedDistinctParent").Rows(i)!ParentName.ToString, strEXParentName.Length + 1))
+                            If dvUnique.Count <= intRecord Then
                                 Exit For
                             End If
                         End If
 
 
                         If dvFixed(j)!SplitData.ToString = "" Then
-                            objCellRange.value = dvUnique(objVariable)(strJoinColumn)
+                            objCellRange.value = dvUnique(intRecord)(strJoinColumn)
                         Else
                             ' SplitData marks a coded value, which is translated from EnumVal to
                             ' ComboVal. With no match, the cell keeps its template value.
-                            dvEnum.RowFilter = "EnumId='" & dvFixed(j)!Enum.ToString & "' and EnumVal ='" & dvUnique(objVariable)(strJoinColumn) & "'"
+                            dvEnum.RowFilter = "EnumId='" & dvFixed(j)!Enum.ToString & "' and EnumVal ='" & dvUnique(intRecord)(strJoinColumn) & "'"
                             If dvEnum.Count > 0 Then
                                 objCellRange.value = dvEnum(0)!ComboVal.ToString
                             End If
@@ -278,7 +275,7 @@ FixedCellDone:
                 End If
                 ProgressBar1.Value = ProgressBar1.Value + 1
                 lblStatus.Text = "Copying XML Data to Excel : " & strEXParentName
-                strTransColumnName = ""
+                strForeignName = ""
                 If Not dsMain.Tables.Contains(strEXParentName) Then
                     Continue For
                 End If
@@ -292,7 +289,7 @@ FixedCellDone:
                 If blnShowData Then
                     dvParentMapping.RowFilter = "ChildName = '" & dsDll.Tables("eFTAVariableDistinctParent").Rows(i)!ParentName.ToString & "'"
                     If dvParentMapping.Count > 0 Then
-                        strTransColumnName = dvParentMapping(0)!ParentName.ToString
+                        strForeignName = dvParentMapping(0)!ParentName.ToString
                         dvDupElement.RowFilter = "DummyElement like '%:" + dvParentMapping(0)!ParentName.ToString & "'"
                         If dvDupElement.Count > 0 Then
                             strActualColumnName = dvDupElement(0)!ActualElement.ToString & "_Id"
@@ -306,20 +303,19 @@ FixedCellDone:
                 Else
                     strActualColumnName = ""
                 End If
-                intPreviousCount = -1
                 If strActualColumnName <> "" Then
                     If dsMain.Tables(strEXParentName).Columns.Contains(strActualColumnName) Then
                         ' Rows already marked -1 by an earlier parent sharing this table are left
                         ' out.
                         dvUnique.RowFilter = strActualColumnName & " >=0"
-                        If ArrList.ContainsKey(strTransColumnName) Then
-                            intCount = ArrList.Item(strTransColumnName)
+                        If hshRowCount.ContainsKey(strForeignName) Then
+                            intCount = hshRowCount.Item(strForeignName)
                         Else
                             intCount = dvUnique.Count
                         End If
                         ' Keyed by mapping name; Hashtable.Add throws if the same name is added
                         ' twice.
-                        ArrList.Add(dsDll.Tables("eFTAVariableDistinctParent").Rows(i)!ParentName.ToString, intCount)
+                        hshRowCount.Add(dsDll.Tables("eFTAVariableDistinctParent").Rows(i)!ParentName.ToString, intCount)
                     Else
                         Continue For
                     End If
@@ -334,12 +330,12 @@ FixedCellDone:
 
                 dvParentMapping.RowFilter = "ChildName = '" & dsDll.Tables("eFTAVariableDistinctParent").Rows(i)!ParentName.ToString & "'"
                 If dvParentMapping.Count > 0 Then
-                    strTransColumnName = dvParentMapping(0)!ParentName.ToString
+                    strForeignName = dvParentMapping(0)!ParentName.ToString
                     ' Replaces the column name found through DuplicateElement. This name is the
                     ' one used by the id filter below and by the -1 marking after the loop.
-                    strActualColumnName = strTransColumnName & "_Id"
+                    strActualColumnName = strForeignName & "_Id"
                 Else
-                    strTransColumnName = ""
+                    strForeignName = ""
                     strActualColumnName = ""
                 End If
                 For k = intMin To iMax - 1
@@ -385,30 +381,30 @@ FixedCellDone:
                             End If
                         ElseIf dsDll.Tables("eFTAVariableDistinctParent").Rows(i)!ParentName.ToString() = "Form3cdTradeRawProdDet" Then
                             'Sandwich table: payer is parent table, other table is child table
-                            Dim dvSanWitch As New DataView(dsMain.Tables(dsDll.Tables("eFTAVariableDistinctParent").Rows(i + 1)!ParentName))
+                            Dim dvNextParent As New DataView(dsMain.Tables(dsDll.Tables("eFTAVariableDistinctParent").Rows(i + 1)!ParentName))
                             dvVariable.RowFilter = "ParentName = '" & dsDll.Tables("eFTAVariableDistinctParent").Rows(i + 1)!ParentName.ToString & "' and (IsRepeat ='' or IsRepeat is null) and Col ='Static' and RepeatSequence = " & k + 1
                             If dvVariable.Count > 0 Then
-                                dvSanWitch.RowFilter = dvVariable(0)!ElementName.ToString & " = '" & dvVariable(0)!DefaultValue.ToString & "'"
-                                If dvSanWitch.Count > 0 Then
-                                    For iCount1 = 0 To dvSanWitch.Count - 1
+                                dvNextParent.RowFilter = dvVariable(0)!ElementName.ToString & " = '" & dvVariable(0)!DefaultValue.ToString & "'"
+                                If dvNextParent.Count > 0 Then
+                                    For iCount1 = 0 To dvNextParent.Count - 1
                                         If iCount1 = 0 Then
-                                            strParentId = dvSanWitch(iCount1)(1)
+                                            strStaticValue = dvNextParent(iCount1)(1)
                                         Else
-                                            strParentId = strParentId & "," & dvSanWitch(iCount1)(1)
+                                            strStaticValue = strStaticValue & "," & dvNextParent(iCount1)(1)
                                         End If
                                     Next
                                     ' The next parent in the ordered list is taken as the child
                                     ' table. Column 1 of its matching rows forms the id list, e.g.
                                     ' values 0 and 2 give "Form3cdTradeRawProdDet_Id In (0,2)".
                                     ' This parent must therefore not be the last one in the list.
-                                    dvUnique.RowFilter = dsDll.Tables("eFTAVariableDistinctParent").Rows(i)!ParentName.ToString & "_Id In (" & strParentId & ")"
+                                    dvUnique.RowFilter = dsDll.Tables("eFTAVariableDistinctParent").Rows(i)!ParentName.ToString & "_Id In (" & strStaticValue & ")"
                                 Else
                                     ' No child rows match, so nothing is written for this
                                     ' sequence; Retrive continues with the next k.
                                     GoTo Retrive
                                 End If
                             End If
-                            dvSanWitch.Dispose()
+                            dvNextParent.Dispose()
                             'Reverse 
                             dvVariable.RowFilter = "ParentName = '" & dsDll.Tables("eFTAVariableDistinctParent").Rows(i)!ParentName.ToString & "' and (IsRepeat ='' or IsRepeat is null)  and RepeatSequence = " & k + 1
                         ElseIf dsDll.Tables("eFTAVariableDistinctParent").Rows(i)!ParentName.ToString() = "Additions" Or dsDll.Tables("eFTAVariableDistinctParent").Rows(i)!ParentName.ToString() = "Deductions" Then
@@ -424,15 +420,15 @@ FixedCellDone:
                                 If dvUniqueId.Count > 0 Then
                                     For iCount1 = 0 To dvUniqueId.Count - 1
                                         If iCount1 = 0 Then
-                                            strParentId = dvUniqueId(iCount1)(2)
+                                            strStaticValue = dvUniqueId(iCount1)(2)
                                         Else
-                                            strParentId = strParentId & "," & dvUniqueId(iCount1)(2)
+                                            strStaticValue = strStaticValue & "," & dvUniqueId(iCount1)(2)
                                         End If
                                     Next
                                     ' Column 2 of the matching UniqueId rows on the same sheet
                                     ' forms the id list, in the same way as for the sandwich
                                     ' table.
-                                    dvUnique.RowFilter = dsDll.Tables("eFTAVariableDistinctParent").Rows(i)!ParentName.ToString & "_Id In (" & strParentId & ")"
+                                    dvUnique.RowFilter = dsDll.Tables("eFTAVariableDistinctParent").Rows(i)!ParentName.ToString & "_Id In (" & strStaticValue & ")"
                                 Else
                                     GoTo Retrive
                                 End If
