@@ -14,7 +14,7 @@ Partial Public Class frmGeneralInfo
 
         Dim htSheetErr As New Hashtable
         Dim intCnt As Integer
-        Dim flg As Boolean = False
+        Dim blnSheetSet As Boolean = False
 
         Try
             dtTempView.RowFilter = "ErrDesc <> '' and ErrDesc is not null"
@@ -27,7 +27,7 @@ Partial Public Class frmGeneralInfo
             For i = 0 To dtTempView.Count - 1
                 ' This flag keeps the first pass from reading the name of a sheet not yet
                 ' assigned.
-                If flg = True Then
+                If blnSheetSet = True Then
                     ' The sheet is looked up again only when the sheet name changes between
                     ' consecutive error rows.
                     If xlsWSheet.Name.ToString <> dtTempView(i).Item("SheetName").ToString Then
@@ -35,7 +35,7 @@ Partial Public Class frmGeneralInfo
                     End If
                 Else
                     xlsWSheet = objWorkBook.Sheets(dtTempView(i).Item("SheetName").ToString)
-                    flg = True
+                    blnSheetSet = True
                 End If
 
                 xlsWSheet.Activate()

@@ -11,10 +11,10 @@ Partial Public Class frmMainForm
     Private Sub UpdateErrorSummary()
         Dim objRange As Object
         Dim objWSheet As Object
-        Dim hst As New Hashtable
-        Dim i1 As Integer
+        Dim htSheetErr As New Hashtable
+        Dim intCnt As Integer
         Dim iRow As Long
-        Dim bln As Boolean = False
+        Dim blnSheetSet As Boolean = False
         Try
             dtTempView.RowFilter = "ErrDesc <> '' and ErrDesc is not null"
             StoreExcelProcess()
@@ -24,29 +24,29 @@ Partial Public Class frmMainForm
             objWorkBook = objExcel.Workbooks.Open(strExcelPath, False, False)
             'Write User friendly error in excel sheet 
             For i = 0 To dtTempView.Count - 1
-                ' bln records whether objWSheet has been set yet, so the sheet is looked up again
-                ' only when the sheet name changes between rows.
-                If bln Then
+                ' blnSheetSet records whether objWSheet has been set yet, so the sheet is looked up
+                ' again only when the sheet name changes between rows.
+                If blnSheetSet Then
                     If Not objWSheet.Name.ToString = dtTempView(i)("SheetName").ToString Then
                         objWSheet = CType(objWorkBook.Sheets(dtTempView(i)("SheetName").ToString), Excel.Worksheet)
                     End If
                 Else
                     objWSheet = CType(objWorkBook.Sheets(dtTempView(i)("SheetName").ToString), Excel.Worksheet)
-                    bln = True
+                    blnSheetSet = True
                 End If
                 objWSheet.Activate()
                 ' Rows with Row or Col set to STATIC are skipped and are not counted in the
                 ' summary.
                 If UCase(dtTempView(i)("Row").ToString) <> "STATIC" And UCase(dtTempView(i)("Col").ToString) <> "STATIC" Then
                     If UCase(dtTempView(i)("Row").ToString) <> "DETAILS" Then
-                        ' hst counts errors per sheet: one per single cell, and one per listed row
-                        ' for DETAILS errors.
-                        If hst.ContainsKey(dtTempView(i)("SheetName").ToString) Then
-                            i1 = CInt(hst.Item(dtTempView(i)("SheetName").ToString)) + 1
-                            hst.Item(dtTempView(i)("SheetName").ToString) = i1
+                        ' htSheetErr counts errors per sheet: one per single cell, and one per listed
+                        ' row for DETAILS errors.
+                        If htSheetErr.ContainsKey(dtTempView(i)("SheetName").ToString) Then
+                            intCnt = CInt(htSheetErr.Item(dtTempView(i)("SheetName").ToString)) + 1
+                            htSheetErr.Item(dtTempView(i)("SheetName").ToString) = intCnt
                         Else
-                            i1 = 1
-                            hst.Add(dtTempView(i)("SheetName").ToString, i1)
+                            intCnt = 1
+                            htSheetErr.Add(dtTempView(i)("SheetName").ToString, intCnt)
                         End If
                         objRange = CType(objWSheet.Cells(CInt(dtTempView(i)("Row").ToString), CInt(dtTempView(i)("Col").ToString)), Excel.Range)
                         objRange.Activate()
@@ -82,12 +82,12 @@ Partial Public Class frmMainForm
                         objRange.HorizontalAlignment = -4108
                         objWSheet.Protect(strWSheetPwd)
                         For j = 0 To strRows.Length - 1
-                            If hst.ContainsKey(dtTempView(i)("SheetName").ToString) Then
-                                i1 = CInt(hst.Item(dtTempView(i)("SheetName").ToString)) + 1
-                                hst.Item(dtTempView(i)("SheetName").ToString) = i1
+                            If htSheetErr.ContainsKey(dtTempView(i)("SheetName").ToString) Then
+                                intCnt = CInt(htSheetErr.Item(dtTempView(i)("SheetName").ToString)) + 1
+                                htSheetErr.Item(dtTempView(i)("SheetName").ToString) = intCnt
                             Else
-                                i1 = 1
-                                hst.Add(dtTempView(i)("SheetName").ToString, i1)
+                                intCnt = 1
+                                htSheetErr.Add(dtTempView(i)("SheetName").ToString, intCnt)
                             End If
                             objRange = CType(objWSheet.Cells(CInt(strRows(j)), CInt(strNCols)), Excel.Range)
                             objRange.Activate()
@@ -120,7 +120,7 @@ Partial Public Class frmMainForm
             objWSheet.Cells(1, 2).value = "Error Count"
             iRow = 1
             ' Hashtable order is not defined, so summary rows may not follow the sheet order.
-            For Each item As DictionaryEntry In hst
+            For Each item As DictionaryEntry In htSheetErr
                 iRow = iRow + 1
                 objWSheet.Cells(iRow, 1).value = item.Key
                 ' The quoted sheet name keeps links working for names that contain spaces.

@@ -10,8 +10,8 @@ Partial Public Class frmMainForm
 
     Private Sub ResetCommentsAndColour()
         Dim wsheet As Object
-        Dim SheetWithComments As Boolean
-        Dim blnSheetFlag As Boolean = False
+        Dim blnSkipPending As Boolean
+        Dim blnSheetSet As Boolean = False
         Dim ExlRange As Object
         Dim intSheetStartInd As Integer = -1
         Try
@@ -33,13 +33,13 @@ Partial Public Class frmMainForm
                 For i = 0 To dtTempView.Count - 1
                     Me.ProgressBar1.Value = i
                     Me.lblStatus.Text = "Resetting Excel Colours and Comments :" & dtTempView.Item(i)("SheetName").ToString
-                    If blnSheetFlag = True Then
+                    If blnSheetSet = True Then
                         If wsheet.Name.ToString <> dtTempView.Item(i)("SheetName").ToString Then
                             wsheet = objWorkBook.Sheets(dtTempView.Item(i)("SheetName").ToString)
                         End If
                     Else
                         wsheet = objWorkBook.Sheets(dtTempView.Item(i)("SheetName").ToString)
-                        blnSheetFlag = True
+                        blnSheetSet = True
                     End If
 
                     wsheet.Activate()
@@ -75,7 +75,7 @@ Partial Public Class frmMainForm
                                 ' other row has been handled. Its index is kept so the loop can
                                 ' come back to it.
                                 If dtTempView.Item(i)("Field1").ToString = "ResetExcelSkip" And intSheetStartInd = -1 Then
-                                    SheetWithComments = True
+                                    blnSkipPending = True
                                     intSheetStartInd = i
                                     GoTo NextRow
                                 End If
@@ -84,11 +84,11 @@ Partial Public Class frmMainForm
                             ' Single quotes are doubled so the sheet name stays a valid RowFilter
                             ' literal.
                             dvSheetName.RowFilter = "Sheetname= '" & dtTempView.Item(i)("SheetName").ToString.Replace("'", "''") & "'"
-                            Dim Col1 As String
+                            Dim strErrCol As String
                             ' Turns the sheet's column count into the letters of the next column.
                             ' For example, 5 gives "F", and 26 gives "AA".
-                            Col1 = getColumnName(CInt(dvSheetName.Item(0)("Columns").ToString) + 1)
-                            HideUnhideColumn(ExlRange, wsheet, Col1 & ":" & Col1, True)
+                            strErrCol = getColumnName(CInt(dvSheetName.Item(0)("Columns").ToString) + 1)
+                            HideUnhideColumn(ExlRange, wsheet, strErrCol & ":" & strErrCol, True)
                             ' The filter is cleared so later lookups see every sheet again.
                             dvSheetName.RowFilter = ""
                             'Hiding the column which was unhide to delete the newly added column
@@ -100,8 +100,8 @@ Partial Public Class frmMainForm
 
 NextRow:
                     'Changed on 26-Oct-2010
-                    If i = dtTempView.Count - 1 And SheetWithComments = True Then
-                        SheetWithComments = False
+                    If i = dtTempView.Count - 1 And blnSkipPending = True Then
+                        blnSkipPending = False
                         ' Rewind to the deferred ResetExcelSkip row, since Next adds one. The rows
                         ' after it are walked again, but their cells no longer carry ColorIndex
                         ' 38, so they are not reset twice.

@@ -19,7 +19,7 @@ Partial Public Class frmMainForm
 
         ' One view is reused for every group by changing its RowFilter.
         Dim dvtemp As New DataView(dsDll.Tables("SpecialValidation"))
-        Dim blnerr, blnRuleFailed, ErrorFlg, blnLErr, blnTempFlg As Boolean
+        Dim blnerr, blnRuleFailed, ErrorFlg, blnLErr, blnSheetSet As Boolean
         blnerr = False
         blnRuleFailed = False
 
@@ -51,13 +51,13 @@ Partial Public Class frmMainForm
                     Else
                         ' The worksheet is kept across rules and groups and fetched again only
                         ' when the sheet name changes.
-                        If blnTempFlg Then
+                        If blnSheetSet Then
                             If oWksht.Name.ToString <> dvtemp(idx).Item("ExcelSheet").ToString Then
                                 oWksht = CType(objWorkBook.Sheets(dvtemp(idx).Item("ExcelSheet").ToString), Excel.Worksheet)
                             End If
                         Else
                             oWksht = CType(objWorkBook.Sheets(dvtemp(idx).Item("ExcelSheet").ToString), Excel.Worksheet)
-                            blnTempFlg = True
+                            blnSheetSet = True
                         End If
                         ' Every non-Unique rule needs a LookupSheet naming a sheet of the
                         ' workbook, because the sheet is fetched before the condition is checked.
