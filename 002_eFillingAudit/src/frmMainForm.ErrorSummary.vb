@@ -39,8 +39,8 @@ Partial Public Class frmMainForm
                 ' summary.
                 If UCase(dtTempView(i)("Row").ToString) <> "STATIC" And UCase(dtTempView(i)("Col").ToString) <> "STATIC" Then
                     If UCase(dtTempView(i)("Row").ToString) <> "DETAILS" Then
-                        ' htSheetErr counts errors per sheet: one per single cell, and one per listed
-                        ' row for DETAILS errors.
+                        ' htSheetErr counts errors per sheet: one per single cell, and one per
+                        ' listed row for DETAILS errors.
                         If htSheetErr.ContainsKey(dtTempView(i)("SheetName").ToString) Then
                             intCnt = CInt(htSheetErr.Item(dtTempView(i)("SheetName").ToString)) + 1
                             htSheetErr.Item(dtTempView(i)("SheetName").ToString) = intCnt

@@ -210,9 +210,9 @@ Partial Public Class frmMainForm
                                     For row As Integer = CInt(StartRowSel) - 2 To intEndRow - 1
                                         Dim blnHasValue As Boolean = False
                                         ' A row continues the block only if one of its first
-                                        ' intLastColumn columns is neither blank nor "(Select)". The
-                                        ' first row failing this ends the block. With intLastColumn 4,
-                                        ' columns 0-3 are checked.
+                                        ' intLastColumn columns is neither blank nor "(Select)".
+                                        ' The first row failing this ends the block. With
+                                        ' intLastColumn 4, columns 0-3 are checked.
                                         For col As Integer = 0 To intLastColumn - 1
                                             If Trim(dsExcel.Tables(strNewSheetName).Rows(row).Item(col).ToString) <> "" And Trim(dsExcel.Tables(strNewSheetName).Rows(row).Item(col).ToString) <> "(Select)" Then
                                                 blnHasValue = True

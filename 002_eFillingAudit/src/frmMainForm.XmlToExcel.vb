@@ -125,8 +125,8 @@ Partial Public Class frmMainForm
                         dvFixed.RowFilter = "ParentName = '" & dsDll.Tables("eFTAFixedDistinctParent").Rows(i).Item("ParentName").ToString & "' and Row <> 'Static'"
                         For j = 0 To dvFixed.Count - 1
                             ' Only one sheet is unprotected at any time. The previous sheet is
-                            ' protected again before the next one is opened, and blnSheetOpen records
-                            ' that WSheet has already been set.
+                            ' protected again before the next one is opened, and blnSheetOpen
+                            ' records that WSheet has already been set.
                             If dvFixed.Item(j).Item("SheetName").ToString = "" Then Continue For
                             If blnSheetOpen Then
                                 If WSheet.Name.ToString <> dvFixed.Item(j).Item("SheetName").ToString Then
@@ -347,8 +347,8 @@ Partial Public Class frmMainForm
 
                         ' The bound iLastRow - 1 is evaluated once when the loop starts, so
                         ' reusing iLastRow as the row counter further down does not change how
-                        ' many sequences run. If RepeatSequence runs from 2 to 4, intSequence takes 1 to
-                        ' 3, and each pass matches RepeatSequence = intSequence + 1.
+                        ' many sequences run. If RepeatSequence runs from 2 to 4, intSequence takes
+                        ' 1 to 3, and each pass matches RepeatSequence = intSequence + 1.
                         For intSequence = intFirstSequence To iLastRow - 1
 
                             dvVar.RowFilter = "ParentName = '" & dsDll.Tables("eFTAVariableDistinctParent").Rows(i).Item("ParentName").ToString & "' and (IsRepeat ='' or IsRepeat is null)  and RepeatSequence = " & intSequence + 1
@@ -459,7 +459,8 @@ Partial Public Class frmMainForm
                                     Dim strIds As String
                                     ' Dropping the last three characters turns the id column name
                                     ' into its table name, for example "Foo_Id" becomes "Foo".
-                                    ' This needs strForeignKeyColumn to hold at least three characters.
+                                    ' This needs strForeignKeyColumn to hold at least three
+                                    ' characters.
                                     dvVar.RowFilter = "ParentName = '" & Mid(strForeignKeyColumn, 1, strForeignKeyColumn.Length - 3) & "' and Col ='Static' and RepeatSequence =  " & intSequence + 1
                                     dvinside = New DataView(dsMain.Tables(Mid(strForeignKeyColumn, 1, strForeignKeyColumn.Length - 3)))
 
