@@ -66,7 +66,6 @@ Public Class efilling
                             xmlDS.ReadXml(fscon)
                             fscon.Close()
                             dsFinalxml = xmlDS.Copy()
-                            strSysXML = Application.StartupPath + "\xmlData3CA1415.sys"
 
                             blnForm3Ca1415 = True
                         End If
@@ -86,7 +85,6 @@ Public Class efilling
                             xmlDS15.ReadXml(fsCb1415)
                             fsCb1415.Close()
                             dsFinalxml = xmlDS15.Copy()
-                            strSysXML = Application.StartupPath + "\xmlData3CB1415.sys"
                             blnForm3Cb1415 = True
                         End If
                     ElseIf dsFinalxml.Tables(0).TableName = "F29B" Then
@@ -139,8 +137,6 @@ Public Class efilling
                         Dim i As Integer
                         For i = 0 To ds.Tables.Count - 1
                             dtSys = ds.Tables(i)
-
-                            dt = dsFinalxml.Tables(intDs)
                             If dt.TableName = dtSys.TableName Then
                                 Exit For
                             End If
@@ -152,11 +148,11 @@ Public Class efilling
                                 ' from the template are ignored. Null or empty values leave the
                                 ' new row's field at its default.
                                 For k As Integer = 0 To ds.Tables(i).Columns.Count - 1
-                                    Dim str As String = ds.Tables(i).Columns(k).ColumnName
-                                    If dsFinalxml.Tables(intDs).Columns.Contains(str) = True Then
-                                        If Not IsDBNull(dsFinalxml.Tables(intDs).Rows(j)(str)) Then
-                                            If dsFinalxml.Tables(intDs).Rows(j)(str).ToString <> "" Then
-                                                dr1.Item(str) = dsFinalxml.Tables(intDs).Rows(j)(str)
+                                    Dim strColumn As String = ds.Tables(i).Columns(k).ColumnName
+                                    If dsFinalxml.Tables(intDs).Columns.Contains(strColumn) = True Then
+                                        If Not IsDBNull(dsFinalxml.Tables(intDs).Rows(j)(strColumn)) Then
+                                            If dsFinalxml.Tables(intDs).Rows(j)(strColumn).ToString <> "" Then
+                                                dr1.Item(strColumn) = dsFinalxml.Tables(intDs).Rows(j)(strColumn)
                                             End If
                                         End If
                                     End If
@@ -166,18 +162,17 @@ Public Class efilling
                         End If
                     Next
 
-                    Dim strExcelPath As String
-                    strExcelPath = Application.StartupPath + "\CodeDesc.dll"
+                    Dim strCodeDescPath As String
+                    strCodeDescPath = Application.StartupPath + "\CodeDesc.dll"
                     Dim conn As OleDbConnection
                     Dim con As String
-                    con = "Provider =Microsoft.Jet.OLEDB.4.0;data Source ='" & strExcelPath & "'; Jet Oledb:Database Password =YOUR_DB_PASSWORD"
+                    con = "Provider =Microsoft.Jet.OLEDB.4.0;data Source ='" & strCodeDescPath & "'; Jet Oledb:Database Password =YOUR_DB_PASSWORD"
                     conn = New OleDbConnection(con)
                     Dim cmd As OleDbCommand
                     cmd = conn.CreateCommand()
                     Dim adp As OleDbDataAdapter
                     adp = New OleDbDataAdapter(cmd)
                     Dim dsNew As New DataSet
-                    Dim dt1 As New DataTable
 
                     conn.Open()
 
@@ -187,7 +182,6 @@ Public Class efilling
                     ' the sector descriptions.
                     adp.Fill(dsNew, "TableSector")
                     Dim sectorPath As String = Application.StartupPath + "\XmlSector.sys"
-                    dt1.TableName = "TableSector"
                     ds.Tables.Add(dsNew.Tables("TableSector").Copy)
                     ' XmlSector.sys is overwritten with the full report data only when it already
                     ' exists. If it is missing, a message is shown, but the report is still built.
@@ -336,14 +330,14 @@ Public Class efilling
     End Sub
 
     Private Sub ManupulateXMLForRemovingNameSpace(ByVal strInputFile As String, ByVal strOutputFile As String)
-        Dim strIpAuditCertFile As String
+        Dim strContent As String
         Dim sr As New IO.StreamReader(strInputFile)
         Dim sw As New IO.StreamWriter(strOutputFile, False)
-        strIpAuditCertFile = sr.ReadToEnd
+        strContent = sr.ReadToEnd
         ' A text comparison makes the replacement case-insensitive. It applies to the whole file
         ' content, not only element names.
-        strIpAuditCertFile = Replace(strIpAuditCertFile, "ns1:", "ns3:", 1, -1, CompareMethod.Text)
-        sw.WriteLine(strIpAuditCertFile)
+        strContent = Replace(strContent, "ns1:", "ns3:", 1, -1, CompareMethod.Text)
+        sw.WriteLine(strContent)
         sw.Flush()
         sw.Close()
         sr.Close()
